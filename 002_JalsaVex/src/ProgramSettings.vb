@@ -1,0 +1,4 @@
+Public Class ProgramSettings
+    Public Name As String
+    Public Path As String
+End Class

@@ -1,0 +1,228 @@
+Imports System.Environment
+Imports System.Runtime.InteropServices
+Imports System.ServiceProcess
+Imports Microsoft.VisualBasic.Logging
+Imports Microsoft.Win32
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The parameter hides the form field of the same name, so only the passed object is used here.
+    ''' It must expose a Text property, which is read late-bound.
+    ''' </summary>
+    Private Sub VersRegProfilComposer(Version As String, Profilfeld As Object)
+        If sessionSettings.MainSettings(0).Regprofile = 1 Then
+            Dim ComposerProfile As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(0))
+            Dim ZähltProfile As Integer = 0
+            If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(2), False) IsNot Nothing Then
+                For Each Item As String In ComposerProfile.GetValueNames
+                    If Item.Contains(MnemonicsRegpath(4)) Then
+                        ZähltProfile = ZähltProfile + 1
+                        Continue For
+                    End If
+                Next
+                ' Profile value names are numbered from 1, hence i + 1. And evaluates both
+                ' registry reads even when the first comparison fails. Only the first profile
+                ' whose text and version both match is used.
+                For i As Integer = 0 To ZähltProfile - 1
+                    'Profilbezeichnungen vergleichen
+                    If My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(5), MnemonicsRegpath(6) & (i + 1), Nothing) = Profilfeld.text _
+                        And My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(7), MnemonicsRegpath(8) & (i + 1), Nothing) = Version Then
+                        WriteLogFile(MnemonicsLog(109))
+                        ' When this value is False, the user key is removed before the import
+                        ' below runs.
+                        If My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(9), MnemonicsRegpath(10) & (i + 1), Nothing) = False Then
+                            WriteLogFile(Msg(260) & Version & MnemonicsLog(111))
+                            'UserRegistry-Key löschen
+                            If My.Computer.Registry.CurrentUser.OpenSubKey(MnemonicsRegpath(11), False) Is Nothing Then
+                                WriteLogFile(Msg(261) & Version & MnemonicsLog(4))
+                            Else
+                                My.Computer.Registry.CurrentUser.DeleteSubKeyTree(MnemonicsRegpath(12))
+                                WriteLogFile(MnemonicsLog(4))
+                            End If
+                        Else
+                            WriteLogFile(MnemonicsLog(109))
+                        End If
+                        ' Any failure while reading the path, expanding it or importing is caught
+                        ' and logged, and the loop still ends after this profile.
+                        Try
+                            Dim BinPath As String = ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(1), MnemonicsRegpath(3) & (i + 1), Nothing))
+                            RegistryImport(BinPath)
+                            WriteLogFile(Msg(262) & My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(7), MnemonicsRegpath(14) & (i + 1), Nothing) & Chr(34) & MnemonicsLog(20) & Chr(34) & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(9), MnemonicsRegpath(13) & (i + 1), Nothing)) & Chr(34) & MnemonicsLog(21))
+                        Catch ex As Exception
+                            WriteLogFile(Msg(263) & My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(9), MnemonicsRegpath(14) & (i + 1), Nothing) & Chr(34) & MnemonicsLog(20) & Chr(34) & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(5), MnemonicsRegpath(13) & (i + 1), Nothing)) & Chr(34) & MnemonicsLog(22))
+                        End Try
+                        Exit For
+                    End If
+                Next
+            End If
+        End If
+    End Sub
+
+    Private Sub MausLinksToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MausLinksToolStripMenuItem.Click
+        ' If the value is already "1", nothing happens: no dialog appears and the menu checks are
+        ' not updated.
+        If My.Computer.Registry.GetValue(MnemonicsRegpath(15), MnemonicsRegpath(16), Nothing) = "1" Then
+            'DIALOG ERSCHEINT NICHT - ist vermutlich schon gelöscht
+        Else
+            Try
+                My.Computer.Registry.SetValue(MnemonicsRegpath(15), MnemonicsRegpath(16), "1")
+                WriteLogFile(MnemonicsLog(146))
+                MausLinksToolStripMenuItem.Checked = True
+                MausRechtsToolStripMenuItem.Checked = False
+                MsgBox(Msg(264), MsgBoxStyle.Information)
+            Catch
+                WriteLogFile(MnemonicsLog(150))
+            End Try
+        End If
+    End Sub
+
+    Private Sub MausRechtsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MausRechtsToolStripMenuItem.Click
+        ' This acts only when the value is currently "1"; otherwise the click does nothing.
+        If My.Computer.Registry.GetValue(MnemonicsRegpath(18), MnemonicsRegpath(16), Nothing) = "1" Then
+            Try
+                My.Computer.Registry.SetValue(MnemonicsRegpath(18), MnemonicsRegpath(16), "0")
+                WriteLogFile(MnemonicsLog(147))
+                MausLinksToolStripMenuItem.Checked = False
+                MausRechtsToolStripMenuItem.Checked = True
+                MsgBox(Msg(265), MsgBoxStyle.Information)
+            Catch
+                WriteLogFile(MnemonicsLog(150))
+            End Try
+        End If
+    End Sub
+
+    Private Sub TorlalioHomepageToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TorlalioHomepageToolStripMenuItem.Click
+        Process.Start(MnemonicsWeb(0))
+    End Sub
+
+    Private Sub MyTorlalioTicketsystemToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MyTorlalioTicketsystemToolStripMenuItem.Click
+        Process.Start(MnemonicsWeb(1)) 'Ticketsystem
+    End Sub
+
+    Private Sub DownloadTeamviewerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DownloadTeamviewerToolStripMenuItem.Click
+        Process.Start(MnemonicsWeb(2)) 'Teamviewer Download
+    End Sub
+
+    Private Sub DeutschToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeutschToolStripMenuItem.Click
+        My.Computer.Registry.SetValue(RegpathHKCU & MnemonicsRegpath(20), MnemonicsRegpath(21), MnemonicsSprache(0))
+        EnglischToolStripMenuItem.Checked = False
+        DeutschToolStripMenuItem.Checked = True
+        ChinesischvereinfachtToolStripMenuItem.Checked = False
+        ' The restart follows at once, so the checks set above are visible only until the form
+        ' closes.
+        Application.Restart()
+    End Sub
+
+    Private Sub EnglischToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EnglischToolStripMenuItem.Click
+        My.Computer.Registry.SetValue(RegpathHKCU & MnemonicsRegpath(22), MnemonicsRegpath(23), MnemonicsSprache(1))
+        EnglischToolStripMenuItem.Checked = True
+        DeutschToolStripMenuItem.Checked = False
+        ChinesischvereinfachtToolStripMenuItem.Checked = False
+        Application.Restart()
+    End Sub
+
+    Private Sub ChinesischvereinfachtToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ChinesischvereinfachtToolStripMenuItem.Click
+        My.Computer.Registry.SetValue(RegpathHKCU & MnemonicsRegpath(24), MnemonicsRegpath(25), MnemonicsSprache(2))
+        EnglischToolStripMenuItem.Checked = False
+        DeutschToolStripMenuItem.Checked = False
+        ChinesischvereinfachtToolStripMenuItem.Checked = True
+        Application.Restart()
+    End Sub
+    ''' <summary>
+    ''' Resets every checked folder from its template after a single confirmation for all of them.
+    ''' </summary>
+    Private Sub Ordnerbutton_click(sender As Object, e As EventArgs)
+
+        'Prüfen ob wenigstensd irgend ein Ordner mit hakchen versehen ist, wenn ja Dialog btw. nix anzeigen
+        Dim sci As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(26))
+        Dim Itemcount As Integer = 0
+        ' Itemcount works only as a flag. It becomes 1 if any box is checked, so the question
+        ' below is asked once for all folders.
+        For Each Ordnerbtns In FLP_Ordner_Controls.Controls.OfType(Of CheckBox)()
+            If Ordnerbtns.Checked = True Then
+                Itemcount = 1 'Prüfen ob wenigstensd irgend ein Ordner mit hakchen versehen ist, wenn ja Dialog btw. nix anzeigen
+            End If
+        Next
+
+        If Itemcount = 1 Then
+            If MsgBox(Msg(266), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                For Each Ordnerbtns In FLP_Ordner_Controls.Controls.OfType(Of CheckBox)()
+                    If Ordnerbtns.Checked = True Then
+                        ' Every settings entry whose expanded Name equals the box text is
+                        ' processed, not just the first one.
+                        For i As Integer = 0 To sessionSettings.FolderResetInstances.Count - 1
+                            If Ordnerbtns.Text = ChangeEnvVar(sessionSettings.FolderResetInstances.Item(i).Name) Then
+                                'Variablen erstellen
+                                Dim ResetSource As String = ChangeEnvVar(sessionSettings.FolderResetInstances.Item(i).SourcePath)
+                                Dim ResetTarget As String = ChangeEnvVar(sessionSettings.FolderResetInstances.Item(i).TargetPath)
+                                Dim ResetDifference As Boolean = sessionSettings.FolderResetInstances.Item(i).OnlyDifferece
+
+                                'Prüfen ob ein Pfad leergelassen wurde oder C:\ oder USERPROFILE drinsteht, was probelatisch wäre. MSGBox und Abbruch mit No
+                                If ResetSource = MnemonicsVar(0) Or ResetSource = MnemonicsVar(1) Or ChangeEnvVar(MnemonicsVar(2)) = ResetSource Or ChangeEnvVar(MnemonicsVar(3)) = ResetSource Or ChangeEnvVar(MnemonicsVar(4)) = ResetSource Or ChangeEnvVar(MnemonicsVar(5)) = ResetSource Or ChangeEnvVar(MnemonicsVar(6)) = ResetSource Then
+                                    MsgBox(Msg(267) & ResetSource & Msg(268) & Msg(4), MsgBoxStyle.OkOnly)
+                                    ' Exit Sub ends the whole batch. Folders already reset in this
+                                    ' click stay reset, and any later checked boxes stay checked.
+                                    Exit Sub
+                                ElseIf ResetTarget = MnemonicsVar(7) Or ResetTarget = MnemonicsFilename(16) Or ChangeEnvVar(MnemonicsVar(8)) = ResetTarget Or ChangeEnvVar(MnemonicsVar(9)) = ResetTarget Or ChangeEnvVar(MnemonicsVar(10)) = ResetTarget Or ChangeEnvVar(MnemonicsVar(11)) = ResetTarget Or ChangeEnvVar(MnemonicsVar(5)) = ResetTarget Then
+                                    MsgBox(Msg(269) & ResetTarget & Msg(270) & Msg(4), MsgBoxStyle.OkOnly)
+                                    Exit Sub
+                                Else
+                                    'Allesauffangen geglänzt, jetzt kann es losgehen!
+
+                                    Me.Hide()
+                                    ' The form stays hidden while frmProgress runs. The two
+                                    ' branches differ only in the last argument: 1 for difference
+                                    ' mode, 0 otherwise.
+                                    If ResetDifference = True Then
+                                        frmProgress.OrdnerZuruecksetzen(ResetSource, ResetTarget, Ordnerbtns.Text, 1) 'MIt Differenz
+                                        Me.Show()
+                                        ' Unchecking after the reset keeps this folder out of the
+                                        ' next click's batch.
+                                        Ordnerbtns.Checked = False
+                                    Else
+                                        frmProgress.OrdnerZuruecksetzen(ResetSource, ResetTarget, Ordnerbtns.Text, 0) 'Ohne Differnz
+                                        Me.Show()
+                                        Ordnerbtns.Checked = False
+                                    End If
+                                End If
+                            End If
+                        Next
+                    End If
+                Next
+            End If
+        End If
+    End Sub
+
+    Private Sub Ordnerbutton_MouseLeave(sender As Object, e As EventArgs)
+        StripStatusLabel1.Text = ""
+    End Sub
+    Private Sub Ordnerbutton_MouseHover(sender As Object, e As EventArgs)
+        StripStatusLabel1.Text = Msg(271)
+    End Sub
+
+    Private Sub B_Composer_Ver1_Click(sender As Object, e As EventArgs) Handles btnComposerVers1.Click
+        ' The field keeps this combo box after the call, until another version button replaces it.
+        Profilfeld = cboRegComposerVers1
+        ComposerStart(0) 'Nullbasierte Zählung!
+    End Sub
+
+    Private Sub B_Composer_Ver2_Click(sender As Object, e As EventArgs) Handles btnComposerVers2.Click
+        Profilfeld = cboRegComposerVers2
+        ComposerStart(1) 'Nullbasierte Zählung!
+    End Sub
+
+    Private Sub B_Composer_Ver3_Click(sender As Object, e As EventArgs) Handles btnComposerVers3.Click
+        Profilfeld = cboRegComposerVers3
+        ComposerStart(2) 'Nullbasierte Zählung!
+    End Sub
+
+
+    Private Sub B_Composer_Ver4_Click(sender As Object, e As EventArgs) Handles btnComposerVers4.Click
+        Profilfeld = cboRegComposerVers4
+        ComposerStart(3) 'Nullbasierte Zählung!
+    End Sub
+
+
+End Class
