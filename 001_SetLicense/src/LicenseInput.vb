@@ -59,8 +59,14 @@ Public Class LicenseInput
     End Sub
 
     Public Sub New()
+        Me.New(Environment.GetCommandLineArgs())
+    End Sub
+
+    ''' <summary>
+    ''' params as Environment.GetCommandLineArgs gives them: the program path, then the arguments.
+    ''' </summary>
+    Public Sub New(ByVal params As String())
         Dim sResponse As String = ""
-        Dim params As String()
         Dim argc As Integer
         Dim iResult As Integer
         Dim bWriteSerial As Boolean = False
@@ -72,7 +78,9 @@ Public Class LicenseInput
 
         ' Add any initialization after the InitializeComponent() call.
         ' Read APPNAME from current parameters
-        params = Environment.GetCommandLineArgs()
+        ' The main program sends the four fields as one text joined by ",SWSMW,".
+        Dim joined As String = String.Join(" ", params, 1, params.Length - 1)
+        If joined.Contains(",SWSMW,") Then params = (params(0) & ",SWSMW," & joined).Split({",SWSMW,"}, StringSplitOptions.None)
         argc = params.GetLength(0)
         ' params(0) is the program path, so fewer than two entries means no name was passed.
         If argc < 2 Then
@@ -104,25 +112,22 @@ Public Class LicenseInput
         If bWriteSerial = True Then
             ' try to read serialnumber from reg
             sSerial = SecLib.RegValue(Microsoft.Win32.RegistryHive.LocalMachine, "SOFTWARE\Solidworks\Licenses\Serial Numbers", "Solidworks", sResponse)
-            If Not sSerial = "" Then
-                If sSerial.Length < 29 Then
-                    MessageBox.Show("Die Solidworks Seriennummer konnte nicht gelesen werden. Bitte prüfen Sie Ihre Solidworks Installation.")
-                    ' These fields are unlocked so the user can type the serial. OK_Button_Click
-                    ' reads the fields only while they are not read-only.
-                    txtSerial_1.ReadOnly = False
-                    txtSerial_2.ReadOnly = False
-                    txtSerial_3.ReadOnly = False
-                    txtSerial_4.ReadOnly = False
-                    txtSerial_5.ReadOnly = False
-                    txtSerial_6.ReadOnly = False
-                Else
-                    ' write reg value
-                    SecLib.SetRegValue(Microsoft.Win32.RegistryHive.LocalMachine, MainRegpath, "Solidworks", sSerial, sResponse)
-                End If
-                bSimpleLicense = True
-            Else
+            ' With no usable serial (none or too short) the user is told and may type one.
+            If sSerial.Length < 29 Then
                 MessageBox.Show("Die Solidworks Seriennummer konnte nicht gelesen werden. Bitte prüfen Sie Ihre Solidworks Installation.")
+                ' These fields are unlocked so the user can type the serial. OK_Button_Click
+                ' reads the fields only while they are not read-only.
+                txtSerial_1.ReadOnly = False
+                txtSerial_2.ReadOnly = False
+                txtSerial_3.ReadOnly = False
+                txtSerial_4.ReadOnly = False
+                txtSerial_5.ReadOnly = False
+                txtSerial_6.ReadOnly = False
+            Else
+                ' write reg value
+                SecLib.SetRegValue(Microsoft.Win32.RegistryHive.LocalMachine, MainRegpath, "Solidworks", sSerial, sResponse)
             End If
+            bSimpleLicense = True
 
         Else
             bSimpleLicense = True
@@ -132,12 +137,15 @@ Public Class LicenseInput
         If bSimpleLicense = True Then
             ' The serial is six 4-character groups joined by single spaces, 6 × 4 + 5 = 29
             ' characters, so the groups start at offsets 0, 5, 10, 15, 20 and 25.
-            txtSerial_1.Text = sSerial.Substring(0, 4)
-            txtSerial_2.Text = sSerial.Substring(5, 4)
-            txtSerial_3.Text = sSerial.Substring(10, 4)
-            txtSerial_4.Text = sSerial.Substring(15, 4)
-            txtSerial_5.Text = sSerial.Substring(20, 4)
-            txtSerial_6.Text = sSerial.Substring(25, 4)
+            ' A shorter serial leaves the unlocked fields empty for the user to type.
+            If sSerial.Length >= 29 Then
+                txtSerial_1.Text = sSerial.Substring(0, 4)
+                txtSerial_2.Text = sSerial.Substring(5, 4)
+                txtSerial_3.Text = sSerial.Substring(10, 4)
+                txtSerial_4.Text = sSerial.Substring(15, 4)
+                txtSerial_5.Text = sSerial.Substring(20, 4)
+                txtSerial_6.Text = sSerial.Substring(25, 4)
+            End If
 
             ' read license key
             sLicense = SecLib.RegValue(Microsoft.Win32.RegistryHive.LocalMachine, MainRegpath, "Serial", sResponse)
