@@ -23,11 +23,11 @@ Module Globale_Funktionen_Variablen
 
     Public username As String = Environment.UserName
     ''' <summary>
-    ''' HKCU and HKLM use the same subkey, so the hive is decided only by which root key the caller
-    ''' opens.
+    ''' Full paths with their hive, for My.Computer.Registry.GetValue/SetValue; both name the key
+    ''' of MainRegpath, so a setting opened by MainRegpath is the same key.
     ''' </summary>
-    Public RegpathHKCU As String = "Software\Caldarex AG\SOLIDWORKS Booster"
-    Public RegpathHKLM As String = "Software\Caldarex AG\SOLIDWORKS Booster"
+    Public RegpathHKCU As String = "HKEY_CURRENT_USER\Software\Caldarex AG\SOLIDWORKS Plugins"
+    Public RegpathHKLM As String = "HKEY_LOCAL_MACHINE\Software\Caldarex AG\SOLIDWORKS Plugins"
 
 
     'Variable für die Unterordner-Anlage
