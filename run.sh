@@ -5,7 +5,6 @@
 set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-packages=${NUGET_PACKAGES:-$HOME/.nuget/packages}
 case "$1" in
   test)
     dotnet build tests/Tests.vbproj -nologo -v q
@@ -13,7 +12,11 @@ case "$1" in
     export MONO_REGISTRY_PATH=$tmp/registry HOME=$tmp/home
     mkdir -p "$MONO_REGISTRY_PATH" "$HOME"
     set +e
-    xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Debug/net48/Tests.dll -parallel none -noshadow | tee "$tmp/out"
+    # Run in the output folder, also put on PATH, where the tool stand-ins (stubs/) are that the
+    # program starts by bare file name: Mono finds those in the current folder, or on PATH unless
+    # started with shell execute (as RegAdminTool.exe is).
+    cd tests/bin/Debug/net48; export PATH="$PWD:$PATH"
+    xvfb-run -a mono xunit.console.exe Tests.dll -parallel none -noshadow | tee "$tmp/out"
     rc=${PIPESTATUS[0]}
     total=$(grep -oP 'Total: \K[0-9]+' "$tmp/out" | tail -1); failed=$(grep -oP 'Failed: \K[0-9]+' "$tmp/out" | tail -1); errors=$(grep -oP 'Errors: \K[0-9]+' "$tmp/out" | tail -1)
     echo "$(( ${total:-0} - ${failed:-0} )) passed, $(( ${failed:-0} + ${errors:-0} )) failed"
@@ -21,5 +24,10 @@ case "$1" in
   SetLicense)
     dotnet build 001_SetLicense/src/SetLicense.vbproj -nologo -v q
     shift; exec xvfb-run -a mono 001_SetLicense/src/bin/Debug/net48/swsmw.exe "$@" ;;
+  JalsaVex)
+    dotnet build 002_JalsaVex/src/JalsaVex.vbproj -nologo -v q
+    # In the output folder, also put on PATH, where the tool stand-ins are (see the test command).
+    cd 002_JalsaVex/src/bin/Debug/net48; export PATH="$PWD:$PATH"
+    shift; exec xvfb-run -a mono JalsaVex.exe "$@" ;;
   *) sed -n '2,4p' "$0"; exit 2 ;;
 esac

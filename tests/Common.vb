@@ -34,4 +34,10 @@ Module Common
         root.DeleteSubKeyTree(path, False)
     End Sub
 
+    ''' <summary>Empties the main program's keys in both hives.</summary>
+    Public Sub ResetProgramRegistry()
+        DeleteKey(Registry.LocalMachine, JalsaVex.MainRegpath)
+        DeleteKey(Registry.CurrentUser, JalsaVex.MainRegpath)
+    End Sub
+
 End Module

@@ -159,6 +159,10 @@ Module Funktionen
         ' was nothing to do. The initial 5 stays when the service is already stopped or the helper
         ' exits with any other code.
         Dim Rueckgabewert As Integer = 5
+        ' frmProgress passes the state it asks for as a ServiceControllerStatus number: "2"
+        ' (StartPending) starts, "3" (StopPending) stops.
+        If action = "2" Then action = "Start"
+        If action = "3" Then action = "Stop"
         If action = "Start" Then
             displayTextStart = Beschriftungen.Msg("KW_wird_gestartet")
         End If
@@ -180,9 +184,9 @@ Module Funktionen
 
         Dim ServiceControllerTest As New ServiceProcess.ServiceController(servicename)
 
-        ' The elevated helper runs only when the status name is anything other than "Stopped". A
-        ' stopped service only advances the progress count.
-        If Not ServiceControllerTest.Status.ToString = "Stopped" Then
+        ' The elevated helper runs for a start, and otherwise only when the status name is anything
+        ' other than "Stopped": stopping a stopped service only advances the progress count.
+        If action = "Start" OrElse Not ServiceControllerTest.Status.ToString = "Stopped" Then
             frmProgress.FortschrittAnzeige(ServiceControllerTest.DisplayName & " " & displayTextStart)
             ' WaitForExit below blocks the UI thread, so pending paint messages are handled first
             ' to show the progress text.

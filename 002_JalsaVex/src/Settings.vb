@@ -141,7 +141,7 @@ Public Class Settings
                                                      .RegNotDelete = RK.GetValue("RegNotDelete", 0),
                                                      .ComposerPath = RK.GetValue("ComposerPath" & jahr, Nothing),
                                                      .Jahr = jahr,
-                                                     .Version = "Version" & jahr,
+                                                     .Version = "SOLIDWORKS " & jahr,
                                                      .ComposerVersion = "ComposerVersion" & jahr,
                                                      .Active = My.Computer.Registry.GetValue(RegpathHKLM & "\Booster", "SOLIDWORKS" & jahr, 0),
                                                      .Language = My.Computer.Registry.GetValue(RegpathHKCU & "\Booster", "Language" & jahr, Nothing)}
@@ -157,7 +157,7 @@ Public Class Settings
                                                      .RegActive = 0,
                                                      .ComposerPath = "",
                                                      .Jahr = jahr,
-                                                     .Version = "Version" & jahr,
+                                                     .Version = "SOLIDWORKS " & jahr,
                                                      .ComposerVersion = "ComposerVersion" & jahr,
                                                      .Active = 0}
                 swxInstances.Add(setting)
@@ -275,13 +275,13 @@ Public Class Settings
                     If service.ServiceName.Contains("$") Then
                         ' MSSSQL$compass_new
                         Zusatzordner = service.ServiceName.Split("$"c)(1)
-                        RegInst = My.Computer.Registry.GetValue("SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL", Zusatzordner, Nothing)
+                        RegInst = My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL", Zusatzordner, Nothing)
 
                         If Not RegInst Is Nothing Then
-                            If Not My.Computer.Registry.GetValue("SOFTWARE\Microsoft\Microsoft SQL Server\" & RegInst & "\MSSQLServer", "DefaultData", Nothing) Is Nothing Then
-                                SQLDataPath = My.Computer.Registry.GetValue("SOFTWARE\Microsoft\Microsoft SQL Server\" & RegInst & "\MSSQLServer", "DefaultData", Nothing)
+                            If Not My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Microsoft SQL Server\" & RegInst & "\MSSQLServer", "DefaultData", Nothing) Is Nothing Then
+                                SQLDataPath = My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Microsoft SQL Server\" & RegInst & "\MSSQLServer", "DefaultData", Nothing)
                             Else
-                                SQLDataPath = My.Computer.Registry.GetValue("SOFTWARE\Microsoft\Microsoft SQL Server\" & RegInst & "\MSSQLServer", "DefaultData", Nothing)
+                                SQLDataPath = My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Microsoft SQL Server\" & RegInst & "\MSSQLServer", "DefaultData", Nothing)
                             End If
                         End If
 
@@ -296,8 +296,8 @@ Public Class Settings
                     Else
                         ' MSSQLSERVER (Default installation)
                         Try
-                            RegInst = My.Computer.Registry.GetValue("SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL", "MSSQLSERVER", Nothing)
-                            SQLDataPath = My.Computer.Registry.GetValue("SOFTWARE\Microsoft\Microsoft SQL Server\" & RegInst & "\MSSQLServer", "DefaultData", Nothing)
+                            RegInst = My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL", "MSSQLSERVER", Nothing)
+                            SQLDataPath = My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Microsoft SQL Server\" & RegInst & "\MSSQLServer", "DefaultData", Nothing)
 
                             ' The default instance uses the fixed agent name SQLSERVERAGENT. Any
                             ' exception in this block skips the service.
@@ -508,7 +508,7 @@ Public Class Settings
                 Title = Regkey.GetValue(Nothing, Nothing)
             End If
 
-            If My.Computer.Registry.GetValue("SOFTWARE\Classes\CLSID\" & ClassID, "", "") = "" Then
+            If My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Classes\CLSID\" & ClassID, "", "") = "" Then
                 Installed = True
             End If
             Regkey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\AddInsManage", False)
@@ -545,7 +545,7 @@ Public Class Settings
             If swxInstances(j).Active = 1 Then
                 Title = CheckClassID(Name, swxInstances(j).Jahr)
                 If Not Title Is Nothing Then
-                    If My.Computer.Registry.GetValue("SOFTWARE\Classes\CLSID\" & Title, "", "") = "" Then
+                    If My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Classes\CLSID\" & Title, "", "") = "" Then
                         Installed = True
                     End If
                     ' When the startup title lacks the year, " (64bit) für <year>" is appended to
@@ -619,7 +619,7 @@ Public Class Settings
                             Regkeyuser = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Internet Explorer\Low Rights\ElevationPolicy\" & swxInstances(j).Jahr & "\" & classid, False)
                             Activite = True
                             Title = classid
-                            ActTitle = My.Computer.Registry.GetValue("SOFTWARE\Microsoft\Internet Explorer\Low Rights\ElevationPolicy\" & swxInstances(j).Jahr & "\" & classid, "DisplayName", Nothing)
+                            ActTitle = My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Internet Explorer\Low Rights\ElevationPolicy\" & swxInstances(j).Jahr & "\" & classid, "DisplayName", Nothing)
                             If Not Title.Contains(swxInstances(j).Jahr) Then
                                 Title = Title & " (64bit) für " & swxInstances(j).Jahr
                                 SWXTitle = classid & " (64bit) für " & swxInstances(j).Jahr
@@ -641,7 +641,7 @@ Public Class Settings
                     Next
                 End If
                 If Not My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Office\" & Name, False) Is Nothing Then
-                    If My.Computer.Registry.GetValue("SOFTWARE\Microsoft\Office\" & Name, "", Nothing) = ActTitle Then
+                    If My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Office\" & Name, "", Nothing) = ActTitle Then
                         Installed = True
                     End If
 

@@ -415,11 +415,11 @@ Partial Public Class frmMain
                 ' control name.
                 .Name = "chk" & Name
                 .Margin = New Padding(0, 0, 3, 3)
-                .Text = My.Computer.Registry.GetValue("SOFTWARE\Classes\CLSID\" & ClassID, "", Nothing)
+                .Text = My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Classes\CLSID\" & ClassID, "", Nothing)
             End With
             ' The box is added to the panel before its check state is set.
             FLP_Zusatzanwendungen_Controls.Controls.Add(chkZusatzanwendung)
-            If My.Computer.Registry.GetValue("SOFTWARE\Classes\CLSID\" & ClassID, "", "") = "0" Then
+            If My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Classes\CLSID\" & ClassID, "", "") = "0" Then
                 chkZusatzanwendung.Checked = True
             Else
                 chkZusatzanwendung.Checked = False

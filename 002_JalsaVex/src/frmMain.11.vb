@@ -36,6 +36,15 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' Writes the MaxxDB keys of the instance chosen in cboMaxxDB into the key the start checks.
+    ''' LoadMaxxDBSettings fills the list in the order of maxxDBInstances, so the selected index is
+    ''' the instance index.
+    ''' </summary>
+    Private Sub RegEintraege(language As String)
+        SetMaxxDBRegKeys(Globale_Funktionen_Variablen.RegpathHKCU & "MaxxDatabasePath", cboMaxxDB.SelectedIndex, language)
+    End Sub
+
+    ''' <summary>
     ''' Failures are only logged and never reach the caller, so a batch of SetRegKey calls carries
     ''' on past a failed write. The value goes through ChangeEnvVar before it is written.
     ''' </summary>
@@ -148,7 +157,7 @@ Partial Public Class frmMain
         ' are still alive. Exit Sub keeps the "not running" message from showing as well.
         If Process.GetProcessesByName(SwProgamName).Length > 0 Then
             If MsgBox(Msg(0093), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                ProzessBeenden(SwProgamName)
+                ProzessBeenden(SwProgamName, SwProgamName)
                 If Process.GetProcessesByName(SwProgamName).Length > 0 Then
                     MsgBox(Msg(0094), MsgBoxStyle.Information)
                 End If

@@ -130,6 +130,33 @@ Partial Public Class frmMain
         ChinesischvereinfachtToolStripMenuItem.Checked = True
         Application.Restart()
     End Sub
+
+    ''' <summary>
+    ''' One check box per folder-reset entry, then the button that resets the checked ones.
+    ''' Ordnerbutton_click finds the entry by the box text, so both expand the Name the same way.
+    ''' </summary>
+    Private Sub LoadFolderResetSettings()
+        FLP_Ordner_Controls.Controls.Clear()
+        For i As Integer = 0 To sessionSettings.FolderResetInstances.Count - 1
+            Dim chk As System.Windows.Forms.CheckBox = New CheckBox
+            With chk
+                .AutoSize = True
+                .Margin = New Padding(0, 0, 3, 3)
+                .Text = ChangeEnvVar(sessionSettings.FolderResetInstances.Item(i).Name)
+            End With
+            FLP_Ordner_Controls.Controls.Add(chk)
+        Next
+
+        'Button zum Zurücksetzen
+        Dim btn As System.Windows.Forms.Button = New Button
+        AddHandler btn.Click, AddressOf Ordnerbutton_click
+        AddHandler btn.MouseHover, AddressOf Ordnerbutton_MouseHover
+        AddHandler btn.MouseLeave, AddressOf Ordnerbutton_MouseLeave
+        btn.AutoSize = True
+        btn.Text = Msg("ORDNER ZURÜCKSETZEN")
+        FLP_Ordner_Controls.Controls.Add(btn)
+    End Sub
+
     ''' <summary>
     ''' Resets every checked folder from its template after a single confirmation for all of them.
     ''' </summary>

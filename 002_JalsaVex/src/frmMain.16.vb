@@ -224,6 +224,33 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Datenbanken zurücksetzen"
+    ''' <summary>
+    ''' One check box per database-reset entry, then the button that resets the checked ones.
+    ''' frmProgress.DatenbankZurücksetzen finds the entry by the box text, so both expand the Name
+    ''' the same way.
+    ''' </summary>
+    Private Sub LoadDatabaseResetSettings()
+        FLP_DatenbankenZuruecksetzen_CONTROLS.Controls.Clear()
+        For i As Integer = 0 To sessionSettings.DatabaseResetInstances.Count - 1
+            Dim chk As System.Windows.Forms.CheckBox = New CheckBox
+            With chk
+                .AutoSize = True
+                .Margin = New Padding(0, 0, 3, 3)
+                .Text = ChangeEnvVar(sessionSettings.DatabaseResetInstances.Item(i).Name)
+            End With
+            FLP_DatenbankenZuruecksetzen_CONTROLS.Controls.Add(chk)
+        Next
+
+        'Button zum Zurücksetzen
+        Dim btn As System.Windows.Forms.Button = New Button
+        AddHandler btn.Click, AddressOf DatenbankenZuruecksetzenbutton_click
+        AddHandler btn.MouseHover, AddressOf DatenbankenZuruecksetzenbutton_MouseHover
+        AddHandler btn.MouseLeave, AddressOf DatenbankenZuruecksetzenbutton_MouseLeave
+        btn.AutoSize = True
+        btn.Text = Msg("DATENBANKEN ZURÜCKSETZEN")
+        FLP_DatenbankenZuruecksetzen_CONTROLS.Controls.Add(btn)
+    End Sub
+
     Private Sub DatenbankenZuruecksetzenbutton_click(sender As Object, e As EventArgs)
         Dim anzahlZurueckgesetzt As Integer = 0
         Dim ausgewaehlteDatenbanken As New List(Of String)

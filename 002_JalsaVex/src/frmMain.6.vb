@@ -10,7 +10,7 @@ Partial Public Class frmMain
         ' untouched.
         If Process.GetProcessesByName(SWX).Length > 0 Then
             If MsgBox(Msg("60552"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                ProzessBeenden(SWX)
+                ProzessBeenden(SWX, SWX)
             Else
                 Exit Sub
             End If
@@ -46,13 +46,13 @@ Partial Public Class frmMain
                 ' Only the first match, checked in order 0 to 3, is passed to RenameRegKey. This
                 ' holds even when the file names several versions.
                 If Buffer.Contains(("solidworks " + sessionSettings.swxInstances(0).Jahr).ToLower) Then
-                    RenameRegKey(sessionSettings.swxInstances(0).Jahr)
+                    RenameRegKey(sessionSettings.swxInstances(0).Jahr, "", "\CALDAREXP_")
                 ElseIf Buffer.Contains(("solidworks " + sessionSettings.swxInstances(1).Jahr).ToLower) Then
-                    RenameRegKey(sessionSettings.swxInstances(1).Jahr)
+                    RenameRegKey(sessionSettings.swxInstances(1).Jahr, "", "\CALDAREXP_")
                 ElseIf Buffer.Contains(("solidworks " + sessionSettings.swxInstances(2).Jahr).ToLower) Then
-                    RenameRegKey(sessionSettings.swxInstances(2).Jahr)
+                    RenameRegKey(sessionSettings.swxInstances(2).Jahr, "", "\CALDAREXP_")
                 ElseIf Buffer.Contains(("solidworks " + sessionSettings.swxInstances(3).Jahr).ToLower) Then
-                    RenameRegKey(sessionSettings.swxInstances(3).Jahr)
+                    RenameRegKey(sessionSettings.swxInstances(3).Jahr, "", "\CALDAREXP_")
                 End If
                 ' ImportTemplates has to follow this import so the saved paths land on top of the
                 ' imported profile's values.

@@ -109,7 +109,7 @@ Partial Public Class frmMain
                     AddHandler btn.MouseDown, AddressOf Programmbutton_click
                     AddHandler btn.MouseHover, AddressOf Programmbutton_MouseHover
                     AddHandler btn.MouseLeave, AddressOf Programmbutton_MouseLeave
-                    AddHandler ctx.Click, AddressOf k
+                    AddHandler ctx.Click, AddressOf Contextmenue_Click
                     ' The menu carries the same 1-based number as the button's Pfad_ value.
                     ctx.Name = i + 1
                     ctx.Items.Add(Msg("347"))
@@ -161,7 +161,7 @@ Partial Public Class frmMain
     End Sub
 #End Region 'nachaus
 
-    Private Sub Contextmenue_Click(sender As Object, e As MouseEventArgs)
+    Private Sub Contextmenue_Click(sender As Object, e As EventArgs)
         Dim p As New System.Diagnostics.Process
         sender.Select()
         ' The "runas" verb takes effect only with UseShellExecute set to True. Any start failure,

@@ -55,7 +55,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Lädt die Einstellungen
     ''' </summary>
-    Private Sub Form1_Load(sender As Object, e As EventArgs)
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' This must stay first because every later step reads sessionSettings. Each load replaces
         ' any earlier instance with a new one.

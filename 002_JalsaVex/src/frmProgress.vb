@@ -163,7 +163,7 @@ Public Class frmProgress
         DatenList.Clear()
         If Directory.Exists(Pfad) Then
             Try
-                For Each sDatei As FileInfo In DirInf.GetFiles("*", SearchOption.AllDirectories)
+                For Each sDatei As FileInfo In DirInf.GetFiles("*", IO.SearchOption.AllDirectories)
                     DatenList.Add(sDatei.FullName)
                 Next
             Catch ex As Exception
@@ -184,7 +184,7 @@ Public Class frmProgress
         If Directory.Exists(Pfad) Then
             DatenList.Clear()
             Try
-                For Each sDatei As DirectoryInfo In DirInf.GetDirectories("*", SearchOption.AllDirectories)
+                For Each sDatei As DirectoryInfo In DirInf.GetDirectories("*", IO.SearchOption.AllDirectories)
                     DatenList.Add(sDatei.FullName)
                 Next
             Catch ex As Exception
@@ -209,7 +209,7 @@ Public Class frmProgress
 
         If Directory.Exists(Pfad) Then
             DatenList.Clear()
-            For Each sDatei As DirectoryInfo In DirInf.GetDirectories("*", SearchOption.AllDirectories)
+            For Each sDatei As DirectoryInfo In DirInf.GetDirectories("*", IO.SearchOption.AllDirectories)
                 DatenList.Add(sDatei.FullName)
             Next
         End If
@@ -275,7 +275,7 @@ Public Class frmProgress
             FortschrittAnzeige(Zielpfad + " " & Beschriftungen.Msg("6"))
             frmMain.WriteLogFile("Pfad " + Zielpfad + " wird gelöscht")
             For Each Datei In DatenListeErstellen(Zielpfad)
-                If Not (Datei.Name.Contains("Cache") Or Datei.Name.Contains("DataDictionary")) Then
+                If Not (IO.Path.GetFileName(Datei).Contains("Cache") Or IO.Path.GetFileName(Datei).Contains("DataDictionary")) Then
                     Try
                         LoeschenDatei(Datei)
                         Zaehlen()
@@ -286,7 +286,7 @@ Public Class frmProgress
                 End If
             Next
             For Each Ordner In OrdnerListeErstellen(Zielpfad)
-                If Ordner = Zielpfad Or Ordner.Name.Contains("DataDictionary") Then
+                If Ordner = Zielpfad Or IO.Path.GetFileName(Ordner).Contains("DataDictionary") Then
                     'nichts ausführen
                 Else
                     Try
@@ -486,7 +486,7 @@ Public Class frmProgress
 
                 'OrdnerListe (Reverse) hinzufügen
                 DatenListZiel.AddRange(OrdnerListeErstellen(Zielpfad))
-                For Each sUnterVerzeichnis As DirectoryInfo In dirZiel.GetDirectories("*", SearchOption.AllDirectories)
+                For Each sUnterVerzeichnis As DirectoryInfo In dirZiel.GetDirectories("*", IO.SearchOption.AllDirectories)
                     Dim sUnterVerzeichnisRelativ As String = sUnterVerzeichnis.FullName.Replace(String.Format(Quellpfad), "")
                     'Datei aus Löschliste streichen, sobald im Zielpfad angelegt
                     DatenListZiel.Remove(Zielpfad + sUnterVerzeichnisRelativ)
@@ -618,7 +618,7 @@ Public Class frmProgress
                 'Zeitberechnung bei PDM Restore
                 If DatenbankAktuell = "PDM" AndAlso Funktion = "SQLRestore" Then
                     For Each namedir As Object In DatenListeErstellen(LokaleAnsicht)
-                        If Not (namedir.Name.Contains("Cache") Or namedir.Name.Contains("DataDictionary")) Then
+                        If Not (IO.Path.GetFileName(namedir).Contains("Cache") Or IO.Path.GetFileName(namedir).Contains("DataDictionary")) Then
                             Try
                                 PBFortschritt.Maximum = PBFortschritt.Maximum + 1
                             Catch ex As Exception
@@ -657,6 +657,24 @@ Public Class frmProgress
         If Funktion = "SQLBackup" Then
             SichernDatenbank(Durchlauf, Gesamt, DBListString, Dateipruefung)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Runs one statement on the SQL Server instance Server with the Windows login. A failure is
+    ''' only logged, so the caller goes on as with the other steps here.
+    ''' </summary>
+    Private Sub SQLAbfrage(SQL As String, Server As String)
+        Try
+            Using Verbindung As New SqlClient.SqlConnection(New SqlClient.SqlConnectionStringBuilder With {.DataSource = Server, .IntegratedSecurity = True}.ConnectionString)
+                Verbindung.Open()
+                Using Befehl As New SqlClient.SqlCommand(SQL, Verbindung)
+                    Befehl.ExecuteNonQuery()
+                End Using
+            End Using
+            frmMain.WriteLogFile("SQL auf " + Server + " ausgeführt: " + SQL)
+        Catch ex As Exception
+            frmMain.WriteLogFile("Fehler: " + ex.Message)
+        End Try
     End Sub
 
     ''' <summary>

@@ -1,0 +1,49 @@
+Imports JalsaVex
+Imports Microsoft.Win32
+Imports Xunit
+
+Public Class SettingsTests
+    Implements IDisposable
+
+    Public Sub New()
+        ResetProgramRegistry()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ResetProgramRegistry()
+    End Sub
+
+    <Fact>
+    Public Sub EmptyRegistryGivesFourVersionsWithTheirDefaultYears()
+        Dim s As New Settings
+        Dim year = Date.Now.Year
+        Assert.Equal({CStr(year - 2), CStr(year - 1), CStr(year), CStr(year + 1)}, s.swxInstances.Select(Function(v) v.Jahr).ToArray())
+        Assert.Equal("SOLIDWORKS " & year, s.swxInstances(2).Version)
+        Assert.Equal(0, CInt(s.swxInstances(2).Active))
+        Assert.Empty(s.maxxDBInstances)
+        Assert.Empty(s.FolderResetInstances)
+    End Sub
+
+    <Fact>
+    Public Sub ConfiguredVersionMaxxDBDatabaseAndFolderResetAreFound()
+        Dim hklm = "HKEY_LOCAL_MACHINE\" & MainRegpath
+        Registry.SetValue(hklm & "\Booster", "SOLIDWORKS2", "2021")
+        Registry.SetValue(hklm & "\Booster", "SOLIDWORKS2021", 1)
+        Registry.SetValue(hklm & "\SolidworksInstance2021", "Path2021", "/opt/cad/2021/")
+        Registry.SetValue(hklm & "\MaxxDB", "Name1Maxx", "Werk")
+        Registry.SetValue(hklm & "\MaxxDB", "Path1Maxx", "/srv/maxx")
+        Registry.SetValue(hklm & "\FolderReset", "Destination1FolderReset", "Vorlagen")
+        Registry.SetValue(hklm & "\FolderReset", "Target1FolderReset", "/tmp/ziel")
+
+        Dim s As New Settings
+        Dim v = s.swxInstances(1)
+        Assert.Equal("2021", v.Jahr)
+        Assert.Equal("/opt/cad/2021/", v.Path)
+        Assert.Equal(1, CInt(v.Active))
+        Assert.Equal("Werk", s.maxxDBInstances.Single().Name)
+        Assert.Equal("/srv/maxx", s.maxxDBInstances.Single().Path)
+        Assert.Equal("Vorlagen", s.FolderResetInstances.Single().Name)
+        Assert.Equal("/tmp/ziel", s.FolderResetInstances.Single().TargetPath)
+    End Sub
+
+End Class
