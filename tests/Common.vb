@@ -34,10 +34,29 @@ Module Common
         root.DeleteSubKeyTree(path, False)
     End Sub
 
-    ''' <summary>Empties the main program's keys in both hives.</summary>
+    ''' <summary>
+    ''' Loads the main window (the default instance the modules address) as Form1_Load does, from
+    ''' the settings to the window behind the licence check. Its Load handler, which would run the
+    ''' check (always refused here) when the window is shown, is detached first.
+    ''' </summary>
+    Public Function OpenMainWindow() As JalsaVex.frmMain
+        Dim main = JalsaVex.My.MyProject.Forms.frmMain
+        RemoveHandler main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), main, "Form1_Load"), EventHandler)
+        JalsaVex.sessionSettings = New JalsaVex.Settings
+        JalsaVex.SetLanguageDescription()
+        main.LoadWindow()
+        Return main
+    End Function
+
+    Public Sub CloseMainWindow()
+        JalsaVex.My.MyProject.Forms.frmMain = Nothing
+    End Sub
+
+    ''' <summary>Empties the main program's keys (MainRegpath and its siblings) in both hives.</summary>
     Public Sub ResetProgramRegistry()
-        DeleteKey(Registry.LocalMachine, JalsaVex.MainRegpath)
-        DeleteKey(Registry.CurrentUser, JalsaVex.MainRegpath)
+        Dim vendor = IO.Path.GetDirectoryName(JalsaVex.MainRegpath.Replace("\", "/"))
+        DeleteKey(Registry.LocalMachine, vendor)
+        DeleteKey(Registry.CurrentUser, vendor)
     End Sub
 
 End Module

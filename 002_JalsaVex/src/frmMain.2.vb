@@ -23,9 +23,18 @@ Partial Public Class frmMain
             bLicCheck = SecLib.CheckLicense(MainRegpath, False, TYPE, VERSION)
         End If
         If bLicCheck = False Then
+            ' Application.Exit only ends the message loops, so the load stops here.
             Application.Exit()
+            Exit Sub
         End If
 
+        LoadWindow()
+    End Sub
+
+    ''' <summary>
+    ''' Fills the window; publicLoad runs it behind the licence check.
+    ''' </summary>
+    Public Sub LoadWindow()
         CheckMouseSettings()
         CheckV1Settings()
         CheckV2UserSettings()
