@@ -7,8 +7,8 @@
 ' in its own case (Mono keeps key names only in lower case; the key's name when missing).
 ' Compiled into the main program and into the admin tool stand-in (stubs/RegAdminTool), so the
 ' program's reads and the tool's start and stop act on the same state. Only the members those two
-' use are here. Every access reads the registry anew, and each key is closed at once, so a change
-' made by the other process is seen.
+' use are here. Every access reads the registry anew (MonoRegistry.Sync), so a change made by the
+' other process is seen.
 Imports Microsoft.Win32
 
 Namespace Global.System.ServiceProcess
@@ -86,11 +86,13 @@ Namespace Global.System.ServiceProcess
             Using key = Registry.LocalMachine.OpenSubKey(ServicesKey & "\" & KeyName(), True)
                 key.SetValue("Status", CInt(value), RegistryValueKind.DWord)
             End Using
+            MonoRegistry.Sync()
         End Sub
 
         ''' <summary>The key name of the service whose name or display name is the one given (case
         ''' ignored, names first).</summary>
         Private Function KeyName() As String
+            MonoRegistry.Sync()
             Using services = Registry.LocalMachine.OpenSubKey(ServicesKey)
                 If services IsNot Nothing AndAlso name <> "" Then
                     Dim names = services.GetSubKeyNames()

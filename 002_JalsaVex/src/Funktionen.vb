@@ -471,6 +471,7 @@ Module Funktionen
                 p.StartInfo.StandardOutputEncoding = System.Text.Encoding.Default
                 p.StartInfo.StandardErrorEncoding = System.Text.Encoding.Default
                 p.StartInfo.Arguments = "export """ & strKey & """ """ & filePath & """"
+                MonoRegistry.Sync()
                 p.Start()
                 Dim retval As String = p.StandardOutput.ReadToEnd()
                 Dim errval As String = p.StandardError.ReadToEnd()
@@ -506,10 +507,12 @@ Module Funktionen
                 p.StartInfo.StandardOutputEncoding = System.Text.Encoding.Default
                 p.StartInfo.StandardErrorEncoding = System.Text.Encoding.Default
                 p.StartInfo.Arguments = "import """ & filePath & """"
+                MonoRegistry.Sync()
                 p.Start()
                 Dim errval As String = p.StandardError.ReadToEnd()
                 Dim retval As String = p.StandardOutput.ReadToEnd()
                 p.WaitForExit()
+                MonoRegistry.Sync()
                 ' Success is judged by empty standard output here. Text on standard error is
                 ' logged as normal output.
                 If String.IsNullOrEmpty(retval) Then

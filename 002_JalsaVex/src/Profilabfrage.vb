@@ -240,6 +240,7 @@ Public Class Profilabfrage
                 ' regedit /E writes one subkey per call and overwrites Tempfile each time. The
                 ' last argument True waits for regedit to exit, so AddFile has to run right after
                 ' each call, while the file holds that subkey's export.
+                MonoRegistry.Sync()
                 Shell("regedit.exe /E """ & Tempfile & """ """ & regKey.ToString & "\" & item & """", AppWinStyle.Hide, True)
                 AddFile(Tempfile, Regfile)
             End If

@@ -23,6 +23,8 @@ Module RegAdminTool
             Return 1
         Catch ex As Exception
             Console.Error.WriteLine(ex.Message)
+        Finally
+            MonoRegistry.Sync()
         End Try
         Return 3
     End Function

@@ -38,6 +38,8 @@ Module Reg
         Catch ex As Exception
             If verb = "import" Then Console.WriteLine("ERROR: " & ex.Message) Else Console.Error.WriteLine("ERROR: " & ex.Message)
             Return 1
+        Finally
+            MonoRegistry.Sync()
         End Try
     End Function
 
