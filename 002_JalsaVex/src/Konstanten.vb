@@ -138,7 +138,7 @@ End Class
 ''' </summary>
 Public NotInheritable Class LannotoRegPath
     Public Const Autoupdate As String = "AutoUpdate"
-    Public Const Zusatzprogrammstarten As String = "Zusatzprogrammstarten"
+    Public Const Zusatzprogrammstarten As String = "Zusatzanwendung_offen"
     Public Const BoosterSWstartoffenlassen As String = "Startbildschirm_bei_SWX_Start_anzeigen"
     Public Const KeepLatestFiles As String = "ZuletztGeöffneteDokumente"
     Public Const Programmfelder As String = "\Programs"

@@ -16,12 +16,12 @@ Partial Public Class frmMain
         Else
             grpSolidworksVers2.Visible = False
         End If
-        If sessionSettings.swxInstances(2).Active = 1 = "0" Then
+        If sessionSettings.swxInstances(2).Active = 1 Then
             grpSolidworksVers3.Visible = True
         Else
             grpSolidworksVers3.Visible = False
         End If
-        If sessionSettings.swxInstances(3).Active = 1 = "0" Then
+        If sessionSettings.swxInstances(3).Active = 1 Then
             grpSolidworksVers4.Visible = True
         Else
             grpSolidworksVers4.Visible = False
@@ -60,7 +60,7 @@ Partial Public Class frmMain
                 ' Opening with write access under HKLM can throw without enough rights. The Catch
                 ' then hides the combo.
                 If My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\coolOrange", True) IsNot Nothing Then
-                    If MaxxDBInstanzen = "" Then
+                    If MaxxDBInstanzen = "Maxx DB" Then
                         If rbtMaxxDB.Checked Then
                             cboMaxxDB.Visible = True
                         Else
@@ -80,7 +80,7 @@ Partial Public Class frmMain
             rbtMaxxDB.Visible = False
             cboMaxxDB.Visible = False
         End If
-        If sessionSettings.MainSettings(0).PDM = "0" Then
+        If sessionSettings.MainSettings(0).PDM = 1 Then
             rbtPDM.Visible = True
         Else
             rbtPDM.Visible = False
@@ -96,7 +96,7 @@ Partial Public Class frmMain
         LoadAddinsSettings()
 
         If sessionSettings.MainSettings(0).MaxxDB = 1 Then
-            If MaxxDBInstanzen = "" Then
+            If MaxxDBInstanzen = "Maxx DB" Then
                 ' A fixed width leaves room for the combo. Otherwise the group only needs to fit
                 ' the PDM button plus 20 px.
                 grpDatabases.Width = 211
@@ -153,8 +153,9 @@ Partial Public Class frmMain
 
         'Hier noch mal die Zusatzanwendungen (AddIns) prüfen:
         Dim ZUSATZI As Integer = 0
-        ' A missing key or value does not equal "0", so the add-in panel stays hidden.
-        If My.Computer.Registry.GetValue(RegpathHKCU & "\Software\coolOrange\COPDM\Configuration", "MERP_Addin_Disable", Nothing) = "0" Then
+        ' The state the Zusatzanwendungen menu and SaveSettings write. A missing key or value does
+        ' not equal "True", so the add-in panel stays hidden.
+        If My.Computer.Registry.GetValue(RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.Zusatzprogrammstarten, Nothing) = "True" Then
             ZusatzanwendungenToolStripMenuItem1.Checked = True
             FLP_Zusatzanwendungen.Visible = True
         Else
@@ -165,17 +166,18 @@ Partial Public Class frmMain
 
 
         'Ordner Zurücksetzen überprüfung der Regedit
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "Software\coolOrange\coolOrange Tools\Setup", False) Is Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(26), False) Is Nothing Then
             tcrMain.TabPages.Remove(TP_ORDNERZURUECKSETZEN)
             FLP_Ordner.Visible = False
         Else
-            Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "Software\coolOrange\coolOrange Tools\Setup")
+            Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(26))
             ZUSATZI = 0
 
             'Abfrage ob Systemkey vorhanden sind. Wenn zu viele existieren können diese den Programmstart verlangsamen
             For Each dataName As String In LocalMachine_RunKey.GetValueNames
-                ' Only zero versus non-zero matters here, so the exact count has no effect.
-                If dataName.ToLower.Contains("system-folder") = True Then
+                ' Only zero versus non-zero matters here, so the exact count has no effect. Entries
+                ' are counted as Settings.InitFolderResetSettings counts them.
+                If dataName.Contains("Destination") = True Then
                     ZUSATZI = ZUSATZI + 1
                 End If
             Next
@@ -193,17 +195,17 @@ Partial Public Class frmMain
 
         'Datenbank Zurücksetzen überprüfung der Regedit
         If sessionSettings.MainSettings(0).Admin = 1 Then
-            If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "Software\coolOrange\coolOrange Tools\Setup\Maintenance", False) Is Nothing Then
+            If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\DatabaseReset", False) Is Nothing Then
                 tcrMain.TabPages.Remove(TP_DATENBANKENZURUECKSETZEN)
                 FLP_DatenbankenZuruecksetzen.Visible = False
             Else
-                Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "Software\coolOrange\coolOrange Tools\Setup\Maintenance")
+                Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\DatabaseReset")
                 ZUSATZI = 0
 
                 'Abfrage ob Systemkey vorhanden sind. Wenn zu viele existieren können diese den Programmstart verlangsamen
                 For Each dataName As String In LocalMachine_RunKey.GetValueNames
-                    ' At least one value name containing "reset-system-table" keeps the tab.
-                    If (dataName.ToLower.Contains("reset-system-table")) Then
+                    ' At least one entry (a "Name" value, as Settings counts them) keeps the tab.
+                    If (dataName.Contains("Name")) Then
                         ZUSATZI = ZUSATZI + 1
                     End If
                 Next
@@ -223,17 +225,17 @@ Partial Public Class frmMain
 
         End If
 
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "Software\coolOrange\coolOrange Tools\Setup\Settings", False) Is Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & LannotoRegPath.Programmfelder, False) Is Nothing Then
             tcrMain.TabPages.Remove(TP_PROGRAMME)
             FLP_Programme.Visible = False
         Else
-            Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "Software\coolOrange\coolOrange Tools\Setup\Settings")
+            Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & LannotoRegPath.Programmfelder)
             ZUSATZI = 0
 
             'Abfrage ob Systemkey vorhanden sind. Wenn zu viele existieren können diese den Programmstart verlangsamen
             For Each dataName As String In LocalMachine_RunKey.GetValueNames
-                ' At least one value name containing "update-" keeps the program tab.
-                If (dataName.ToLower.Contains("update-")) Then
+                ' At least one program (a "Name" value, as Settings counts them) keeps the tab.
+                If (dataName.Contains("Name")) Then
                     ZUSATZI = ZUSATZI + 1
                 End If
             Next
@@ -413,7 +415,7 @@ Partial Public Class frmMain
                 .BackgroundImageLayout = ImageLayout.Stretch
                 ' The control name is built from the add-in name, so each name gives one fixed
                 ' control name.
-                .Name = "chk" & Name
+                .Name = "chk_" & Name
                 .Margin = New Padding(0, 0, 3, 3)
                 .Text = My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Classes\CLSID\" & ClassID, "", Nothing)
             End With

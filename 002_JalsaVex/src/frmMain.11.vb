@@ -116,7 +116,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Writes only when Debug is 1. Each call appends one timestamped line and closes the file
-    ''' again, so nothing stays open between calls.
+    ''' again, so nothing stays open between calls. A folder that can't be made is reported by
+    ''' the failed write below.
     ''' </summary>
     Sub WriteLogFile(sMessage As String)
         If sessionSettings.MainSettings(0).Debug = 1 Then
@@ -124,7 +125,6 @@ Partial Public Class frmMain
                 Try
                     Directory.CreateDirectory(AppdataPath)
                 Catch ex As Exception
-                    WriteLogFile("Directory cannot be created." & vbCrLf & ex.ToString)
                 End Try
             End If
             Try

@@ -187,9 +187,9 @@ Partial Public Class frmMain
             FLP_Zusatzanwendungen.Visible = False
         End If
         If ZusatzanwendungenToolStripMenuItem1.Checked = True Then
-            My.Computer.Registry.SetValue(RegpathHKCU & "\Settings", LannotoRegPath.Zusatzprogrammstarten, "EnSt")
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.Zusatzprogrammstarten, "True")
         Else
-            My.Computer.Registry.SetValue(RegpathHKCU & "\Settings", LannotoRegPath.Zusatzprogrammstarten, "DiSt")
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.Zusatzprogrammstarten, "False")
         End If
 
         Call LoadUserInterface()
@@ -199,21 +199,21 @@ Partial Public Class frmMain
 
 
         If StartToolBeiSOLIDWORKSStartOffenLassenToolStripMenuItem.Checked = True Then
-            My.Computer.Registry.SetValue(RegpathHKCU & "\Settings", LannotoRegPath.BoosterSWstartoffenlassen, "EnSt")
-            WriteLogFile("Status " & Chr(34) & StartToolBeiSOLIDWORKSStartOffenLassenToolStripMenuItem.Text & Chr(34) & " wurde auf EnSt 'Enabled' gesetzt.")
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.BoosterSWstartoffenlassen, "True")
+            WriteLogFile("Status " & Chr(34) & StartToolBeiSOLIDWORKSStartOffenLassenToolStripMenuItem.Text & Chr(34) & " wurde auf True gesetzt.")
         Else
-            My.Computer.Registry.SetValue(RegpathHKCU & "\Settings", LannotoRegPath.BoosterSWstartoffenlassen, "DiSt")
-            WriteLogFile("Status " & Chr(34) & StartToolBeiSOLIDWORKSStartOffenLassenToolStripMenuItem.Text & Chr(34) & " wurde auf DiSt 'Disabled' gesetzt.")
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.BoosterSWstartoffenlassen, "False")
+            WriteLogFile("Status " & Chr(34) & StartToolBeiSOLIDWORKSStartOffenLassenToolStripMenuItem.Text & Chr(34) & " wurde auf False gesetzt.")
         End If
     End Sub
     Private Sub ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Click
 
         If ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True Then
-            My.Computer.Registry.SetValue(RegpathHKCU & "\Settings", LannotoRegPath.KeepLatestFiles, "EnSt")
-            WriteLogFile("Status " & Chr(34) & ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Text & Chr(34) & " wurde auf EnSt 'Enabled' gesetzt.")
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.KeepLatestFiles, "True")
+            WriteLogFile("Status " & Chr(34) & ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Text & Chr(34) & " wurde auf True gesetzt.")
         Else
-            My.Computer.Registry.SetValue(RegpathHKCU & "\Settings", LannotoRegPath.KeepLatestFiles, "DiSt")
-            WriteLogFile("Status " & Chr(34) & ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Text & Chr(34) & " wurde auf DiSt 'Disabled' gesetzt.")
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.KeepLatestFiles, "False")
+            WriteLogFile("Status " & Chr(34) & ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Text & Chr(34) & " wurde auf False gesetzt.")
         End If
 
     End Sub

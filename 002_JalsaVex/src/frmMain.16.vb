@@ -212,12 +212,12 @@ Partial Public Class frmMain
 #Region "Einstellungen"
     Private Sub MaxxDBJedesmalAktivierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MaxxDBJedesmalAktivierenToolStripMenuItem.Click
         If Me.MaxxDBJedesmalAktivierenToolStripMenuItem.Checked = True Then
-            ' Checked writes &HDB and unchecked writes &HFF. The log shows 1 or 0 instead of the
-            ' stored value.
-            My.Computer.Registry.SetValue(RegpathHKCU, "PromptMessageSupressor", &HDB)
+            ' Checked writes "True" and unchecked "False" where LoadLastSettings reads it. The log
+            ' shows 1 or 0 instead of the stored value.
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, "MaxxDBJedesmalAktivieren", "True")
             WriteLogFile(Me.MaxxDBJedesmalAktivierenToolStripMenuItem.Text & " = 1")
         Else
-            My.Computer.Registry.SetValue(RegpathHKCU, "PromptMessageSupressor", &HFF)
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, "MaxxDBJedesmalAktivieren", "False")
             WriteLogFile(Me.MaxxDBJedesmalAktivierenToolStripMenuItem.Text & " = 0")
         End If
     End Sub

@@ -102,16 +102,16 @@ Partial Public Class frmMain
 
     Private Sub CheckMouseSettings()
         WriteLogFile(17)
-        If My.Computer.Registry.CurrentUser.OpenSubKey("19", False) Is Nothing Then
+        If My.Computer.Registry.CurrentUser.OpenSubKey(MnemonicsRegpath(17), False) Is Nothing Then
             WriteLogFile(18)
         Else
-            ' Mouse left
-            If My.Computer.Registry.GetValue(20, 36, Nothing) = "0" Then
+            ' Mouse left: "1", as MausLinksToolStripMenuItem_Click writes it
+            If My.Computer.Registry.GetValue(MnemonicsRegpath(15), MnemonicsRegpath(16), Nothing) = "1" Then
                 MausLinksToolStripMenuItem.Checked = True
                 MausRechtsToolStripMenuItem.Checked = False
                 WriteLogFile(21)
 
-            ElseIf My.Computer.Registry.GetValue(20, 36, Nothing) = "1" Then
+            ElseIf My.Computer.Registry.GetValue(MnemonicsRegpath(15), MnemonicsRegpath(16), Nothing) = "0" Then
 
                 MausLinksToolStripMenuItem.Checked = False
                 MausRechtsToolStripMenuItem.Checked = True
@@ -193,27 +193,27 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' Stores the checked state as the string "1" or "0" under the V3 subkey of the user path.
+    ''' Stores the checked state as "True" or "False" where LoadLastSettings reads it.
     ''' </summary>
     Private Sub MaterialfavoritenBeibehaltenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MaterialfavoritenBeibehaltenToolStripMenuItem.Click
         If MaterialfavoritenBeibehaltenToolStripMenuItem.Checked = True Then
-            My.Computer.Registry.SetValue(RegpathHKCU & "V3", 45, "1")
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, "frmOption_Materialfavoriten", "True")
             WriteLogFile(31 & MaterialfavoritenBeibehaltenToolStripMenuItem.Text & 32)
         Else
-            My.Computer.Registry.SetValue(RegpathHKCU & "V3", 45, "0")
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, "frmOption_Materialfavoriten", "False")
             WriteLogFile(31 & MaterialfavoritenBeibehaltenToolStripMenuItem.Text & 34)
         End If
     End Sub
 
     Private Sub DebugmodusToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DebugmodusToolStripMenuItem.Click
         If DebugmodusToolStripMenuItem.Checked = True Then
-            My.Computer.Registry.SetValue(RegpathHKCU, 64, "1")
+            My.Computer.Registry.SetValue(RegpathHKCU, "Debug", "1")
             WriteLogFile(31 & DebugmodusToolStripMenuItem.Text & 32)
             ' Also updates the in-memory setting, so the running session follows the new debug
             ' state without reading the registry again.
             sessionSettings.MainSettings(0).Debug = 1
         Else
-            My.Computer.Registry.SetValue(RegpathHKCU, 64, "0")
+            My.Computer.Registry.SetValue(RegpathHKCU, "Debug", "0")
             WriteLogFile(31 & DebugmodusToolStripMenuItem.Text & 34)
             sessionSettings.MainSettings(0).Debug = 0
         End If

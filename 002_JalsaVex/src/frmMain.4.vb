@@ -88,7 +88,7 @@ Partial Public Class frmMain
 
 #Region "Programm"
     Private Sub SaveSettings()
-        My.Computer.Registry.CurrentUser.OpenSubKey(Globale_Funktionen_Variablen.MainRegpath & "Optionen", True)
+        My.Computer.Registry.CurrentUser.OpenSubKey(Globale_Funktionen_Variablen.MainRegpath & strRegPathMainProgFix, True)
         Dim Server As String = ""
         Dim Auswahl As String = cboMaxxDB.Text
         Globale_Funktionen_Variablen.LastSWX_Ver1_Reg = cboRegVer1.Text
@@ -99,90 +99,91 @@ Partial Public Class frmMain
         Globale_Funktionen_Variablen.LastSWX_Composer_Ver2_Reg = cboRegComposerVers2.Text
         Globale_Funktionen_Variablen.LastSWX_Composer_Ver3_Reg = cboRegComposerVers3.Text
         Globale_Funktionen_Variablen.LastSWX_Composer_Ver4_Reg = cboRegComposerVers4.Text
-        ' If no radio button is checked, DBServer is saved as an empty string.
+        ' DATABASE holds what LoadLastSettings compares; no database and no checked button are
+        ' both saved as an empty string.
         If rbtMaxxDB.Checked Then
-            Server = "DB"
+            Server = "MaxxDB"
         ElseIf rbtPDM.Checked Then
             Server = "PDM"
         ElseIf rbtOhneDB.Checked Then
-            Server = "NoDB"
+            Server = ""
         End If
 
-        ' The whole Optionen subtree is deleted before any value is written, so every value that
-        ' SaveSettings does not write again is lost. The delete uses MainRegpath under HKCU, while
-        ' the writes use RegpathHKCU, which must carry the hive name for Registry.SetValue. Both
-        ' must name the same key, or old values survive.
-        If My.Computer.Registry.CurrentUser.OpenSubKey(Globale_Funktionen_Variablen.MainRegpath & "Optionen", True) IsNot Nothing Then
-            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Globale_Funktionen_Variablen.MainRegpath & "Optionen")
+        ' The whole frmOption key that LoadLastSettings reads is deleted before any value is
+        ' written, so every value that SaveSettings does not write again is lost. The delete uses
+        ' MainRegpath under HKCU, the writes RegpathHKCU (with the hive): both name the same key.
+        If My.Computer.Registry.CurrentUser.OpenSubKey(Globale_Funktionen_Variablen.MainRegpath & strRegPathMainProgFix, True) IsNot Nothing Then
+            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Globale_Funktionen_Variablen.MainRegpath & strRegPathMainProgFix)
         End If
 
         ' Flags are stored as the strings "True" or "False", not as numbers.
         If MaxxDBJedesmalAktivierenToolStripMenuItem.Checked Then
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "Aktivieren", "True")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "MaxxDBJedesmalAktivieren", "True")
         Else
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "Aktivieren", "False")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "MaxxDBJedesmalAktivieren", "False")
         End If
 
         If ZusatzanwendungenToolStripMenuItem1.Checked Then
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "Zusatzanwendungen", "True")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.Zusatzprogrammstarten, "True")
         Else
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "Zusatzanwendungen", "False")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.Zusatzprogrammstarten, "False")
         End If
 
         If StartToolBeiSOLIDWORKSStartOffenLassenToolStripMenuItem.Checked Then
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "StartToolBeiSW", "True")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.BoosterSWstartoffenlassen, "True")
         Else
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "StartToolBeiSW", "False")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.BoosterSWstartoffenlassen, "False")
         End If
 
         If ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked Then
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "BomPrintDetails", "True")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.KeepLatestFiles, "True")
         Else
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "BomPrintDetails", "False")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.KeepLatestFiles, "False")
         End If
 
         If MaterialfavoritenBeibehaltenToolStripMenuItem.Checked Then
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "MaterialFavorit", "True")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "frmOption_Materialfavoriten", "True")
         Else
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "MaterialFavorit", "False")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "frmOption_Materialfavoriten", "False")
         End If
 
         If BohrungsassistentAuswahlBeibehaltenToolStripMenuItem.Checked Then
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "BohrLage", "True")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, strRegkeyBHZB, "True")
         Else
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "BohrLage", "False")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, strRegkeyBHZB, "False")
         End If
 
         ' 1031 and 1033 are the Windows locale IDs for German and English (US). If neither item is
         ' checked, SWLang is not written and stays absent after the delete.
         If DeutschToolStripMenuItem.Checked Then
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "SWLang", "1031")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "SWLang", "1031")
         ElseIf EnglischToolStripMenuItem.Checked Then
-            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "SWLang", "1033")
+            My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "SWLang", "1033")
         End If
 
-        ' Only instances with Active = 1 get a LaunchLangId entry, named by their Jahr. If two
+        ' Only instances with Active = 1 get their Language entry, named by their Jahr, where
+        ' Settings reads it. If two
         ' instances share a Jahr, the later one overwrites the earlier.
         For i As Integer = 0 To Globale_Funktionen_Variablen.sessionSettings.swxInstances.Count - 1
             If Globale_Funktionen_Variablen.sessionSettings.swxInstances(i).Active = 1 Then
-                My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "LaunchLangId" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(i).Jahr, Globale_Funktionen_Variablen.sessionSettings.swxInstances(i).Language)
+                My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "\Booster", "Language" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(i).Jahr, Globale_Funktionen_Variablen.sessionSettings.swxInstances(i).Language)
             End If
         Next
 
-        ' MainSettings must hold at least one entry.
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "AutoUpdate", Globale_Funktionen_Variablen.sessionSettings.MainSettings(0).AutoUpdate)
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "DBServer", Server)
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "MaxxDBServer", Auswahl)
+        ' MainSettings must hold at least one entry. AutoUpdate goes where Settings reads it.
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "\Booster", LannotoRegPath.Autoupdate, Globale_Funktionen_Variablen.sessionSettings.MainSettings(0).AutoUpdate)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "DATABASE", Server)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "LastMaxxDB", Auswahl)
         ' swxInstances must hold at least four entries. Combo boxes 1 to 4 map to indexes 0 to 3
         ' by position, not by Jahr.
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "LastLaunchRev" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Jahr, Globale_Funktionen_Variablen.LastSWX_Ver1_Reg)
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "LastLaunchRev" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Jahr, Globale_Funktionen_Variablen.LastSWX_Ver2_Reg)
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "LastLaunchRev" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Jahr, Globale_Funktionen_Variablen.LastSWX_Ver3_Reg)
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "LastLaunchRev" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Jahr, Globale_Funktionen_Variablen.LastSWX_Ver4_Reg)
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "LastComposerLaunchRev" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Jahr, Globale_Funktionen_Variablen.LastSWX_Composer_Ver1_Reg)
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "LastComposerLaunchRev" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Jahr, Globale_Funktionen_Variablen.LastSWX_Composer_Ver2_Reg)
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "LastComposerLaunchRev" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Jahr, Globale_Funktionen_Variablen.LastSWX_Composer_Ver3_Reg)
-        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & "Optionen", "LastComposerLaunchRev" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Jahr, Globale_Funktionen_Variablen.LastSWX_Composer_Ver4_Reg)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "LastSWX_Ver" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Jahr, Globale_Funktionen_Variablen.LastSWX_Ver1_Reg)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "LastSWX_Ver" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Jahr, Globale_Funktionen_Variablen.LastSWX_Ver2_Reg)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "LastSWX_Ver" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Jahr, Globale_Funktionen_Variablen.LastSWX_Ver3_Reg)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "LastSWX_Ver" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Jahr, Globale_Funktionen_Variablen.LastSWX_Ver4_Reg)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "LastSWX_Composer_Ver" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Jahr, Globale_Funktionen_Variablen.LastSWX_Composer_Ver1_Reg)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "LastSWX_Composer_Ver" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Jahr, Globale_Funktionen_Variablen.LastSWX_Composer_Ver2_Reg)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "LastSWX_Composer_Ver" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Jahr, Globale_Funktionen_Variablen.LastSWX_Composer_Ver3_Reg)
+        My.Computer.Registry.SetValue(Globale_Funktionen_Variablen.RegpathHKCU & strRegPathMainProgFix, "LastSWX_Composer_Ver" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Jahr, Globale_Funktionen_Variablen.LastSWX_Composer_Ver4_Reg)
 
 
         ' The window closes after saving only when the option to keep the tool open at CAD start

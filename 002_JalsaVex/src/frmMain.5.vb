@@ -9,10 +9,9 @@ Partial Public Class frmMain
     ''' every version falls back to German with no database, and nothing else is read.
     ''' </summary>
     Private Sub LoadLastSettings()
-        ' The values below are read from the frmOption subkey, but only this parent key is tested.
-        ' If the parent exists and frmOption does not, each GetValue returns Nothing and the
-        ' fallbacks below apply.
-        If My.Computer.Registry.CurrentUser.OpenSubKey("Software\CaldarexPLM\CaldarexPDMSettings", True) Is Nothing Then
+        ' The values below are read from the frmOption key that SaveSettings and the menu
+        ' settings write (RegpathHKCU & strRegPathMainProgFix); this is the same key.
+        If My.Computer.Registry.CurrentUser.OpenSubKey(MainRegpath & strRegPathMainProgFix, False) Is Nothing Then
             Me.rbtVer1German.Checked = True
             Me.rbtVer2German.Checked = True
             Me.rbtVer3German.Checked = True

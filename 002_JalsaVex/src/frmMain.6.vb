@@ -202,50 +202,50 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub picVer1English_Click(sender As Object, e As EventArgs) Handles picVer1English.Click
         rbtVer1English.Checked = True
-        sessionSettings.swxInstances(0).Language = "EN"
+        sessionSettings.swxInstances(0).Language = LanguageEnum.english
     End Sub
 
     Private Sub picVer1German_Click(sender As Object, e As EventArgs) Handles picVer1German.Click
         rbtVer1German.Checked = True
-        sessionSettings.swxInstances(0).Language = "DE"
+        sessionSettings.swxInstances(0).Language = LanguageEnum.german
     End Sub
 
     Private Sub picVer2German_Click(sender As Object, e As EventArgs) Handles picVer2German.Click
         rbtVer2German.Checked = True
-        sessionSettings.swxInstances(1).Language = "DE"
+        sessionSettings.swxInstances(1).Language = LanguageEnum.german
     End Sub
 
     Private Sub picVer2English_Click(sender As Object, e As EventArgs) Handles picVer2English.Click
         rbtVer2English.Checked = True
-        sessionSettings.swxInstances(1).Language = "EN"
+        sessionSettings.swxInstances(1).Language = LanguageEnum.english
     End Sub
 
     Private Sub picVer3German_Click(sender As Object, e As EventArgs) Handles picVer3German.Click
         rbtVer3German.Checked = True
-        sessionSettings.swxInstances(2).Language = "DE"
+        sessionSettings.swxInstances(2).Language = LanguageEnum.german
     End Sub
 
     Private Sub picVer3English_Click(sender As Object, e As EventArgs) Handles picVer3English.Click
         rbtVer3English.Checked = True
-        sessionSettings.swxInstances(2).Language = "EN"
+        sessionSettings.swxInstances(2).Language = LanguageEnum.english
     End Sub
 
     Private Sub picVer4English_Click(sender As Object, e As EventArgs) Handles picVer4English.Click
         rbtVer4English.Checked = True
-        sessionSettings.swxInstances(3).Language = "EN"
+        sessionSettings.swxInstances(3).Language = LanguageEnum.english
     End Sub
 
     Private Sub picVer4German_Click(sender As Object, e As EventArgs) Handles picVer4German.Click
         rbtVer4German.Checked = True
-        sessionSettings.swxInstances(3).Language = "DE"
+        sessionSettings.swxInstances(3).Language = LanguageEnum.german
     End Sub
 
     Private Sub rbtVer1German_CheckedChanged(sender As Object, e As EventArgs) Handles rbtVer1German.CheckedChanged
-        sessionSettings.swxInstances(0).Language = "DE"
+        sessionSettings.swxInstances(0).Language = LanguageEnum.german
     End Sub
 
     Private Sub rbtVer1English_CheckedChanged(sender As Object, e As EventArgs) Handles rbtVer1English.CheckedChanged
-        sessionSettings.swxInstances(0).Language = "EN"
+        sessionSettings.swxInstances(0).Language = LanguageEnum.english
     End Sub
 
 #End Region

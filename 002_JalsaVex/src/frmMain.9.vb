@@ -135,8 +135,8 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' MaxxDBInstanzen is set to "ok" only when at least one instance exists. It is never reset
-    ''' here, so an empty reload keeps an earlier "ok".
+    ''' MaxxDBInstanzen is set to "Maxx DB" only when at least one instance exists. It is never reset
+    ''' here, so an empty reload keeps an earlier "Maxx DB".
     ''' </summary>
     Private Sub LoadMaxxDBSettings()
         cboMaxxDB.Items.Clear()
@@ -144,7 +144,7 @@ Partial Public Class frmMain
             cboMaxxDB.Items.Add(ChangeEnvVar(sessionSettings.maxxDBInstances(i).Name))
         Next
         If sessionSettings.maxxDBInstances.Count >= 1 Then
-            MaxxDBInstanzen = "ok"
+            MaxxDBInstanzen = "Maxx DB"
         End If
     End Sub
 
