@@ -113,7 +113,7 @@ Partial Public Class frmMain
             WriteLogFile(StringPool.GetString(13370) & My.Application.Info.Title & StringPool.GetString(22962))
 
             Dim args As String()
-            args = System.Environment.GetCommandLineArgs()
+            args = If(Kommandozeile, System.Environment.GetCommandLineArgs())
 
             ' GetCommandLineArgs includes the program path, so a count of 1 means no user
             ' arguments. When arguments are given, the form is not shown here.
@@ -168,6 +168,11 @@ Partial Public Class frmMain
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Die Argumente anstelle der Kommandozeile des Prozesses (Nothing: die Kommandozeile).
+    ''' </summary>
+    Friend Kommandozeile As String()
 
     ''' <summary>
     ''' Returns only the text between the first and second colon, so "key:abc:def" gives "abc". An

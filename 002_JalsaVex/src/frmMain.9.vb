@@ -9,18 +9,20 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Fills the four version combos and the four Composer combos from the profile values under
-    ''' HKLM. Nothing is cleared or filled when the Profiles key is absent.
+    ''' Fills the four version combos and the four Composer combos from the profiles of the
+    ''' options (HKLM RegProfile, Name/Version as Settings reads them): a profile goes to the
+    ''' combo whose Version or ComposerVersion it names. Nothing is cleared or filled when the
+    ''' RegProfile key is absent.
     ''' </summary>
     Private Sub LoadSWXRegProfilesSettings()
         Dim regKey As RegistryKey
         Dim regKeyProfile As RegistryKey
         Dim swxRegValueNames As String()
-        regKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\Setup")
+        regKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\RegProfile")
 
         ProfileAnzahl = 0
         Dim regKeyProfilPath As String
-        regKeyProfilPath = MainRegpath & "\Profiles"
+        regKeyProfilPath = MainRegpath & "\RegProfile"
         regKeyProfile = My.Computer.Registry.LocalMachine.OpenSubKey(regKeyProfilPath, False)
         If regKeyProfile Is Nothing Then
             'keine lizensierten Benutzer!?
@@ -45,11 +47,11 @@ Partial Public Class frmMain
             cboRegComposerVers3.Items.Add(Msg("403"))
             cboRegComposerVers4.Items.Add(Msg("404"))
 
-            ' The number of profile slots comes from the Setup value names that contain "Jahr",
-            ' not from Profiles. For example, three such names means slots 1 to 3 are read.
+            ' The number of profile slots comes from the value names that contain "Name", as
+            ' Settings counts them. For example, three such names means slots 1 to 3 are read.
             swxRegValueNames = regKey.GetValueNames
             For Each swxRegValueName As String In swxRegValueNames
-                If swxRegValueName.Contains("Jahr") Then
+                If swxRegValueName.Contains("Name") Then
                     ProfileAnzahl += 1
                 End If
             Next
@@ -59,24 +61,24 @@ Partial Public Class frmMain
                 ' in at most one combo, and version matches are tested before Composer matches.
                 ' Reaching a later branch reads SWXInstances(1) to (3), so four instances are
                 ' expected.
-                If (My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), ("Default_Profile_Name_" & i + 1), Nothing) = "SWX " & sessionSettings.SWXInstances(0).Jahr) Then
-                    cboRegVer1.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), "Profile_Name_" & i + 1, Nothing)))
-                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), ("Default_Profile_Name_" & i + 1), Nothing) = "SWX " & sessionSettings.SWXInstances(1).Jahr) Then
-                    cboRegVer2.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), "Profile_Name_" & i + 1, Nothing)))
-                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), ("Default_Profile_Name_" & i + 1), Nothing) = "SWX " & sessionSettings.SWXInstances(2).Jahr) Then
-                    cboRegVer3.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), "Profile_Name_" & i + 1, Nothing)))
-                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), ("Default_Profile_Name_" & i + 1), Nothing) = "SWX " & sessionSettings.SWXInstances(3).Jahr) Then
-                    cboRegVer4.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), "Profile_Name_" & i + 1, Nothing)))
+                If (My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), ("Version" & i + 1), Nothing) = sessionSettings.SWXInstances(0).Version) Then
+                    cboRegVer1.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), "Name" & i + 1, Nothing)))
+                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), ("Version" & i + 1), Nothing) = sessionSettings.SWXInstances(1).Version) Then
+                    cboRegVer2.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), "Name" & i + 1, Nothing)))
+                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), ("Version" & i + 1), Nothing) = sessionSettings.SWXInstances(2).Version) Then
+                    cboRegVer3.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), "Name" & i + 1, Nothing)))
+                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), ("Version" & i + 1), Nothing) = sessionSettings.SWXInstances(3).Version) Then
+                    cboRegVer4.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), "Name" & i + 1, Nothing)))
 
                     'Eine weitere Profile_Name_x Convention zur Berücksichtigung der Composer Anwendungen
-                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), ("Default_Application_" & i + 1), Nothing) = " Composer" & sessionSettings.SWXInstances(0).Jahr) Then
-                    cboRegComposerVers1.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), "Profile_Name_" & i + 1, Nothing)))
-                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), ("Default_Application_" & i + 1), Nothing) = " Composer" & sessionSettings.SWXInstances(1).Jahr) Then
-                    cboRegComposerVers2.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), "Profile_Name_" & i + 1, Nothing)))
-                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), ("Default_Application_" & i + 1), Nothing) = " Composer" & sessionSettings.SWXInstances(2).Jahr) Then
-                    cboRegComposerVers3.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), "Profile_Name_" & i + 1, Nothing)))
-                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), ("Default_Application_" & i + 1), Nothing) = " Composer" & sessionSettings.SWXInstances(3).Jahr) Then
-                    cboRegComposerVers4.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\Profiles"), "Profile_Name_" & i + 1, Nothing)))
+                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), ("Version" & i + 1), Nothing) = sessionSettings.SWXInstances(0).ComposerVersion) Then
+                    cboRegComposerVers1.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), "Name" & i + 1, Nothing)))
+                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), ("Version" & i + 1), Nothing) = sessionSettings.SWXInstances(1).ComposerVersion) Then
+                    cboRegComposerVers2.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), "Name" & i + 1, Nothing)))
+                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), ("Version" & i + 1), Nothing) = sessionSettings.SWXInstances(2).ComposerVersion) Then
+                    cboRegComposerVers3.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), "Name" & i + 1, Nothing)))
+                ElseIf (My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), ("Version" & i + 1), Nothing) = sessionSettings.SWXInstances(3).ComposerVersion) Then
+                    cboRegComposerVers4.Items.Add(ChangeEnvVar(My.Computer.Registry.GetValue((RegpathHKLM & "\RegProfile"), "Name" & i + 1, Nothing)))
                 End If
             Next
         End If
