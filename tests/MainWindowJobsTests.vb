@@ -158,14 +158,17 @@ Public Class MainWindowJobsTests
         Assert.Empty(german.Except(keys(MnemonicsSprache(2))))
     End Sub
 
-    <Fact>
-    Public Sub EndSolidworksEndsTheCadProcess()
-        Dim exe = IO.Path.Combine(IO.Path.GetTempPath(), SwProgamName)
+    <Theory>
+    <InlineData("SLDWORKS", "SOLIDWORKSBeendenToolStripMenuItem")>
+    <InlineData("explorer", "ExplorerNeuStartenToolStripMenuItem")>
+    Public Sub ProcessMenuEndsItsProcess(name As String, menu As String)
+        Dim exe = IO.Path.Combine(IO.Path.GetTempPath(), name)
         IO.File.Copy("/bin/sleep", exe, True)
         Dim p = Process.Start(exe, "30")
         Try
             Dim main = Open()
-            Answering(Sub() main.SOLIDWORKSBeendenToolStripMenuItem.PerformClick(), DialogResult.Yes)
+            Dim item = DirectCast(GetType(frmMain).GetProperty(menu, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(main), ToolStripMenuItem)
+            Answering(Sub() item.PerformClick(), DialogResult.Yes)
             Assert.True(p.WaitForExit(5000))
         Finally
             If Not p.HasExited Then p.Kill()

@@ -316,6 +316,8 @@ Partial Public Class frmMain
 #End Region
 
     Private Sub ExplorerNeuStartenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExplorerNeuStartenToolStripMenuItem.Click
-        ProzessBeenden("", "explorer.exe")
+        ' The process is named as its display name names it, without ".exe" (as "SLDWORKS" for
+        ' "SLDWORKS.exe" in frmMain.7.vb).
+        ProzessBeenden("explorer", "explorer.exe")
     End Sub
 End Class
