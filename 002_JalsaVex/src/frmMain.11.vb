@@ -36,12 +36,13 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Writes the MaxxDB keys of the instance chosen in cboMaxxDB into the key the start checks.
-    ''' LoadMaxxDBSettings fills the list in the order of maxxDBInstances, so the selected index is
-    ''' the instance index.
+    ''' Writes the MaxxDB keys of the instance chosen in cboMaxxDB into the key the start checks,
+    ''' with its name as "ServerName", which the start compares with the choice. LoadMaxxDBSettings
+    ''' fills the list in the order of maxxDBInstances, so the selected index is the instance index.
     ''' </summary>
     Private Sub RegEintraege(language As String)
         SetMaxxDBRegKeys(Globale_Funktionen_Variablen.RegpathHKCU & "MaxxDatabasePath", cboMaxxDB.SelectedIndex, language)
+        SetRegKey(Globale_Funktionen_Variablen.RegpathHKCU & "MaxxDatabasePath", "ServerName", cboMaxxDB.Text)
     End Sub
 
     ''' <summary>
@@ -101,9 +102,10 @@ Partial Public Class frmMain
 
     Private Sub RB_MAXXDB_CheckedChanged(sender As Object, e As EventArgs) Handles rbtMaxxDB.CheckedChanged
         If rbtMaxxDB.Checked = True Then
-            ' "Maxx DB" means several instances are set up. The mapping then uses the instance
-            ' picked in cboMaxxDB, and the profile is always mapped whatever Regprofile is set to.
-            If MaxxDBInstanzen = "Maxx DB" Then
+            ' "ok" (LoadMaxxDBSettings) means instances are set up. The mapping then uses the
+            ' instance picked in cboMaxxDB, and the profile is always mapped whatever Regprofile is
+            ' set to.
+            If MaxxDBInstanzen = "ok" Then
                 cboMaxxDB.Visible = True
                 ZusatzanwendungZuordnung("maxx_" & cboMaxxDB.Text)
             Else

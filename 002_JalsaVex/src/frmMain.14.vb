@@ -44,9 +44,9 @@ Partial Public Class frmMain
 
 
                     WriteLogFile("Profile Settings")
-                    ' When the entry's ProfilImport value compares equal to False, the user's
-                    ' whole settings tree for this version is deleted before the import.
-                    If My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "ProfilImport" & CStr(count + 1), Nothing) = False Then
+                    ' When the entry has no ProfilImport file, the user's whole settings tree for
+                    ' this version is deleted before the import.
+                    If My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "ProfilImport" & CStr(count + 1), Nothing) = "" Then
                         WriteLogFile("Keine Benutzereinstellungen für " & SOLIDWORKSVersion & " vorhanden.")
                         If My.Computer.Registry.CurrentUser.OpenSubKey("Software\SOLIDWORKS\" & SOLIDWORKSVersion, False) Is Nothing Then
                             WriteLogFile("SubKey Software\SOLIDWORKS\" & SOLIDWORKSVersion & " nicht  vorhanden")
@@ -91,9 +91,9 @@ Partial Public Class frmMain
             Dim count As Integer
             Dim Anz As Integer = 0
             If My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\AddIns", False) IsNot Nothing Then
-                ' Checked and Text are read late-bound, so Profilfeld must be a control exposing
-                ' both.
-                If (Profilfeld.Checked = True) Then
+                ' SelectedIndex and Text are read late-bound, so Profilfeld must be a combo box;
+                ' index 0 is its "no profile" entry (LoadSWXRegProfilesSettings).
+                If (Profilfeld.SelectedIndex > 0) Then
                     For Each subkeyName As String In regSOLIDWORKSKey.GetValueNames()
                         If subkeyName.Contains("AddIn") Then
                             Anz = Anz + 1
@@ -101,7 +101,7 @@ Partial Public Class frmMain
                     Next
                     For count = 0 To Anz - 1
                         If ChangeEnvVar(CStr(My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "AddIn" & CStr(count + 1), Nothing))) = Profilfeld.Text And (My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "Plattform" & CStr(count + 1), Nothing) = SOLIDWORKSVersion) Then
-                            If My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "ProfilImport" & CStr(count + 1), Nothing) = False Then
+                            If My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "ProfilImport" & CStr(count + 1), Nothing) = "" Then
                                 WriteLogFile("Importierte Profile suchen")
                                 If My.Computer.Registry.CurrentUser.OpenSubKey("Software\SOLIDWORKS\" & SOLIDWORKSVersion, False) Is Nothing Then
                                     WriteLogFile("SubKey Software\SOLIDWORKS\" & SOLIDWORKSVersion & " nicht  vorhanden")
@@ -110,11 +110,11 @@ Partial Public Class frmMain
                                     Exit Sub
 
                                 Else
-                                    My.Computer.Registry.SetValue("Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
+                                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
                                     WriteLogFile(Toolbox & "-Pfad setzen.")
 
                                     Try
-                                        My.Computer.Registry.SetValue("Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
+                                        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
                                     Catch ex As Exception
                                         WriteLogFile("Toolbox Pfad in Registry " & Toolbox & " SOLIDWORKS " & SOLIDWORKSVersion & " Fehler: " + ex.ToString)
                                     End Try
@@ -126,7 +126,7 @@ Partial Public Class frmMain
                                 ' instead.
                                 WriteLogFile("Toolbox Pfad anpassen")
                                 Try
-                                    My.Computer.Registry.SetValue("Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", My.Computer.Registry.GetValue("Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Nothing))
+                                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Nothing))
                                 Catch ex As Exception
                                     WriteLogFile("Toolbox Pfad in Registry " & Toolbox & " SOLIDWORKS " & SOLIDWORKSVersion & " Fehler: " + ex.ToString)
                                 End Try
@@ -137,10 +137,10 @@ Partial Public Class frmMain
                         End If
                     Next
                 Else
-                    My.Computer.Registry.SetValue("Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
+                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
                     WriteLogFile(Toolbox & "-Pfad setzen.")
                     Try
-                        My.Computer.Registry.SetValue("Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
+                        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
                     Catch ex As Exception
                         WriteLogFile("Toolbox Pfad in Registry " & Toolbox & " SOLIDWORKS " & SOLIDWORKSVersion & " Fehler: " + ex.ToString)
                     End Try
@@ -148,10 +148,10 @@ Partial Public Class frmMain
             End If
         Else
             ' Without profile handling, the path is written regardless of any add-in entry.
-            My.Computer.Registry.SetValue("Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
             WriteLogFile(Toolbox & "-Pfad setzen.")
             Try
-                My.Computer.Registry.SetValue("Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
+                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
             Catch ex As Exception
                 WriteLogFile("Toolbox Pfad in Registry " & Toolbox & " SOLIDWORKS " & SOLIDWORKSVersion & " Fehler: " + ex.ToString)
             End Try

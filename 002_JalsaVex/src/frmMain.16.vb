@@ -51,15 +51,15 @@ Partial Public Class frmMain
         End If
 
         'Windows TEMP-Ordner
-        Dim winUsrPath As String = windowsTemp + "\CaldarexUserSettingBackup\"
+        Dim winUsrPath As String = windowsTemp + "\CaldarexUserSettingBackup.reg"
         Dim winUsrSubkey As String = "Software\SolidWorks"
 
         ' The export has to run before the subtree is deleted further down, or the kept settings
         ' would be lost with it.
-        If Me.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True Then Call RegistryExport(winUsrSubkey, winUsrPath)
+        If Me.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True Then Call RegistryExport("HKEY_CURRENT_USER\" & winUsrSubkey, winUsrPath)
 
         'CaldarexApps Position festlegen
-        If My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", False) IsNot Nothing Then WindowsPos = My.Computer.Registry.GetValue(MainRegpath, "WindowsPos", Nothing)
+        If My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", False) IsNot Nothing Then WindowsPos = My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", Nothing)
 
         'Registry exportieren (Advanced Mode)
         Dim UsrSubkey As String = Nothing
@@ -72,12 +72,12 @@ Partial Public Class frmMain
 
             For Each registryValueName As String In registryValueNames
                 ' Only subkeys that hold a WindowsPos value under General\<name>\GeneralSetting1
-                ' are exported, each into its own folder. UsrSubkey keeps only the last matching
-                ' path, so the import below restores only that one.
+                ' are exported, each into its own file. UsrSubkey keeps only the last matching
+                ' file, so the import below restores only that one.
                 If Not My.Computer.Registry.GetValue(registryKey.ToString + "\General\" + registryValueName + "\GeneralSetting1", "WindowsPos", False) Is Nothing Then
                     ' Example: ComposerVersion "2020" and subkey "A" give
-                    ' windowsTemp\CaldarexUserSettingBackup\2020\A\.
-                    UsrSubkey = windowsTemp + "\CaldarexUserSettingBackup\" + ComposerVersion + "\" + registryValueName + "\"
+                    ' windowsTemp\CaldarexUserSettingBackup_2020_A.reg.
+                    UsrSubkey = windowsTemp + "\CaldarexUserSettingBackup_" + ComposerVersion + "_" + registryValueName + ".reg"
 
                     'Schreiben
                     RegistryExport(registryKey.ToString + "\General\" + registryValueName + "\GeneralSetting1", UsrSubkey)
@@ -87,7 +87,7 @@ Partial Public Class frmMain
         End If
 
         'Registry speichern (selbst definierte Composer-Registry-Exports)
-        If Profilfeld.Checked = True Then Call VersRegProfilComposer(ComposerVersion, Profilfeld)
+        If Profilfeld.SelectedIndex > 0 Then Call VersRegProfilComposer(ComposerVersion, Profilfeld)
 
         'Registry (WindowsPos) importieren und Temporäre Datei löschen.
         If Me.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True Then

@@ -55,13 +55,13 @@ Partial Public Class frmMain
 
         'Import
         Dim regHKCUZuletztGeöffnete As RegistryKey =
-            My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\Recent File List", False)
+            My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\" & SOLIDWORKSVersion & "\Recent File List", False)
         ' Each list entry is a two-element array holding the value name and the value. The lists
         ' are filled before the import step may delete the version key, so the kept values survive
         ' it.
         Dim arraylistHKCUZuletztGeöffnete As New List(Of Array)
         Dim regHKCUMessung As RegistryKey =
-            My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\Measurement", False)
+            My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\" & SOLIDWORKSVersion & "\Measurement", False)
         Dim arraylistHKCUMessung As New List(Of Array)
 
         'Prüfen ob Zuletzt geöffnete Dokuemnte übernommen werden soll
@@ -92,7 +92,7 @@ Partial Public Class frmMain
 
         'Materialfavoriten Beibehalten
         Dim regHKCUMaterialPDF As RegistryKey =
-            My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\FavoritesList", False)
+            My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\" & SOLIDWORKSVersion & "\FavoritesList", False)
         Dim arraylistHKCUMaterialPDF As New List(Of Array)
 
         ' Material favourites are kept only when the menu item is checked; otherwise the list
@@ -111,21 +111,20 @@ Partial Public Class frmMain
 
 
         Dim tempReginame As String = (windowsTemp & "\hkcu_solidworks_settings_" & SOLIDWORKSVersion & ".reg")
-        Dim reginameold As String = String.Format("hkcu_solidworks_settings_{0}.reg", SOLIDWORKSVersion)
 
         'Bohrungsassistent
         If BohrungsassistentAuswahlBeibehaltenToolStripMenuItem.Checked AndAlso
-        RegistryCheckKeyCU(String.Format("Software\SolidWorks\SolidWorks {0}\ClientDlg", SOLIDWORKSVersion)) Then
+        RegistryCheckKeyCU(String.Format("Software\SolidWorks\{0}\ClientDlg", SOLIDWORKSVersion)) Then
             ' The hole wizard key is saved to a file in the temp folder before the import can
             ' delete it. It is imported again further down.
-            RegistryExport(reginameold, tempReginame)
+            RegistryExport("HKEY_CURRENT_USER\" & String.Format("Software\SolidWorks\{0}\ClientDlg", SOLIDWORKSVersion), tempReginame)
         End If
 
         '3DConnexion
-        If My.Computer.Registry.GetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\SOLIDWORKS {0}", SOLIDWORKSVersion), "Selected", False) IsNot Nothing Then
+        If My.Computer.Registry.GetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\{0}", SOLIDWORKSVersion), "Selected", False) IsNot Nothing Then
             ' WindowsPos changes only when "Selected" exists. Otherwise it keeps its earlier
             ' value, which is still written back later.
-            WindowsPos = CStr(My.Computer.Registry.GetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\SOLIDWORKS {0}", SOLIDWORKSVersion), "Profile 0", Nothing))
+            WindowsPos = CStr(My.Computer.Registry.GetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\{0}", SOLIDWORKSVersion), "Profile 0", Nothing))
         End If
 
         'Cad-umost
@@ -143,7 +142,7 @@ Partial Public Class frmMain
         End If
 
         '3DX
-        Dim reg3DX As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\Rapid3D", False)
+        Dim reg3DX As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\" & SOLIDWORKSVersion & "\Rapid3D", False)
         Dim arraylist3DX As New List(Of Array)
         If Not (reg3DX Is Nothing) Then
             For Each valueName As String In reg3DX.GetValueNames()
@@ -165,15 +164,15 @@ Partial Public Class frmMain
                 WriteLogFile("1.2) Deleten HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks")
                 ' The existence check comes first because DeleteSubKeyTree throws on a missing
                 ' key.
-                If My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion, False) Is Nothing Then
-                    WriteLogFile("-> Key HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & " nicht vorhanden")
+                If My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\" & SOLIDWORKSVersion, False) Is Nothing Then
+                    WriteLogFile("-> Key HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & " nicht vorhanden")
                 Else
                     Try
-                        My.Computer.Registry.CurrentUser.DeleteSubKeyTree("Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion)
-                        WriteLogFile("-> HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & " gelöscht")
+                        My.Computer.Registry.CurrentUser.DeleteSubKeyTree("Software\SolidWorks\" & SOLIDWORKSVersion)
+                        WriteLogFile("-> HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & " gelöscht")
                     Catch ex As Exception
                         ' A partly deleted tree is logged, and the import still continues.
-                        WriteLogFile("-> HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & " Konnte nicht komplett gelöscht werden." & ex.ToString)
+                        WriteLogFile("-> HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & " Konnte nicht komplett gelöscht werden." & ex.ToString)
                     End Try
                 End If
             Else
@@ -195,7 +194,7 @@ Partial Public Class frmMain
 
         'Lastpos
         Try
-            My.Computer.Registry.SetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\SOLIDWORKS {0}", SOLIDWORKSVersion), "Profile 0", WindowsPos)
+            My.Computer.Registry.SetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\{0}", SOLIDWORKSVersion), "Profile 0", WindowsPos)
         Catch ex As Exception
         End Try
 
@@ -206,12 +205,12 @@ Partial Public Class frmMain
 
         'Zuletzt geöffnete
         For i As Integer = 0 To (arraylistHKCUZuletztGeöffnete.Count - 1)
-            My.Computer.Registry.SetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\Solidworks {0}\Recent File List", SOLIDWORKSVersion), arraylistHKCUZuletztGeöffnete(i).GetValue(0), arraylistHKCUZuletztGeöffnete(i).GetValue(1))
+            My.Computer.Registry.SetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\{0}\Recent File List", SOLIDWORKSVersion), arraylistHKCUZuletztGeöffnete(i).GetValue(0), arraylistHKCUZuletztGeöffnete(i).GetValue(1))
         Next
 
         'Messung
         For i As Integer = 0 To (arraylistHKCUMessung.Count - 1)
-            My.Computer.Registry.SetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\Solidworks {0}\Measurement", SOLIDWORKSVersion), arraylistHKCUMessung(i).GetValue(0), arraylistHKCUMessung(i).GetValue(1))
+            My.Computer.Registry.SetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\{0}\Measurement", SOLIDWORKSVersion), arraylistHKCUMessung(i).GetValue(0), arraylistHKCUMessung(i).GetValue(1))
         Next
 
         'Materialfavoriten
@@ -220,12 +219,12 @@ Partial Public Class frmMain
             ' string. All other names get the kind SetValue infers.
             If arraylistHKCUMaterialPDF(i).GetValue(0) = "SOLIDWORKS.FlyoutGroupsPart" Or
                arraylistHKCUMaterialPDF(i).GetValue(0) = "SOLIDWORKS.FlyoutGroupsSheetMetal" Then
-                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\FavoritesList",
+                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & "\FavoritesList",
                                               arraylistHKCUMaterialPDF(i).GetValue(0),
                                               arraylistHKCUMaterialPDF(i).GetValue(1),
                                               Microsoft.Win32.RegistryValueKind.DWord)
             Else
-                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\FavoritesList",
+                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & "\FavoritesList",
                                               arraylistHKCUMaterialPDF(i).GetValue(0),
                                               arraylistHKCUMaterialPDF(i).GetValue(1))
             End If
@@ -239,7 +238,7 @@ Partial Public Class frmMain
 
         '3DX
         For i As Integer = 0 To (arraylist3DX.Count - 1)
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\Rapid3D",
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & "\Rapid3D",
                                           CStr(arraylist3DX(i).GetValue(0)), arraylist3DX(i).GetValue(1))
         Next
 
@@ -269,7 +268,7 @@ Partial Public Class frmMain
                     If Not MaxxDBJedesmalAktivierenToolStripMenuItem.Checked Then
 
                         'Prüfen ob Pfade gleich sind
-                        If (My.Computer.Registry.GetValue(Globale_Funktionen_Variablen.RegpathHKCU & "MaxxDatabasePath", "NetworServerName", Nothing) = cboMaxxDB.Text) Then
+                        If (My.Computer.Registry.GetValue(Globale_Funktionen_Variablen.RegpathHKCU & "MaxxDatabasePath", "ServerName", Nothing) = cboMaxxDB.Text) Then
                             WriteLogFile("MaxxDB Pfad ist schon auf " & cboMaxxDB.Text & " hinterlegt. Es werden keine Toolbox Pfade verändert.")
                         Else
                             'Pfad ist nicht gleich
@@ -281,6 +280,9 @@ Partial Public Class frmMain
                         WriteLogFile("MaxxDB Pfad wird über die GO gesetzt.")
                         RegEintraege(solidworksLanguage)
                     End If
+                Else
+                    WriteLogFile("MaxxDB Pfad wird auf " & cboMaxxDB.Text & " gesetzt.")
+                    RegEintraege(solidworksLanguage)
                 End If
             End If
 
@@ -340,16 +342,16 @@ Partial Public Class frmMain
 
 
         'Format
-        If solidworksLanguage = "Deutch" Then
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\General", "UnitSystems", "0", Microsoft.Win32.RegistryValueKind.DWord)
-        ElseIf solidworksLanguage = "English" Then
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\General", "UnitSystems", "2", Microsoft.Win32.RegistryValueKind.DWord)
+        If solidworksLanguage = LanguageEnum.german Then
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & "\General", "UnitSystems", "0", Microsoft.Win32.RegistryValueKind.DWord)
+        ElseIf solidworksLanguage = LanguageEnum.english Then
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & "\General", "UnitSystems", "2", Microsoft.Win32.RegistryValueKind.DWord)
         End If
         WriteLogFile("Format: " & solidworksLanguage & "")
 
         'Finish Solidworks Start Toolbox
         Try
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\SolidWorks " & SOLIDWORKSVersion & "\ToolboxLog", "ShowIntro", "0", Microsoft.Win32.RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & "\ToolboxLog", "ShowIntro", "0", Microsoft.Win32.RegistryValueKind.DWord)
             WriteLogFile("Finish Solidworks / Start Toolbox erfolgreich")
         Catch
             WriteLogFile("Finish Solidworks / Start Toolbox Fehler")

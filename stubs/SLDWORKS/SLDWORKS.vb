@@ -1,0 +1,51 @@
+' Stand-in for the CAD program that the main program starts and ends but does not build: SLDWORKS.exe
+' (frmMain.SolidworksStart: <Path>SLDWORKS.exe) and, as a copy under their names, the Composer
+' programs swDocMgr.exe and FxDocMgr.exe (frmMain.ComposerStart: <ComposerPath>\<name>). It stays
+' running until it is killed, and records each start as one line "<pid> <arguments>" in the file
+' "<its exe>.log" beside it.
+' Mono runs a managed exe as "mono <exe>", and Process.GetProcessesByName names another process after
+' the file of its executable (/proc/<pid>/exe), which is then "mono-sgen". So the stand-in goes on in
+' the same process (execv, same pid) as a copy of Mono's executable named after its own file without
+' ".exe", kept in the temporary folder: SLDWORKS.exe is then found as "SLDWORKS", as the "already
+' running" check and "SOLIDWORKS beenden" look for it.
+Imports System.IO
+Imports System.Runtime.InteropServices
+
+Module SLDWORKS
+
+    <DllImport("libc", SetLastError:=True)>
+    Private Function execv(path As String, argv As String()) As Integer
+    End Function
+
+    <DllImport("libc", SetLastError:=True)>
+    Private Function chmod(path As String, mode As Integer) As Integer
+    End Function
+
+    Sub Main(args As String())
+        ' The path as started (by the program with "\" before the file name).
+        Dim exe = Reflection.Assembly.GetEntryAssembly().Location.Replace("\"c, Path.DirectorySeparatorChar)
+        Dim name = Path.GetFileNameWithoutExtension(exe)
+        If File.Exists("/proc/self/cmdline") Then
+            Dim host = Path.Combine(Path.GetTempPath(), "standin-" & name, name)
+            Dim words = File.ReadAllText("/proc/self/cmdline").TrimEnd(ChrW(0)).Split(ChrW(0))
+            If words(0) <> host Then
+                If Not File.Exists(host) Then
+                    Directory.CreateDirectory(Path.GetDirectoryName(host))
+                    Dim part = host & "." & Process.GetCurrentProcess().Id
+                    File.Copy("/proc/self/exe", part, True)
+                    chmod(part, &O755)
+                    Try
+                        File.Move(part, host)
+                    Catch ex As IOException
+                        File.Delete(part) ' another start was first
+                    End Try
+                End If
+                words(0) = host
+                execv(host, words.Concat({Nothing}).ToArray())
+            End If
+        End If
+        File.AppendAllText(exe & ".log", Process.GetCurrentProcess().Id & " " & String.Join(" ", args) & Environment.NewLine)
+        Threading.Thread.Sleep(Threading.Timeout.Infinite)
+    End Sub
+
+End Module
