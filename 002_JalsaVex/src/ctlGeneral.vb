@@ -43,7 +43,7 @@ Public Class ctlGeneral
         Dim objFilePath As String
 
         With objOpenFileDialog
-            .Filter = "Excel-Vorlage|*.txt"
+            .Filter = "registry file (*.reg) |*.reg"
             .Title = Msg("WP_FILESELECTION1")
         End With
 

@@ -11,7 +11,7 @@ Partial Public Class frmOptions
     Sub Pfade_Lesen_Reg(instance As Integer)
         ' Opens the version's key under HKLM read-only. If the key is missing, the Else branch
         ' sets every path to an empty string and both flags to 0, so none of them is left Nothing.
-        Dim regKey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "SOFTWARE\SolidWorks\SOLIDWORKS " & sessionSettings.swxInstances(instance).Jahr, False)
+        Dim regKey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\SolidworksInstance" & sessionSettings.swxInstances(instance).Jahr, False)
 
         Dim versionSwxSettings As SWXSettings
 
@@ -20,20 +20,20 @@ Partial Public Class frmOptions
             ' CInt of a missing value (Nothing) gives 0, so RegActive and RegNotDelete read as off
             ' when absent. Active falls back to 0 and Language to Nothing when their value is
             ' absent. Jahr comes from the entry already stored, so Jahr 2024 opens the key
-            ' "SOLIDWORKS 2024".
+            ' "SolidworksInstance2024", the names Settings reads and SaveOptions writes.
             versionSwxSettings = New SWXSettings With {
-                .Path = regKey.GetValue("SOLIDWORKS " & sessionSettings.swxInstances(instance).Jahr & " Executable Path", Nothing),
-            .ToolboxPathMaxxDB = regKey.GetValue("ProductDir0", Nothing),
-            .ToolboxPathEPDM = regKey.GetValue("ProductDir1", Nothing),
+                .Path = regKey.GetValue("Path" & sessionSettings.swxInstances(instance).Jahr, Nothing),
+            .ToolboxPathMaxxDB = regKey.GetValue("ToolboxPathMaxxDB", Nothing),
+            .ToolboxPathEPDM = regKey.GetValue("ToolboxPathEPDM", Nothing),
             .RegPath = regKey.GetValue("RegPath", Nothing),
             .RegActive = CInt(regKey.GetValue("RegActive", Nothing)),
             .RegNotDelete = CInt(regKey.GetValue("RegNotDelete", Nothing)),
-            .ComposerPath = regKey.GetValue("Solidworks " & sessionSettings.swxInstances(instance).Jahr & " Executable Path", Nothing),
+            .ComposerPath = regKey.GetValue("ComposerPath" & sessionSettings.swxInstances(instance).Jahr, Nothing),
             .Jahr = sessionSettings.swxInstances(instance).Jahr,
             .Version = "SOLIDWORKS " & sessionSettings.swxInstances(instance).Jahr,
             .ComposerVersion = "DriveWorks " & sessionSettings.swxInstances(instance).Jahr,
-            .Active = My.Computer.Registry.GetValue(RegpathHKLM & "SOFTWARE\SolidWorks\SOLIDWORKS ", "Active" & sessionSettings.swxInstances(instance).Jahr, 0),
-                .Language = My.Computer.Registry.GetValue(RegpathHKCU & "Software\SolidWorks\SOLIDWORKS ", "Language" & sessionSettings.swxInstances(instance).Jahr, Nothing)
+            .Active = My.Computer.Registry.GetValue(RegpathHKLM & "\Booster", "SOLIDWORKS" & sessionSettings.swxInstances(instance).Jahr, 0),
+                .Language = My.Computer.Registry.GetValue(RegpathHKCU & "\Booster", "Language" & sessionSettings.swxInstances(instance).Jahr, Nothing)
             }
             ' A new object replaces the entry, so any field not set in the initializer is reset.
             ' Jahr survives only because it is copied across above.
@@ -90,7 +90,7 @@ Partial Public Class frmOptions
         Globale_Funktionen_Variablen.Opt_Versionen.cboSolidworksVer4.Text = sessionSettings.swxInstances(3).Jahr
 
         'Optionen Allgemein
-        Globale_Funktionen_Variablen.Opt_Allgemein.txtOptionsRefile.Text = My.Computer.Registry.GetValue(Globale_Funktionen_Variablen.RegpathHKLM, "CaldarexPLM_Refile", Nothing)
+        Globale_Funktionen_Variablen.Opt_Allgemein.txtOptionsRefile.Text = My.Computer.Registry.GetValue(Globale_Funktionen_Variablen.RegpathHKLM, "GeneralOptionFile", Nothing)
 
         ' Only the value 1 counts as on. A 0, any other number or a missing value leaves the box
         ' unchecked.

@@ -35,17 +35,17 @@ Partial Public Class frmOptions
             End If
 
             Dim aktSWXSettings As New SWXSettings With {
-                    .Path = optsoli.txtSolidworksPath.Text,
-                    .PathField = optsoli.txtSolidworksPath,
-                    .PathLabel = optsoli.lblSolidworksPath,
-                    .ComposerPath = optsoli.txtSolidworksComposerPath.Text,
-                    .ToolboxPathEPDM = optsoli.txtToolboxPath.Text,
-                    .ToolboxPathMaxxDB = optsoli.txtToolboxPathMaxxDB.Text,
-                    .ToolboxPathMaxxDBField = optsoli.txtToolboxPathMaxxDB,
-                    .ToolboxPathMaxxDBLabel = optsoli.lblToolboxPathMaxxDB,
-                    .RegPath = optsoli.txtSolidworksPathRegfile.Text,
-                    .RegActive = optsoli.chkPathRegfile.Checked,
-                    .RegNotDelete = optsoli.chkRegNotDelete.Checked
+                    .Path = optsoli.txtPathSolidworks.Text,
+                    .PathField = optsoli.txtPathSolidworks,
+                    .PathLabel = optsoli.lblPathSolidworks,
+                    .ComposerPath = optsoli.txtPathComposer.Text,
+                    .ToolboxPathEPDM = optsoli.txtPathToolboxPDM.Text,
+                    .ToolboxPathMaxxDB = optsoli.txtPathToolboxOhneDB.Text,
+                    .ToolboxPathMaxxDBField = optsoli.txtPathToolboxOhneDB,
+                    .ToolboxPathMaxxDBLabel = optsoli.lblPathToolboxOhneDB,
+                    .RegPath = optsoli.txtPathRegfile.Text,
+                    .RegActive = optsoli.chkPathRegfile.CheckState,
+                    .RegNotDelete = optsoli.chkRegNotDelete.CheckState
                     }
             If i = 0 Then
                 aktSWXSettings.Active = Opt_Versionen.chkSolidworksVer1.CheckState
@@ -89,27 +89,27 @@ Partial Public Class frmOptions
                     optsoli = Opt_SWX_Ver1
                 End If
                 If i = 0 Then
-                    varMethod = "Opt_SWX_Ver1"
+                    varMethod = "SOLIDWORKS_Ver1_anzeigen"
                 End If
                 If i = 1 Then
                     optsoli = Opt_SWX_Ver2
                 End If
                 If i = 1 Then
-                    varMethod = "Opt_SWX_Ver2"
+                    varMethod = "SOLIDWORKS_Ver2_anzeigen"
                 End If
 
                 If i = 2 Then
                     optsoli = Opt_SWX_Ver3
                 End If
                 If i = 2 Then
-                    varMethod = "Opt_SWX_Ver3"
+                    varMethod = "SOLIDWORKS_Ver3_anzeigen"
                 End If
 
                 If i = 3 Then
                     optsoli = Opt_SWX_Ver4
                 End If
                 If i = 3 Then
-                    varMethod = "Opt_SWX_Ver4"
+                    varMethod = "SOLIDWORKS_Ver4_anzeigen"
                 End If
 
                 ' Active holds a CheckState, so only Checked (1) is validated. Unchecked (0) and
@@ -119,19 +119,20 @@ Partial Public Class frmOptions
                     ' Only the first failing check is reported, in this order: required fields,
                     ' program, EPDM, MaxxDB, registry file, Composer.
                     If Not CheckField(settingsList(i).PathField, settingsList(i).PathLabel) Then
-                        ' Calls the form method whose name equals varMethod, e.g. "Opt_SWX_Ver2".
-                        ' Renaming that method only fails at run time.
+                        ' Calls the form method whose name equals varMethod, e.g.
+                        ' "SOLIDWORKS_Ver2_anzeigen", which shows that page. Renaming that method
+                        ' only fails at run time.
                         CallByName(Me, varMethod, CallType.Method)
-                        optsoli.txtSolidworksPath.Focus()
+                        optsoli.txtPathSolidworks.Focus()
                         Exit Sub
                     ElseIf Not CheckField(settingsList(i).ToolboxPathMaxxDBField, settingsList(i).ToolboxPathMaxxDBLabel) Then
                         CallByName(Me, varMethod, CallType.Method)
-                        optsoli.txtToolboxPathMaxxDB.Focus()
+                        optsoli.txtPathToolboxOhneDB.Focus()
                         Exit Sub
                     ElseIf CheckFile(settingsList(i).Path + "\sldworks.exe") = False Then
                         MsgBox(settingsList(i).Jahr & Msg(87))
                         CallByName(Me, varMethod, CallType.Method)
-                        optsoli.txtSolidworksPath.Focus()
+                        optsoli.txtPathSolidworks.Focus()
                         Exit Sub
                     ElseIf Not settingsList(i).ToolboxPathEPDM = "" AndAlso
                         (CheckFile(settingsList(i).ToolboxPathEPDM + "\epdmcmd.exe") = False _
@@ -140,7 +141,7 @@ Partial Public Class frmOptions
                         ' epdmcmd64.exe.
                         MsgBox(Msg(52))
                         CallByName(Me, varMethod, CallType.Method)
-                        optsoli.txtToolboxPath.Focus()
+                        optsoli.txtPathToolboxPDM.Focus()
                         Exit Sub
                     ElseIf Not settingsList(i).ToolboxPathMaxxDB = "" AndAlso
                         (CheckFile(settingsList(i).ToolboxPathMaxxDB + "\SWToolBoxCmd.exe") = False _
@@ -149,12 +150,12 @@ Partial Public Class frmOptions
                         ' SWToolBoxCmd.exe or MaxxDB.dll.
                         MsgBox(Msg(383))
                         CallByName(Me, varMethod, CallType.Method)
-                        optsoli.txtToolboxPathMaxxDB.Focus()
+                        optsoli.txtPathToolboxOhneDB.Focus()
                         Exit Sub
                     ElseIf Not settingsList(i).RegPath = "" AndAlso CheckFile(settingsList(i).RegPath) = False Then
                         MsgBox(Msg(84))
                         CallByName(Me, varMethod, CallType.Method)
-                        optsoli.txtSolidworksPathRegfile.Focus()
+                        optsoli.txtPathRegfile.Focus()
                         Exit Sub
                     ElseIf Not settingsList(i).ComposerPath = "" AndAlso (CheckFile(settingsList(i).ComposerPath + "\ISLC\ISLC.exe") = False _
                         And CheckFile(settingsList(i).ComposerPath + "\ISLC\ISLC_win32.exe") = False) Then
@@ -162,7 +163,7 @@ Partial Public Class frmOptions
                         ' beneath it.
                         MsgBox(Msg(271))
                         CallByName(Me, varMethod, CallType.Method)
-                        optsoli.txtSolidworksComposerPath.Focus()
+                        optsoli.txtPathComposer.Focus()
                         Exit Sub
                     End If
                 End If
@@ -181,9 +182,9 @@ Partial Public Class frmOptions
             ' Set before the check below, so a rejected path already sits in sessionSettings
             ' although nothing reaches the registry.
             sessionSettings.MainSettings(0).Updatepath = Opt_Allgemein.txtUpdateOfflinePath.Text
-            ' With path D:\Upd the file tested is D:\Upd\Bin\<assemblyName>.exe. An empty path
-            ' passes.
-            If Not Opt_Allgemein.txtUpdateOfflinePath.Text = "" AndAlso Not CheckFile(Opt_Allgemein.txtUpdateOfflinePath.Text + "\" + "Bin" + "\" + assemblyName + ".exe") = True Then
+            ' With path D:\Upd the file tested is D:\Upd\<assemblyName>.exe, the file the update
+            ' starts (frmMain.13, Programmupdatemsg). An empty path passes.
+            If Not Opt_Allgemein.txtUpdateOfflinePath.Text = "" AndAlso Not CheckFile(Opt_Allgemein.txtUpdateOfflinePath.Text + "\" + assemblyName + ".exe") = True Then
                 MsgBox(Msg(382) & "." & Msg(416), MsgBoxStyle.Critical, Msg(75))
                 Allgemein_anzeigen()
                 Opt_Allgemein.txtUpdateOfflinePath.Focus()
@@ -223,32 +224,32 @@ Partial Public Class frmOptions
             If settingsList(i).Active = 1 Then
                 ' Per-version values go only to active versions. Inactive ones keep whatever their
                 ' key already holds.
-                Dim regpath As String = "Software\SOLIDWORKS\" + settingsList(i).Jahr
+                Dim regpath As String = "SolidworksInstance" + settingsList(i).Jahr
 
-                SetRegHKLM(regpath, "Solidworks Folder", settingsList(i).Path)
-                SetRegHKLM(regpath, "Maxx DB", settingsList(i).ToolboxPathMaxxDB)
-                SetRegHKLM(regpath, "EPDM Folder", settingsList(i).ToolboxPathEPDM)
-                SetRegHKLM(regpath, "RegFile", settingsList(i).RegPath)
-                SetRegHKLM(regpath, "RegFileMode", CStr(settingsList(i).RegActive))
-                SetRegHKLM(regpath, "RegFileNotDelete", CStr(settingsList(i).RegNotDelete))
-                SetRegHKLM(regpath, "Solidworks Composer Folder", settingsList(i).ComposerPath)
-                ' The slot number is 1-based, e.g. index 0 writes Solidworks_Path_1. The flag name
-                ' carries the year, e.g. AktivkennungSWXVer_2022.
-                SetRegHKLM("SOFTWARE\" + assemblyName + "\Solidworks", "Solidworks_Path_" + CStr(i + 1), settingsList(i).Jahr)
-                SetRegHKLM("SOFTWARE\" + assemblyName + "\Solidworks", "AktivkennungSWXVer_" + settingsList(i).Jahr, CStr(settingsList(i).Active))
+                SetRegHKLM(regpath, "Path" + settingsList(i).Jahr, settingsList(i).Path)
+                SetRegHKLM(regpath, "ToolboxPathMaxxDB", settingsList(i).ToolboxPathMaxxDB)
+                SetRegHKLM(regpath, "ToolboxPathEPDM", settingsList(i).ToolboxPathEPDM)
+                SetRegHKLM(regpath, "RegPath", settingsList(i).RegPath)
+                SetRegHKLM(regpath, "RegActive", CStr(settingsList(i).RegActive))
+                SetRegHKLM(regpath, "RegNotDelete", CStr(settingsList(i).RegNotDelete))
+                SetRegHKLM(regpath, "ComposerPath" + settingsList(i).Jahr, settingsList(i).ComposerPath)
+                ' The slot number is 1-based, e.g. index 0 writes SOLIDWORKS1. The flag name
+                ' carries the year, e.g. SOLIDWORKS2022.
+                SetRegHKLM("Booster", "SOLIDWORKS" + CStr(i + 1), settingsList(i).Jahr)
+                SetRegHKLM("Booster", "SOLIDWORKS" + settingsList(i).Jahr, CStr(settingsList(i).Active))
             Else
                 ' Inactive versions still record their year and flag, so the slot list stays
                 ' complete.
-                SetRegHKLM("SOFTWARE\" + assemblyName + "\Solidworks", "Solidworks_Path_" + CStr(i + 1), settingsList(i).Jahr)
-                SetRegHKLM("SOFTWARE\" + assemblyName + "\Solidworks", "AktivkennungSWXVer_" + settingsList(i).Jahr, CStr(settingsList(i).Active))
+                SetRegHKLM("Booster", "SOLIDWORKS" + CStr(i + 1), settingsList(i).Jahr)
+                SetRegHKLM("Booster", "SOLIDWORKS" + settingsList(i).Jahr, CStr(settingsList(i).Active))
             End If
         Next
         My.Computer.Registry.SetValue(RegpathHKLM, "Updatepath", sessionSettings.MainSettings(0).Updatepath)
         My.Computer.Registry.SetValue(RegpathHKLM, "OnlineUpdate", sessionSettings.MainSettings(0).OnlineUpdate)
-        My.Computer.Registry.SetValue(RegpathHKLM, "OptionsRefile", Opt_Allgemein.txtOptionsRefile.Text)
-        SetRegHKLM("SOFTWARE\" + assemblyName, "PDM", CStr(sessionSettings.MainSettings(0).PDM))
-        SetRegHKLM("SOFTWARE\" + assemblyName, "MaxxDB", CStr(sessionSettings.MainSettings(0).MaxxDB))
-        SetRegHKLM("SOFTWARE\" + assemblyName, "Regprofile", CStr(sessionSettings.MainSettings(0).Regprofile))
+        My.Computer.Registry.SetValue(RegpathHKLM, "GeneralOptionFile", Opt_Allgemein.txtOptionsRefile.Text)
+        SetRegHKLM("Booster", "PDM", CStr(sessionSettings.MainSettings(0).PDM))
+        SetRegHKLM("Booster", "MaxxDB", CStr(sessionSettings.MainSettings(0).MaxxDB))
+        SetRegHKLM("Booster", "Regprofile", CStr(sessionSettings.MainSettings(0).Regprofile))
 
         ' Runs after the main values are stored, before the restart.
         SaveOptionsMaxxDBParameter()

@@ -1,11 +1,11 @@
 Partial Public Class frmOptions
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form2_Load(sender As Object, e As EventArgs)
+    Private Sub Form2_Load(sender As Object, e As EventArgs) Handles Me.Load
         pnlOptions.Controls.Add(Opt_Versionen)
     End Sub
 
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Me.Hide()
         frmMain.publicLoad()
     End Sub

@@ -176,10 +176,10 @@ Partial Public Class frmOptions
         UpdateVersiontext()
         Dim checkpath As String
         Dim regmachinecheck As RegistryKey = My.Computer.Registry.LocalMachine
-        checkpath = Globale_Funktionen_Variablen.MainRegpath & "\" & assemblyName
-        ' The HKLM subkey MainRegpath\assemblyName decides the mode. If it is absent, the
-        ' registry-file options are forced off and disabled and only part of the pages is loaded.
-        ' If it exists, LoadOptions fills everything.
+        checkpath = Globale_Funktionen_Variablen.MainRegpath & "\Booster"
+        ' The HKLM subkey MainRegpath\Booster, which SaveOptions writes, decides the mode. Before
+        ' the first save it is absent: the registry-file options are forced off and disabled and
+        ' only part of the pages is loaded. Once saved, LoadOptions fills everything.
         Dim isEnabled As RegistryKey = regmachinecheck.OpenSubKey(checkpath, False)
         If isEnabled Is Nothing Then
             Globale_Funktionen_Variablen.Opt_SWX_Ver1.chkPathRegfile.Checked = False
@@ -281,12 +281,13 @@ Partial Public Class frmOptions
     ''' and must stay aligned.
     ''' </summary>
     Public Sub Pfade_Lesen()
-        ' Install path and toolbox-without-DB go through FieldWithDefault with a label built from
-        ' the instance Version and a message text. The other paths are filled directly.
-        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Path, Globale_Funktionen_Variablen.Opt_SWX_Ver1.txtPathSolidworks, "Pfad SWX " & Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Version & "", Beschriftungen.Msg("33"))
-        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Path, Globale_Funktionen_Variablen.Opt_SWX_Ver2.txtPathSolidworks, "Pfad SWX " & Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Version & "", Beschriftungen.Msg("33"))
-        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Path, Globale_Funktionen_Variablen.Opt_SWX_Ver3.txtPathSolidworks, "Pfad SWX " & Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Version & "", Beschriftungen.Msg("33"))
-        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Path, Globale_Funktionen_Variablen.Opt_SWX_Ver4.txtPathSolidworks, "Pfad SWX " & Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Version & "", Beschriftungen.Msg("33"))
+        ' Install path and toolbox-without-DB go through FieldWithDefault, whose default is the value
+        ' of the instance's key (SolidworksInstance<year>) that Settings reads. The other paths are
+        ' filled directly.
+        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Path, Globale_Funktionen_Variablen.Opt_SWX_Ver1.txtPathSolidworks, Globale_Funktionen_Variablen.MainRegpath & "\SolidworksInstance" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Jahr, "Path" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Jahr)
+        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Path, Globale_Funktionen_Variablen.Opt_SWX_Ver2.txtPathSolidworks, Globale_Funktionen_Variablen.MainRegpath & "\SolidworksInstance" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Jahr, "Path" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Jahr)
+        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Path, Globale_Funktionen_Variablen.Opt_SWX_Ver3.txtPathSolidworks, Globale_Funktionen_Variablen.MainRegpath & "\SolidworksInstance" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Jahr, "Path" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Jahr)
+        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Path, Globale_Funktionen_Variablen.Opt_SWX_Ver4.txtPathSolidworks, Globale_Funktionen_Variablen.MainRegpath & "\SolidworksInstance" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Jahr, "Path" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Jahr)
         Funktionen.FillField(Globale_Funktionen_Variablen.Opt_SWX_Ver1.txtPathToolboxPDM, Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).ToolboxPathEPDM)
         Funktionen.FillField(Globale_Funktionen_Variablen.Opt_SWX_Ver2.txtPathToolboxPDM, Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).ToolboxPathEPDM)
         Funktionen.FillField(Globale_Funktionen_Variablen.Opt_SWX_Ver3.txtPathToolboxPDM, Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).ToolboxPathEPDM)
@@ -295,10 +296,10 @@ Partial Public Class frmOptions
         Funktionen.FillField(Globale_Funktionen_Variablen.Opt_SWX_Ver2.txtPathComposer, Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).ComposerPath)
         Funktionen.FillField(Globale_Funktionen_Variablen.Opt_SWX_Ver3.txtPathComposer, Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).ComposerPath)
         Funktionen.FillField(Globale_Funktionen_Variablen.Opt_SWX_Ver4.txtPathComposer, Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).ComposerPath)
-        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).ToolboxPathMaxxDB, Globale_Funktionen_Variablen.Opt_SWX_Ver1.txtPathToolboxOhneDB, "Pfad Toolbox ohne DB " & Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Version & "", Beschriftungen.Msg("34"))
-        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).ToolboxPathMaxxDB, Globale_Funktionen_Variablen.Opt_SWX_Ver2.txtPathToolboxOhneDB, "Pfad Toolbox ohne DB " & Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Version & "", Beschriftungen.Msg("34"))
-        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).ToolboxPathMaxxDB, Globale_Funktionen_Variablen.Opt_SWX_Ver3.txtPathToolboxOhneDB, "Pfad Toolbox ohne DB " & Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Version & "", Beschriftungen.Msg("34"))
-        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).ToolboxPathMaxxDB, Globale_Funktionen_Variablen.Opt_SWX_Ver4.txtPathToolboxOhneDB, "Pfad Toolbox ohne DB " & Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Version & "", Beschriftungen.Msg("34"))
+        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).ToolboxPathMaxxDB, Globale_Funktionen_Variablen.Opt_SWX_Ver1.txtPathToolboxOhneDB, Globale_Funktionen_Variablen.MainRegpath & "\SolidworksInstance" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).Jahr, "ToolboxPathMaxxDB")
+        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).ToolboxPathMaxxDB, Globale_Funktionen_Variablen.Opt_SWX_Ver2.txtPathToolboxOhneDB, Globale_Funktionen_Variablen.MainRegpath & "\SolidworksInstance" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).Jahr, "ToolboxPathMaxxDB")
+        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).ToolboxPathMaxxDB, Globale_Funktionen_Variablen.Opt_SWX_Ver3.txtPathToolboxOhneDB, Globale_Funktionen_Variablen.MainRegpath & "\SolidworksInstance" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).Jahr, "ToolboxPathMaxxDB")
+        Funktionen.FieldWithDefault(Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).ToolboxPathMaxxDB, Globale_Funktionen_Variablen.Opt_SWX_Ver4.txtPathToolboxOhneDB, Globale_Funktionen_Variablen.MainRegpath & "\SolidworksInstance" & Globale_Funktionen_Variablen.sessionSettings.swxInstances(3).Jahr, "ToolboxPathMaxxDB")
         Funktionen.FillField(Globale_Funktionen_Variablen.Opt_SWX_Ver1.txtPathRegfile, Globale_Funktionen_Variablen.sessionSettings.swxInstances(0).RegPath)
         Funktionen.FillField(Globale_Funktionen_Variablen.Opt_SWX_Ver2.txtPathRegfile, Globale_Funktionen_Variablen.sessionSettings.swxInstances(1).RegPath)
         Funktionen.FillField(Globale_Funktionen_Variablen.Opt_SWX_Ver3.txtPathRegfile, Globale_Funktionen_Variablen.sessionSettings.swxInstances(2).RegPath)
