@@ -721,8 +721,9 @@ Public Class Settings
 
         AddInAssignmentRegKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\AddInAssignment", False)
         If AddInAssignmentRegKey Is Nothing Then Exit Sub
+        ' One Database<N> per row; the Active values are one per row and add-in.
         For Each s As String In AddInAssignmentRegKey.GetValueNames
-            If s.Contains("Active") Then i = i + 1
+            If s.Contains("Database") Then i = i + 1
         Next
 
         For j As Integer = 0 To i - 1

@@ -49,7 +49,8 @@ Public Class ctlAddIns
             Exit Sub
         End If
 
-        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso dgvZusatzanwendungen.CurrentCell.Value = "False" Then
+        ' Column 0 holds a blank in every row (or nothing, in rows the loader fills).
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso dgvZusatzanwendungen.CurrentCell.Value = "" Then
 
             Funktion = Beschriftungen.Msg("Geändert")
             frmSWXAddInsAssignmentAdd.cboDatenbank.Text = CStr(dgvZusatzanwendungen.Rows(e.RowIndex).Cells(e.ColumnIndex + 1).Value)

@@ -34,9 +34,10 @@ Public Class ctlDatabasesReset
 
             frmDatabasesResetAdd.ShowDialog()
 
-        ElseIf e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso dgvResetDatabases.CurrentCell.Value = "False" Then
+        ElseIf e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso dgvResetDatabases.CurrentCell.Value = "" Then
 
-            ' Edit mode opens only from column 0 when that cell holds "False".
+            ' Edit mode opens only from column 0, which holds the blank every row array starts
+            ' with.
             Funktion = Beschriftungen.Msg("Bearbeiten")
 
             ' Columns are read relative to column 0: +1 name, +2 database, +3 to +6 paths, +7

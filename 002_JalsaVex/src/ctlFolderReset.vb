@@ -16,7 +16,8 @@ Public Class ctlFolderReset
         Else
             If (e.ColumnIndex = 0) AndAlso (e.RowIndex >= 0) Then
 
-                If dgvResetFolder.CurrentCell.Value = 0 Then
+                ' Column 0 holds the blank every row array starts with.
+                If dgvResetFolder.CurrentCell.Value = "" Then
 
                     Funktion = Msg(2126271399)
                     ' Cells 1 to 4 must stay in the order name, source, target, difference.

@@ -17,8 +17,9 @@ Public Class ctlMaxxDB
             frmMaxxDBAdd.ShowDialog()
 
         ElseIf e.ColumnIndex = 0 And e.RowIndex >= 0 Then
-            ' Only a first-column cell whose value is "False" opens the editor.
-            If dgvMaxxDBParameter.CurrentCell.Value = "False" Then
+            ' Only a first-column cell holding the blank every row array starts with opens the
+            ' editor.
+            If dgvMaxxDBParameter.CurrentCell.Value = "" Then
                 Funktion = Beschriftungen.Msg("421")
                 ' Columns 1 to 7 feed the dialog fields in this order.
                 frmMaxxDBAdd.txtName.Text = dgvMaxxDBParameter.Rows(e.RowIndex).Cells(e.ColumnIndex + 1).Value

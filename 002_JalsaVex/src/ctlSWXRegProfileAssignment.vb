@@ -18,7 +18,8 @@ Public Class ctlSWXRegProfileAssignment
     End Sub
     ''' <summary>
     ''' The combo lists are rebuilt on every click. The header corner cell opens an empty dialog,
-    ''' and column 0 opens the dialog with the row's values when the cell holds "False".
+    ''' and column 0 opens the dialog with the row's values when the cell holds the blank every
+    ''' row array starts with.
     ''' </summary>
     Private Sub DGV_Profilzuordnung_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvProfilzuordnung.CellClick
         Dim tempreg As RegistryKey
@@ -37,9 +38,9 @@ Public Class ctlSWXRegProfileAssignment
             frmSWXRegProfileAssignmentAdd.cboDatabase.Items.Insert(0, "DEF_MAXXDB")
         End If
 
-        tempreg = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "~CUSTOMER~DATABASES")
+        tempreg = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\~CUSTOMER~DATABASES")
         zaehler = 0
-        If (My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "~CUSTOMER~DATABASES", False) IsNot Nothing) Then
+        If (My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\~CUSTOMER~DATABASES", False) IsNot Nothing) Then
             ' Only the count of matching names is used, so the values must be named ~DATABASE1 to
             ' ~DATABASEn with no gaps. The customer entries end up above the fixed ones in reverse
             ' order, for example CUST_3, CUST_2, CUST_1.
@@ -49,13 +50,13 @@ Public Class ctlSWXRegProfileAssignment
                 End If
             Next
             For i As Integer = 0 To (zaehler - 1)
-                frmSWXRegProfileAssignmentAdd.cboDatabase.Items.Insert(0, "CUST_" & My.Computer.Registry.GetValue(RegpathHKLM & "~CUSTOMER~DATABASES", "~DATABASE" & (i + 1) & "", Nothing))
+                frmSWXRegProfileAssignmentAdd.cboDatabase.Items.Insert(0, "CUST_" & My.Computer.Registry.GetValue(RegpathHKLM & "\~CUSTOMER~DATABASES", "~DATABASE" & (i + 1) & "", Nothing))
             Next
         End If
 
-        tempreg = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "~PROFILES~")
+        tempreg = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\~PROFILES~")
         zaehler = 0
-        If (My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "~PROFILES~", False) IsNot Nothing) Then
+        If (My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\~PROFILES~", False) IsNot Nothing) Then
             For Each valname As String In tempreg.GetValueNames
                 If valname.Contains("PROFILE") Then
                     zaehler = zaehler + 1
@@ -63,7 +64,7 @@ Public Class ctlSWXRegProfileAssignment
             Next
             frmSWXRegProfileAssignmentAdd.cboProfile.Items.Clear()
             For i As Integer = 0 To (zaehler - 1)
-                frmSWXRegProfileAssignmentAdd.cboProfile.Items.Add(My.Computer.Registry.GetValue(RegpathHKLM & "~PROFILES~", "PROFILE" & (i + 1), Nothing))
+                frmSWXRegProfileAssignmentAdd.cboProfile.Items.Add(My.Computer.Registry.GetValue(RegpathHKLM & "\~PROFILES~", "PROFILE" & (i + 1), Nothing))
             Next
         End If
 
@@ -75,7 +76,7 @@ Public Class ctlSWXRegProfileAssignment
             frmSWXRegProfileAssignmentAdd.cboProfile.Text = Nothing
             frmSWXRegProfileAssignmentAdd.ShowDialog()
         ElseIf e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
-            If dgvProfilzuordnung.CurrentCell.Value = "False" Then
+            If dgvProfilzuordnung.CurrentCell.Value = "" Then
                 Funktion = Msg("14")
                 frmSWXRegProfileAssignmentAdd.cboDatabase.Text = CStr(dgvProfilzuordnung.Rows(e.RowIndex).Cells(e.ColumnIndex + 1).Value)
                 frmSWXRegProfileAssignmentAdd.cboProfile.Text = CStr(dgvProfilzuordnung.Rows(e.RowIndex).Cells(e.ColumnIndex + 2).Value)

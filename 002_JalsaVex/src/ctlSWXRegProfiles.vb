@@ -34,7 +34,8 @@ Public Class ctlSWXRegProfiles
             frmSWXRegProfilesAdd.ShowDialog()
 
         ElseIf (e.ColumnIndex = 0) And (e.RowIndex >= 0) Then
-            If Me.dgvRegprofile.CurrentCell.Value = False Then
+            ' Column 0 holds the blank every row array starts with.
+            If Me.dgvRegprofile.CurrentCell.Value = "" Then
                 Funktion = Msg(6200)
 
                 frmSWXRegProfilesAdd.txtPathRegprofil.Enabled = True

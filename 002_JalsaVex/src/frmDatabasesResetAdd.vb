@@ -32,7 +32,7 @@ Public Class frmDatabasesResetAdd
     Private Sub cb_Datenbank_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboDatabase.SelectedIndexChanged
         cboName.Items.Clear()
         txtDataPath.Text = Nothing
-        If cboDatabase.Text = "T_CTPRO" Then
+        If cboDatabase.Text = "PDM" Then
             lblDataPath.Text = Beschriftungen.Msg("L_BACKUPFILE_KOPIERVORLAGE")
             lblDataSourcePath.Text = Beschriftungen.Msg("L_BACKUPTEXT_KOPIERVORLAGE")
             lblName.Text = Beschriftungen.Msg("L_DATABASENAME")
@@ -54,7 +54,7 @@ Public Class frmDatabasesResetAdd
             Catch ex As Exception
 
             End Try
-        ElseIf cboDatabase.Text = "T_VOTSCHFLOW" Then
+        ElseIf cboDatabase.Text = "Konfigurationsmanagement" Then
             lblDataPath.Text = Beschriftungen.Msg("L_PFAD_KOPIERVORLAGE")
             lblDataSourcePath.Text = Beschriftungen.Msg("L_PFAD_BACKUPDATEI")
             lblName.Text = Beschriftungen.Msg("L_BACKUPFILE_KOPIERVORLAGE")
@@ -65,7 +65,7 @@ Public Class frmDatabasesResetAdd
             txtSQLServerDataSourcePath.Enabled = True
             txtDataPath.Text = Nothing
             txtDataSourcePath.Text = Nothing
-            ' T_VOTSCHFLOW lets the user type a name, so the list style is DropDown and the
+            ' Konfigurationsmanagement lets the user type a name, so the list style is DropDown and the
             ' database text is prefilled.
             cboName.DropDownStyle = ComboBoxStyle.DropDown
             cboName.Text = cboDatabase.Text
@@ -76,7 +76,7 @@ Public Class frmDatabasesResetAdd
                 ' value. If that value is missing, the occurrences are removed.
                 txtDataPath.Text = PfadData.Replace("CalvonixFlow Recovery", PfadSetup)
             End If
-        ElseIf cboDatabase.Text = "T_JOBJET" Then
+        ElseIf cboDatabase.Text = "ArchiveServer" Then
             lblDataPath.Text = Beschriftungen.Msg("L_DATAFILE_KOPIERVORLAGE")
             lblDataSourcePath.Text = Beschriftungen.Msg("L_JOBJETTEXT_KOPIERVORLAGE")
             lblName.Text = Beschriftungen.Msg("L_DATABASENAME")
@@ -98,7 +98,7 @@ Public Class frmDatabasesResetAdd
 
             End Try
 
-        ElseIf cboDatabase.Text = "T_CAPVIEWOCR" Then
+        ElseIf cboDatabase.Text = "Artificial Intelligence" Then
             lblDataPath.Text = Beschriftungen.Msg("L_DATAFILE_KOPIERVORLAGE")
             lblDataSourcePath.Text = Beschriftungen.Msg("L_TEXTFILE_KOPIERVORLAGE")
             lblName.Text = Beschriftungen.Msg("L_INSTANCE_NAME")
@@ -124,7 +124,7 @@ Public Class frmDatabasesResetAdd
             If cboSQLServerService.Text = sessionSettings.ServiceInstances(i).Displayname Then
                 txtSQLServerDataPath.Text = sessionSettings.ServiceInstances(i).SQLDataPath
                 cboSQLServerAgentService.Text = sessionSettings.ServiceInstances(i).DisplaynameAgent
-                If cboDatabase.Text = "T_CAPVIEWOCR" Then
+                If cboDatabase.Text = "Artificial Intelligence" Then
                     getCTitems()
                 End If
                 Return
@@ -142,7 +142,7 @@ Public Class frmDatabasesResetAdd
     End Function
 
     Private Sub cb_Name_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboName.SelectedIndexChanged
-        If cboDatabase.Text = "T_CTPRO" Then
+        If cboDatabase.Text = "PDM" Then
             ' A missing registry value yields "\" followed by the name.
             txtDataPath.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Calvonix\Ruecksicherungsdatei", "", Nothing) & "\" & cboName.Text
         Else
@@ -157,7 +157,7 @@ Public Class frmDatabasesResetAdd
     ''' </summary>
     Private Sub getCTitems()
         For i As Integer = 0 To sessionSettings.ServiceInstances.Count - 1
-            If cboDatabase.Text = "T_CAPVIEWOCR" Then
+            If cboDatabase.Text = "Artificial Intelligence" Then
                 cboName.Enabled = True
                 cboName.Items.Clear()
                 Try
@@ -204,9 +204,9 @@ Public Class frmDatabasesResetAdd
                                             txtSQLServerDataPath.Focus()
                                             Exit Sub
                                         Else
-                                            If cboDatabase.Text <> "T_VOTSCHFLOW" Then
-                                                If cboDatabase.Text = "T_CTPRO" Then
-                                                    ' For T_CTPRO the file name comes from the default
+                                            If cboDatabase.Text <> "Konfigurationsmanagement" Then
+                                                If cboDatabase.Text = "PDM" Then
+                                                    ' For PDM the file name comes from the default
                                                     ' value of the instance key named after cboName,
                                                     ' giving <data folder>\<value>.mdf.
                                                     Dim Name As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL\" & cboName.Text, "", Nothing)
@@ -215,8 +215,8 @@ Public Class frmDatabasesResetAdd
                                                         txtSQLServerDataPath.Focus()
                                                         Exit Sub
                                                     End If
-                                                ElseIf cboDatabase.Text = "T_JOBJET" Then
-                                                    ' For T_JOBJET "data.mdf" is appended straight after
+                                                ElseIf cboDatabase.Text = "ArchiveServer" Then
+                                                    ' For ArchiveServer "data.mdf" is appended straight after
                                                     ' the registry value, so a value of "JJ" gives
                                                     ' "JJdata.mdf".
                                                     Dim Name As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\JobJet Software\JobJet Server 4.0\Instances\" & cboName.Text, "", Nothing)
@@ -233,7 +233,7 @@ Public Class frmDatabasesResetAdd
                                                     End If
                                                 End If
                                             Else
-                                                ' T_VOTSCHFLOW has no .mdf. Instead, root.aspx must
+                                                ' Konfigurationsmanagement has no .mdf. Instead, root.aspx must
                                                 ' be present in the folder.
                                                 If CheckFile(txtSQLServerDataPath.Text & "\root.aspx") = False Then
                                                     MsgBox(Beschriftungen.Msg("M_FILE_NOT_EXISTS"), vbCritical, lblSQLServerDataPath.Text)
@@ -250,7 +250,7 @@ Public Class frmDatabasesResetAdd
                                                 CreateFolder(txtSQLServerDataSourcePath.Text)
                                             End If
                                         Else
-                                            If cboDatabase.Text <> "T_VOTSCHFLOW" Then
+                                            If cboDatabase.Text <> "Konfigurationsmanagement" Then
                                                 ' Answering yes lets the save go on. This form
                                                 ' writes no backup file itself.
                                                 If CheckFile(txtSQLServerDataSourcePath.Text & "\" & cboName.Text & ".bak") = False Then
@@ -310,8 +310,8 @@ Public Class frmDatabasesResetAdd
 
                                         ElseIf Funktion = Beschriftungen.Msg("L_EDIT") Then
                                             For i As Integer = 0 To Opt_DatenbankenZuruecksetzen.dgvResetDatabases.Rows.Count - 1
-                                                If ProfilNameCache = Opt_DatenbankenZuruecksetzen.dgvResetDatabases.Rows(i).Cells(2).Value.ToString Then
-                                                    Opt_DatenbankenZuruecksetzen.dgvResetDatabases.Rows(i).Cells(2).Value = cboName.Text
+                                                If ProfilNameCache = Opt_DatenbankenZuruecksetzen.dgvResetDatabases.Rows(i).Cells(1).Value.ToString Then
+                                                    Opt_DatenbankenZuruecksetzen.dgvResetDatabases.Rows(i).Cells(1).Value = cboName.Text
                                                 End If
                                             Next
                                             ' rowdata carries the edited values back to the

@@ -69,10 +69,10 @@ Public Class frmFolderResetAdd
         ElseIf Funktion = Msg("Button_Change") Then
             Dim rowindex As Integer
             For rowindex = 0 To Opt_OrdnerZuruecksetzen.dgvResetFolder.Rows.Count - 1
-                ' In change mode, every row whose third cell equals ProfilNameCache gets the new
+                ' In change mode, every row whose name cell equals ProfilNameCache gets the new
                 ' name, and the full new row is left in Globale_Funktionen_Variablen.rowdata.
-                If ProfilNameCache = Opt_OrdnerZuruecksetzen.dgvResetFolder.Rows(rowindex).Cells(2).Value.ToString Then
-                    Opt_OrdnerZuruecksetzen.dgvResetFolder.Rows(rowindex).Cells(2).Value = txtName.Text
+                If ProfilNameCache = Opt_OrdnerZuruecksetzen.dgvResetFolder.Rows(rowindex).Cells(1).Value.ToString Then
+                    Opt_OrdnerZuruecksetzen.dgvResetFolder.Rows(rowindex).Cells(1).Value = txtName.Text
                 End If
             Next
             Globale_Funktionen_Variablen.rowdata = New String() {"", txtName.Text, txtPathSource.Text, txtPathTarget.Text, CStr(chkDifference.Checked)}
@@ -81,5 +81,7 @@ Public Class frmFolderResetAdd
     End Sub
     Private Sub Ordner_zuruecksetzen_hinzufuegen_Load(sender As Object, e As EventArgs) Handles Me.Load
         btnSave.Text = Funktion
+        ' The name before any edit, so that saving a change finds the row under its old name.
+        ProfilNameCache = txtName.Text
     End Sub
 End Class

@@ -35,15 +35,17 @@ Public Class frmMaxxDBAdd
 
             ElseIf Funktion = Beschriftungen.Msg("odbcdbm") Then 'Anpassung einer bestehenden Datenbank-Instanz
 
+                ' Assignment rows name an instance as the add-in assignment's database list does:
+                ' "MaxxDB - <name>".
                 For I As Integer = 0 To Opt_Profilzuordnung.dgvProfilzuordnung.Rows.Count - 1
-                    If "Inst_" & ProfilNameCache = Opt_Profilzuordnung.dgvProfilzuordnung.Rows(I).Cells(1).Value.ToString Then
-                        Opt_Profilzuordnung.dgvProfilzuordnung.Rows(I).Cells(1).Value = "Inst_" & txtName.Text
+                    If "MaxxDB - " & ProfilNameCache = Opt_Profilzuordnung.dgvProfilzuordnung.Rows(I).Cells(1).Value.ToString Then
+                        Opt_Profilzuordnung.dgvProfilzuordnung.Rows(I).Cells(1).Value = "MaxxDB - " & txtName.Text
                     End If
                 Next
 
                 For I As Integer = 0 To Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows.Count - 1
-                    If "Inst_" & ProfilNameCache = Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows(I).Cells(1).Value.ToString Then
-                        Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows(I).Cells(1).Value = "Inst_" & txtName.Text
+                    If "MaxxDB - " & ProfilNameCache = Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows(I).Cells(1).Value.ToString Then
+                        Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows(I).Cells(1).Value = "MaxxDB - " & txtName.Text
                     End If
                 Next
 
@@ -64,7 +66,7 @@ Public Class frmMaxxDBAdd
     Private Sub MaxxDBInstanzhinzufuegen_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Captures the name before any edit, so that on save rows still pointing at the old
-        ' "Inst_" name can be renamed.
+        ' "MaxxDB - " name can be renamed.
         ProfilNameCache = txtName.Text
 
         btnSave.Text = Funktion
@@ -73,9 +75,12 @@ Public Class frmMaxxDBAdd
         regKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\ODBC\ODBC.INI")
         Dim regliste As New List(Of String)
         regliste.Clear()
-        For Each KEY In regKey.GetSubKeyNames() 'odbc auslesen und auflisten
-            regliste.Add(KEY)
-        Next
+        ' Without any ODBC data source the key is missing and the list stays empty.
+        If regKey IsNot Nothing Then
+            For Each KEY In regKey.GetSubKeyNames() 'odbc auslesen und auflisten
+                regliste.Add(KEY)
+            Next
+        End If
 
         cboOdbc.Items.Clear()
         For Each Konfiguration In regliste

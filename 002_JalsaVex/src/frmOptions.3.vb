@@ -86,7 +86,11 @@ Partial Class frmOptions
         End If
         databaseItems.Add("")
         databaseItems.Add("")
+        ' The products the reset (frmProgress.DatenbankZurücksetzen) knows, which the dialog
+        ' branches on.
+        databaseItems.AddRange({"PDM", "Konfigurationsmanagement", "Artificial Intelligence", "ArchiveServer"})
         frmDatabasesResetAdd.cboSQLServerService.Items.Clear()
+        frmDatabasesResetAdd.cboSQLServerAgentService.Items.Clear()
 
         For zahler As Integer = 0 To sessionSettings.ServiceInstances.Count - 1
             ' Only service names starting with "MSSQL$" or "MSSQLSERVER" are offered. Each

@@ -89,26 +89,26 @@ Partial Public Class frmOptions
         ''---------------------------------------------------------------------------------------------------------
         ' '-----Anzahl Mitglieder
         ' '---------------------------------------------------------------------------------------------------------
-        Dim mykey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\SWX\AddInsZuordnung")
+        Dim mykey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\AddInAssignment")
         Dim userCount As Integer = 0
-        If Not My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\SWX\AddInsZuordnung", False) Is Nothing Then
+        If Not My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\AddInAssignment", False) Is Nothing Then
             Dim valueNames() As String
             valueNames = mykey.GetValueNames()
             Dim valueName As String
-            ' This counts every value whose name contains "AddIn_". The loop below then reads
+            ' This counts every value whose name contains "Database". The loop below then reads
             ' indices 1 through userCount.
             For Each valueName In valueNames
                 ''--- Anzahl Nutzer ermitteln
-                If valueName.Contains("AddIn_") Then
+                If valueName.Contains("Database") Then
                     userCount = userCount + 1
                 End If
             Next
             For i = 0 To (userCount) - 1
                 Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows.Add()
                 Dim rows As DataGridViewRow = Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows(Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows.Count - 1)
-                ' Per-user values are numbered from 1. For example, i = 0 reads "AddIn_1_Name",
-                ' and its add-in flags are "AddIn_1_<Name>".
-                Dim user As String = ChangeEnvVar(CStr(My.Computer.Registry.GetValue(RegpathHKLM & "\SWX\AddInsZuordnung", "AddIn_" & CStr(i + 1) & "_Name", Nothing)))
+                ' Values are numbered from 1, as the saver writes them and Settings reads them. For
+                ' example, i = 0 reads "Database1", and its add-in flags are "Active1::<Name>".
+                Dim user As String = ChangeEnvVar(CStr(My.Computer.Registry.GetValue(RegpathHKLM & "\AddInAssignment", "Database" & CStr(i + 1), Nothing)))
                 ' A backslash marks a user entry and a slash marks a group. For example,
                 ' "DOM\anna" shows as "DOM" followed by Msg("Benutzer"), ": " and "anna". The
                 ' slash is only checked when there is no backslash.
@@ -126,7 +126,7 @@ Partial Public Class frmOptions
                         ' A missing registry value reads as False. Any exception, such as a cell
                         ' name that doesn't exist, is swallowed, so one add-in can't stop the rest
                         ' of the row from loading.
-                        rows.Cells("chb" & itm).Value = My.Computer.Registry.GetValue(RegpathHKLM & "\SWX\AddInsZuordnung", "AddIn_" & CStr(i + 1) & "_" & itm, False)
+                        rows.Cells("chb" & itm).Value = My.Computer.Registry.GetValue(RegpathHKLM & "\AddInAssignment", "Active" & CStr(i + 1) & "::" & itm, False)
                     Catch ex As Exception
 
                     End Try

@@ -80,9 +80,8 @@ Partial Public Class frmOptions
 
         Dim Regprofile() As String = {String.Empty, String.Empty}
 
-        ' Rows are filled only when the SWX-Reg-Profile key exists under HKLM; without it the grid
-        ' stays empty even if the session holds profile instances.
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "SWX-Reg-Profile", False) IsNot Nothing Then
+        ' Rows are filled only when the RegProfile key that Settings reads exists under HKLM.
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\RegProfile", False) IsNot Nothing Then
             For Zaehlung = 0 To sessionSettings.RegProfileInstances.Count - 1
                 ' Six entries in column order: blank for the button, name, version and path for
                 ' the text columns, then SWXDelete and Toolbox for the two checkbox columns.
@@ -146,7 +145,7 @@ Partial Public Class frmOptions
 
         Dim Profilzuordnung() As String = {String.Empty, String.Empty}
 
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "Profilzuordnung", False) IsNot Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\RegProfileAssignment", False) IsNot Nothing Then
             For Zaehlung = 0 To sessionSettings.RegProfileAssignmentInstances.Count - 1
                 ' Three entries: blank for the button column, then database and profile.
                 Profilzuordnung = New String() {String.Empty, sessionSettings.RegProfileAssignmentInstances(Zaehlung).Database, sessionSettings.RegProfileAssignmentInstances(Zaehlung).Profile}
@@ -346,9 +345,9 @@ Partial Public Class frmOptions
         End If
 
         'Lösche ursprüngliche, vorhandene Registrierungseinträge
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "SWX-Reg-Profile", True) IsNot Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\SWX-Reg-Profile", True) IsNot Nothing Then
             Try
-                My.Computer.Registry.LocalMachine.DeleteSubKeyTree(MainRegpath & "SWX-Reg-Profile")
+                My.Computer.Registry.LocalMachine.DeleteSubKeyTree(MainRegpath & "\SWX-Reg-Profile")
             Catch ex As Exception
 
             End Try

@@ -170,11 +170,13 @@ Partial Public Class frmOptions
     End Sub
     Private Sub SaveOptionsProfilzuordnung()
         Dim i As Integer
+        ' Deleted first like the other lists, so rows removed from the grid leave no values.
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\RegProfileAssignment", True) IsNot Nothing Then My.Computer.Registry.LocalMachine.DeleteSubKeyTree(MainRegpath & "\RegProfileAssignment")
         For i = 0 To Opt_Profilzuordnung.dgvProfilzuordnung.RowCount - 1
 
-            ' Numbering starts at 1, so row 0 writes "90661" and "95281".
-            SetRegHKLM("Profilzuordnung", "9066" & i + 1, Opt_Profilzuordnung.dgvProfilzuordnung.Item(1, i).Value.ToString)
-            SetRegHKLM("Profilzuordnung", "9528" & i + 1, Opt_Profilzuordnung.dgvProfilzuordnung.Item(2, i).Value.ToString)
+            ' Numbering starts at 1, so row 0 writes "Database1" and "Profile1", the names Settings reads.
+            SetRegHKLM("RegProfileAssignment", "Database" & i + 1, Opt_Profilzuordnung.dgvProfilzuordnung.Item(1, i).Value.ToString)
+            SetRegHKLM("RegProfileAssignment", "Profile" & i + 1, Opt_Profilzuordnung.dgvProfilzuordnung.Item(2, i).Value.ToString)
 
         Next
 
@@ -183,24 +185,22 @@ Partial Public Class frmOptions
     Public Sub SaveOptionsMaxxDBParameter()
         Dim i As Integer
 
-        ' The key is opened writable only to test whether it exists. The whole subtree is then
-        ' removed before the rows are written.
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "9146", True) IsNot Nothing Then
-
-            My.Computer.Registry.LocalMachine.DeleteSubKeyTree(MainRegpath & "9146")
-        End If
+        ' The list's own values (<field><N>Maxx) are removed before the rows are written; the
+        ' PDM_instance_ values beside them in the same key stay.
+        WerteLoeschen(MainRegpath & "\MaxxDB", "Maxx")
         For i = 0 To Opt_MaxxDBParameter.dgvMaxxDBParameter.RowCount - 1
 
-            ' Value names join the prefix, the row number from 1 and a field code, so row 0 gives
-            ' "914719150". Columns 1 to 7 are stored and column 0 is not. Every cell read must
-            ' hold a value, because Value.ToString is called without a check.
-            SetRegHKLM("9068", "9147" & i + 1 & "9150", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(1, i).Value.ToString)
-            SetRegHKLM("9068", "9147" & i + 1 & "9152", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(2, i).Value.ToString)
-            SetRegHKLM("9068", "9147" & i + 1 & "9153", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(3, i).Value.ToString)
-            SetRegHKLM("9068", "9147" & i + 1 & "9154", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(4, i).Value.ToString)
-            SetRegHKLM("9068", "9147" & i + 1 & "9155", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(5, i).Value.ToString)
-            SetRegHKLM("9068", "9147" & i + 1 & "9156", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(6, i).Value.ToString)
-            SetRegHKLM("9068", "9147" & i + 1 & "9157", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(7, i).Value.ToString)
+            ' Value names are "<field><N>Maxx" with N from 1, as Settings reads them, so row 0
+            ' gives "Name1Maxx". Columns 1 to 7 are stored in the loader's order and column 0 is
+            ' not. Every cell read must hold a value, because Value.ToString is called without a
+            ' check.
+            SetRegHKLM("MaxxDB", "Name" & i + 1 & "Maxx", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(1, i).Value.ToString)
+            SetRegHKLM("MaxxDB", "Path" & i + 1 & "Maxx", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(2, i).Value.ToString)
+            SetRegHKLM("MaxxDB", "Odbc" & i + 1 & "Maxx", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(3, i).Value.ToString)
+            SetRegHKLM("MaxxDB", "Dbtype" & i + 1 & "Maxx", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(4, i).Value.ToString)
+            SetRegHKLM("MaxxDB", "SqlUser" & i + 1 & "Maxx", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(5, i).Value.ToString)
+            SetRegHKLM("MaxxDB", "SqlPass" & i + 1 & "Maxx", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(6, i).Value.ToString)
+            SetRegHKLM("MaxxDB", "Licstring" & i + 1 & "Maxx", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(7, i).Value.ToString)
         Next
 
     End Sub

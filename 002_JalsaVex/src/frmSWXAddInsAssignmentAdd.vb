@@ -32,20 +32,20 @@ Public Class frmSWXAddInsAssignmentAdd
                         Exit Sub
                     End If
                 Next
-                ' The row is "anzeige", then the database, then one cell per panel control in
-                ' panel order. A ";" inside any value splits into extra cells.
-                myrowinhalt = "anzeige" & ";" & cboDatenbank.Text
+                ' The row is a blank button cell, then the database, then the check state of each
+                ' panel check box in panel order. A ";" inside any value splits into extra cells.
+                myrowinhalt = "" & ";" & cboDatenbank.Text
                 For Each tbox As Object In FLP_Zusatzanwendungen_Controls.Controls
-                    myrowinhalt &= ";" & tbox.text
+                    myrowinhalt &= ";" & tbox.Checked
                 Next
 
                 splitData = Split(myrowinhalt, ";")
 
                 Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows.Add(splitData)
-            ElseIf Funktion = Beschriftungen.Msg("1001") Then
-                myrowinhalt = "anzeige" & ";" & cboDatenbank.Text
+            ElseIf Funktion = Beschriftungen.Msg("Geändert") Then
+                myrowinhalt = "" & ";" & cboDatenbank.Text
                 For Each tbox As Object In FLP_Zusatzanwendungen_Controls.Controls
-                    myrowinhalt &= ";" & tbox.text
+                    myrowinhalt &= ";" & tbox.Checked
                 Next
                 rowdata = Split(myrowinhalt, ";") 'Splitten, damit er in das Grid eingefügt werden kann
                 

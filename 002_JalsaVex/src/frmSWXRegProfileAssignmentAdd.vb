@@ -27,22 +27,22 @@ Public Class frmSWXRegProfileAssignmentAdd
         CheckField(cboProfile, lblProfile) Then
 
       'Database assignment
-      Dim lmKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\SWXDBProps")
+      Dim lmKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\RegProfileAssignment")
 
       Dim SWXProfileCount As Integer = 0
 
       If Funktion = Beschriftungen.Msg("MSG_PLACEHOLDER") Then
 
-        'get SWX profile count from registry
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\SWXDBProps", False) IsNot Nothing Then
+        'get the saved assignments (Database<N>, as Settings reads them) from registry
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\RegProfileAssignment", False) IsNot Nothing Then
 
           Dim regElements() As String = lmKey.GetValueNames()
 
           For Each element As String In regElements
 
-            ' Any value name containing "SWXProfile" counts, but the check below reads only
-            ' SWXProfile1 to SWXProfileN.
-            If element.Contains("SWXProfile") Then
+            ' Any value name containing "Database" counts, but the check below reads only
+            ' Database1 to DatabaseN.
+            If element.Contains("Database") Then
               SWXProfileCount += 1
             End If
 
@@ -50,7 +50,7 @@ Public Class frmSWXRegProfileAssignmentAdd
 
           'check for duplicate database assignment
           For i As Integer = 0 To SWXProfileCount - 1
-            If My.Computer.Registry.GetValue(RegpathHKLM & "\SWXDBProps", "SWXProfile" & i + 1, Nothing) = cboDatabase.Text Then
+            If My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfileAssignment", "Database" & i + 1, Nothing) = cboDatabase.Text Then
 
               MsgBox("Für die Datenbank " & cboDatabase.Text & " existiert bereits eine Anmeldeprofilzuordnung. " &
                     vbCrLf & vbCrLf & Beschriftungen.Msg("292"),

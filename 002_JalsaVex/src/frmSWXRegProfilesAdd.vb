@@ -120,7 +120,8 @@ Public Class frmSWXRegProfilesAdd
                     End If
                 Next
 
-                Dim rowdata(5) As String
+                ' The global rowdata, which the page writes back into the edited row.
+                ReDim rowdata(5)
                 rowdata(0) = ""
                 rowdata(1) = txtName.Text
                 rowdata(2) = cboSolidworksVersion.Text
