@@ -49,7 +49,7 @@ Public Class Zusatzprogramme
 
         ' Column 2 is the browse button; RowIndex >= 0 excludes clicks on the column header.
         If e.ColumnIndex = 2 AndAlso e.RowIndex >= 0 Then ' Klick auf eine der "…"-Buttons in Zelle
-            If dgvZusatzprogramme.CurrentCell.Value = "È" Then
+            If TypeOf dgvZusatzprogramme.CurrentCell Is DataGridViewButtonCell Then
                 Dim openfile As New OpenFileDialog
                 openfile.Filter = Msg(&HB990) & " (*.exe)|*.exe"
                 openfile.Title = Msg(&H10000020)

@@ -49,8 +49,8 @@ Public Class ctlAddIns
             Exit Sub
         End If
 
-        ' Column 0 holds a blank in every row (or nothing, in rows the loader fills).
-        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso dgvZusatzanwendungen.CurrentCell.Value = "" Then
+        ' Column 0 is the button column; its button opens the editor.
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso TypeOf dgvZusatzanwendungen.CurrentCell Is DataGridViewButtonCell Then
 
             Funktion = Beschriftungen.Msg("Geändert")
             frmSWXAddInsAssignmentAdd.cboDatenbank.Text = CStr(dgvZusatzanwendungen.Rows(e.RowIndex).Cells(e.ColumnIndex + 1).Value)

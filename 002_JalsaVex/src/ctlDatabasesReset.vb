@@ -34,10 +34,9 @@ Public Class ctlDatabasesReset
 
             frmDatabasesResetAdd.ShowDialog()
 
-        ElseIf e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso dgvResetDatabases.CurrentCell.Value = "" Then
+        ElseIf e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso TypeOf dgvResetDatabases.CurrentCell Is DataGridViewButtonCell Then
 
-            ' Edit mode opens only from column 0, which holds the blank every row array starts
-            ' with.
+            ' Edit mode opens only from the button of column 0.
             Funktion = Beschriftungen.Msg("Bearbeiten")
 
             ' Columns are read relative to column 0: +1 name, +2 database, +3 to +6 paths, +7

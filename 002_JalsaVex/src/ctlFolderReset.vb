@@ -16,8 +16,8 @@ Public Class ctlFolderReset
         Else
             If (e.ColumnIndex = 0) AndAlso (e.RowIndex >= 0) Then
 
-                ' Column 0 holds the blank every row array starts with.
-                If dgvResetFolder.CurrentCell.Value = "" Then
+                ' Column 0 is the button column (its value differs by runtime, so its cell type is tested).
+                If TypeOf dgvResetFolder.CurrentCell Is DataGridViewButtonCell Then
 
                     Funktion = Msg(2126271399)
                     ' Cells 1 to 4 must stay in the order name, source, target, difference.

@@ -17,9 +17,8 @@ Public Class ctlMaxxDB
             frmMaxxDBAdd.ShowDialog()
 
         ElseIf e.ColumnIndex = 0 And e.RowIndex >= 0 Then
-            ' Only a first-column cell holding the blank every row array starts with opens the
-            ' editor.
-            If dgvMaxxDBParameter.CurrentCell.Value = "" Then
+            ' Only the button of the first column opens the editor.
+            If TypeOf dgvMaxxDBParameter.CurrentCell Is DataGridViewButtonCell Then
                 Funktion = Beschriftungen.Msg("421")
                 ' Columns 1 to 7 feed the dialog fields in this order.
                 frmMaxxDBAdd.txtName.Text = dgvMaxxDBParameter.Rows(e.RowIndex).Cells(e.ColumnIndex + 1).Value

@@ -18,8 +18,7 @@ Public Class ctlSWXRegProfileAssignment
     End Sub
     ''' <summary>
     ''' The combo lists are rebuilt on every click. The header corner cell opens an empty dialog,
-    ''' and column 0 opens the dialog with the row's values when the cell holds the blank every
-    ''' row array starts with.
+    ''' and the button of column 0 opens the dialog with the row's values.
     ''' </summary>
     Private Sub DGV_Profilzuordnung_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvProfilzuordnung.CellClick
         Dim tempreg As RegistryKey
@@ -76,7 +75,7 @@ Public Class ctlSWXRegProfileAssignment
             frmSWXRegProfileAssignmentAdd.cboProfile.Text = Nothing
             frmSWXRegProfileAssignmentAdd.ShowDialog()
         ElseIf e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
-            If dgvProfilzuordnung.CurrentCell.Value = "" Then
+            If TypeOf dgvProfilzuordnung.CurrentCell Is DataGridViewButtonCell Then
                 Funktion = Msg("14")
                 frmSWXRegProfileAssignmentAdd.cboDatabase.Text = CStr(dgvProfilzuordnung.Rows(e.RowIndex).Cells(e.ColumnIndex + 1).Value)
                 frmSWXRegProfileAssignmentAdd.cboProfile.Text = CStr(dgvProfilzuordnung.Rows(e.RowIndex).Cells(e.ColumnIndex + 2).Value)

@@ -34,8 +34,8 @@ Public Class ctlSWXRegProfiles
             frmSWXRegProfilesAdd.ShowDialog()
 
         ElseIf (e.ColumnIndex = 0) And (e.RowIndex >= 0) Then
-            ' Column 0 holds the blank every row array starts with.
-            If Me.dgvRegprofile.CurrentCell.Value = "" Then
+            ' Column 0 is the button column (its value differs by runtime, so its cell type is tested).
+            If TypeOf Me.dgvRegprofile.CurrentCell Is DataGridViewButtonCell Then
                 Funktion = Msg(6200)
 
                 frmSWXRegProfilesAdd.txtPathRegprofil.Enabled = True

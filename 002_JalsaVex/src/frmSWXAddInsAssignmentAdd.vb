@@ -32,9 +32,9 @@ Public Class frmSWXAddInsAssignmentAdd
                         Exit Sub
                     End If
                 Next
-                ' The row is a blank button cell, then the database, then the check state of each
-                ' panel check box in panel order. A ";" inside any value splits into extra cells.
-                myrowinhalt = "" & ";" & cboDatenbank.Text
+                ' The row is "anzeige", then the database, then the check state of each panel check
+                ' box in panel order. A ";" inside any value splits into extra cells.
+                myrowinhalt = "anzeige" & ";" & cboDatenbank.Text
                 For Each tbox As Object In FLP_Zusatzanwendungen_Controls.Controls
                     myrowinhalt &= ";" & tbox.Checked
                 Next
@@ -43,7 +43,7 @@ Public Class frmSWXAddInsAssignmentAdd
 
                 Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows.Add(splitData)
             ElseIf Funktion = Beschriftungen.Msg("Geändert") Then
-                myrowinhalt = "" & ";" & cboDatenbank.Text
+                myrowinhalt = "anzeige" & ";" & cboDatenbank.Text
                 For Each tbox As Object In FLP_Zusatzanwendungen_Controls.Controls
                     myrowinhalt &= ";" & tbox.Checked
                 Next

@@ -1,0 +1,179 @@
+Imports System.Reflection
+Imports JalsaVex
+Imports Microsoft.Win32
+Imports Xunit
+
+''' <summary>
+''' The list pages of the options window: rows added and edited through the page's dialog, deleted
+''' through its menu, saved by the options window and found again by New Settings and the page.
+''' </summary>
+Public Class OptionListsTests
+    Implements IDisposable
+
+    Private opt As frmOptions
+    Private ReadOnly tmp As String = IO.Path.Combine(IO.Path.GetTempPath(), "i9-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        ResetProgramRegistry()
+        Registry.SetValue(RegpathHKLM & "\Booster", "MaxxDB", 1)
+        Neu()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseMainWindow()
+        ResetProgramRegistry()
+        If IO.Directory.Exists(tmp) Then IO.Directory.Delete(tmp, True)
+    End Sub
+
+    <Fact>
+    Public Sub MaxxDBRoundTrip()
+        Rufe("LoadOptionsMaxxDBParameter")
+        Dim grid = Opt_MaxxDBParameter.dgvMaxxDBParameter
+        For Each n In {"Werk", "Labor"}
+            Klick(grid, -1, -1, Sub() MaxxDBFuellen(n))
+        Next
+        Klick(grid, 0, 1, Sub()
+                              JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.txtPath.Text = "/srv/neu"
+                              JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.btnSave.PerformClick()
+                          End Sub)
+        Loeschen(grid, Opt_MaxxDBParameter.ZeileLöschenToolStripMenuItem, 0)
+        Rufe("SaveOptionsMaxxDBParameter")
+
+        Dim m = New Settings().maxxDBInstances.Single()
+        Assert.Equal({"Labor", "/srv/neu", "ODBC-Labor", "MS-SQL", "sa", "admin", "LIC"}, {m.Name, m.Path, m.Odbc, m.Dbtype, m.SqlUser, m.SqlPass, m.Licstring})
+        Neu()
+        Rufe("LoadOptionsMaxxDBParameter")
+        Assert.Equal("Labor", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(1, 0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub RegistryProfilesRoundTrip()
+        Registry.SetValue(RegpathHKLM & "\Booster", "SOLIDWORKS1", "2024")
+        Registry.SetValue(RegpathHKLM & "\Booster", "SOLIDWORKS2024", 1)
+        Registry.LocalMachine.CreateSubKey(MainRegpath & "\SolidworksInstance2024").Dispose()
+        Neu()
+        Rufe("LoadOptionsSWXRegprofile")
+        Dim grid = Opt_SWX_Regprofile.dgvRegprofile
+        For Each n In {"Konstruktion", "Vertrieb"}
+            Klick(grid, -1, -1, Sub()
+                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.txtName.Text = n
+                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.cboSolidworksVersion.Text = "SOLIDWORKS 2024"
+                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.txtPathRegprofil.Text = "/srv/" & n & ".reg"
+                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.btnSave.PerformClick()
+                                End Sub)
+        Next
+        Klick(grid, 0, 0, Sub()
+                              JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.txtName.Text = "Konstruktion neu"
+                              JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.chkDeleteProfile.Checked = True
+                              JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.btnSave.PerformClick()
+                          End Sub)
+        Loeschen(grid, Opt_SWX_Regprofile.ZeileLöschenToolStripMenuItem, 1)
+        Rufe("SaveOptionsSWX_Regprofile")
+
+        Dim p = New Settings().RegProfileInstances.Single()
+        Assert.Equal({"Konstruktion neu", "SOLIDWORKS 2024", "/srv/Konstruktion.reg", "True"}, {p.Name, p.Version, p.Path, CStr(p.SWXDelete)})
+        Neu()
+        Rufe("LoadOptionsSWXRegprofile")
+        Assert.Equal("Konstruktion neu", Opt_SWX_Regprofile.dgvRegprofile.Item(1, 0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub ProfileAssignmentRoundTripAndDuplicateCheck()
+        Registry.SetValue(RegpathHKLM & "\~PROFILES~", "PROFILE1", "Konstruktion")
+        Rufe("LoadOptionsProfilzuordnung")
+        Dim grid = Opt_Profilzuordnung.dgvProfilzuordnung
+        For Each db In {"DEF_MAXXDB", "CUR_MSSQL"}
+            Klick(grid, -1, -1, Sub() ZuordnungFuellen(db))
+        Next
+        Klick(grid, 0, 1, Sub()
+                              JalsaVex.My.MyProject.Forms.frmSWXRegProfileAssignmentAdd.cboProfile.Text = "Konstruktion"
+                              JalsaVex.My.MyProject.Forms.frmSWXRegProfileAssignmentAdd.btnSave.PerformClick()
+                          End Sub)
+        Loeschen(grid, Opt_Profilzuordnung.ZeileLöschenToolStripMenuItem, 0)
+        Rufe("SaveOptionsProfilzuordnung")
+
+        Dim z = New Settings().RegProfileAssignmentInstances.Single()
+        Assert.Equal({"CUR_MSSQL", "Konstruktion"}, {z.Database, z.Profile})
+        Neu()
+        Rufe("LoadOptionsProfilzuordnung")
+        Assert.Equal("CUR_MSSQL", Opt_Profilzuordnung.dgvProfilzuordnung.Item(1, 0).Value)
+        ' A database already assigned is refused with a message and no row.
+        Dim shown As List(Of String) = Nothing
+        Klick(Opt_Profilzuordnung.dgvProfilzuordnung, -1, -1, Sub()
+                                                                  shown = Answering(Sub() ZuordnungFuellen("CUR_MSSQL"))
+                                                                  JalsaVex.My.MyProject.Forms.frmSWXRegProfileAssignmentAdd.btnCancel.PerformClick()
+                                                              End Sub)
+        Assert.Contains("CUR_MSSQL", shown.Single())
+        Assert.Equal(1, Opt_Profilzuordnung.dgvProfilzuordnung.RowCount)
+    End Sub
+
+    ''' <summary>Runs a method of the options window (the loaders and savers), public or not.</summary>
+    Private Sub Rufe(name As String)
+        GetType(frmOptions).GetMethod(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(opt, Nothing)
+    End Sub
+
+    ''' <summary>Fresh settings and pages, as the options window makes them when it opens.</summary>
+    Private Sub Neu()
+        sessionSettings = New Settings
+        Opt_MaxxDBParameter = New ctlMaxxDB
+        Opt_SWX_Regprofile = New ctlSWXRegProfiles
+        Opt_Profilzuordnung = New ctlSWXRegProfileAssignment
+        Opt_OrdnerZuruecksetzen = New ctlFolderReset
+        Opt_DatenbankenZuruecksetzen = New ctlDatabasesReset
+        Opt_Zusatzprogramme = New Zusatzprogramme
+        Opt_Zusatzanwendungen = New ctlAddIns
+        Opt_Addins = New ctlAddinsManage
+        SetLanguageDescription()
+        opt = New frmOptions
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a cell of a list page (-1/-1 is the corner that adds); imDialog runs while the
+    ''' dialog it opens is shown and must close it.
+    ''' </summary>
+    Private Sub Klick(grid As DataGridView, spalte As Integer, zeile As Integer, imDialog As Action)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   If Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal AndAlso f.Visible) Then
+                                       timer.Stop()
+                                       imDialog()
+                                   End If
+                               End Sub
+        If zeile >= 0 Then grid.CurrentCell = grid.Rows(zeile).Cells(spalte)
+        timer.Start()
+        Try
+            ' The page's own CellClick handler (Mono's DataGridView.OnCellClick looks up a cell
+            ' even for the corner).
+            Dim page As Control = grid.Parent
+            Do Until TypeOf page Is UserControl
+                page = page.Parent
+            Loop
+            page.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance).Single(Function(m) m.Name.EndsWith("_CellClick")).Invoke(page, {grid, New DataGridViewCellEventArgs(spalte, zeile)})
+        Finally
+            timer.Dispose()
+        End Try
+    End Sub
+
+    Private Sub Loeschen(grid As DataGridView, item As ToolStripMenuItem, zeile As Integer)
+        grid.CurrentCell = grid.Rows(zeile).Cells(1)
+        item.PerformClick()
+    End Sub
+
+    Private Sub MaxxDBFuellen(name As String)
+        JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.txtName.Text = name
+        JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.txtPath.Text = "/srv/" & name
+        JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.cboOdbc.Text = "ODBC-" & name
+        JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.cboDbtype.Text = "MS-SQL"
+        JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.cboSQLUser.Text = "sa"
+        JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.cboSQLPass.Text = "admin"
+        JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.txtLicstring.Text = "LIC"
+        JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.btnSave.PerformClick()
+    End Sub
+
+    Private Sub ZuordnungFuellen(db As String)
+        JalsaVex.My.MyProject.Forms.frmSWXRegProfileAssignmentAdd.cboDatabase.Text = db
+        JalsaVex.My.MyProject.Forms.frmSWXRegProfileAssignmentAdd.cboProfile.SelectedIndex = JalsaVex.My.MyProject.Forms.frmSWXRegProfileAssignmentAdd.cboProfile.Items.Count - 1
+        JalsaVex.My.MyProject.Forms.frmSWXRegProfileAssignmentAdd.btnSave.PerformClick()
+    End Sub
+
+End Class
