@@ -49,7 +49,8 @@ Public Class ctlAddIns
             Exit Sub
         End If
 
-        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso dgvZusatzanwendungen.CurrentCell.Value = "False" Then
+        ' Column 0 is the button column; its button opens the editor.
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 AndAlso TypeOf dgvZusatzanwendungen.CurrentCell Is DataGridViewButtonCell Then
 
             Funktion = Beschriftungen.Msg("Geändert")
             frmSWXAddInsAssignmentAdd.cboDatenbank.Text = CStr(dgvZusatzanwendungen.Rows(e.RowIndex).Cells(e.ColumnIndex + 1).Value)

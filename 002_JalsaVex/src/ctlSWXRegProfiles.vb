@@ -34,7 +34,8 @@ Public Class ctlSWXRegProfiles
             frmSWXRegProfilesAdd.ShowDialog()
 
         ElseIf (e.ColumnIndex = 0) And (e.RowIndex >= 0) Then
-            If Me.dgvRegprofile.CurrentCell.Value = False Then
+            ' Column 0 is the button column (its value differs by runtime, so its cell type is tested).
+            If TypeOf Me.dgvRegprofile.CurrentCell Is DataGridViewButtonCell Then
                 Funktion = Msg(6200)
 
                 frmSWXRegProfilesAdd.txtPathRegprofil.Enabled = True
