@@ -102,10 +102,10 @@ Partial Public Class frmMain
 
     Private Sub RB_MAXXDB_CheckedChanged(sender As Object, e As EventArgs) Handles rbtMaxxDB.CheckedChanged
         If rbtMaxxDB.Checked = True Then
-            ' "ok" (LoadMaxxDBSettings) means instances are set up. The mapping then uses the
+            ' "Maxx DB" (LoadMaxxDBSettings) means instances are set up. The mapping then uses the
             ' instance picked in cboMaxxDB, and the profile is always mapped whatever Regprofile is
             ' set to.
-            If MaxxDBInstanzen = "ok" Then
+            If MaxxDBInstanzen = "Maxx DB" Then
                 cboMaxxDB.Visible = True
                 ZusatzanwendungZuordnung("maxx_" & cboMaxxDB.Text)
             Else
