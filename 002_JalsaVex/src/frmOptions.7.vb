@@ -6,6 +6,9 @@ Partial Public Class frmOptions
     End Sub
 
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Save and Cancel end the program by Application.Restart, whose Exit closes this window too:
+        ' Mono has closed the main window by then, so only a window the user closes returns to it.
+        If e.CloseReason = CloseReason.ApplicationExitCall Then Exit Sub
         Me.Hide()
         frmMain.publicLoad()
     End Sub
