@@ -109,11 +109,14 @@ Public Class MainWindowJobsTests
         Assert.True(main.FLP_Zusatzanwendungen.Visible)
         main.DebugmodusToolStripMenuItem.PerformClick()
         Assert.Equal(1, sessionSettings.MainSettings(0).Debug)
+        main.AutomatischAufUpdatesPrüfenToolStripMenuItem.Checked = True
+        main.AutomatischAufUpdatesPrüfenToolStripMenuItem.PerformClick()
 
         main = Open()
         Assert.All(items, Sub(i) Assert.True(i.Checked, i.Name))
         Assert.True(main.FLP_Zusatzanwendungen.Visible)
-        Assert.Equal(1, New Settings().MainSettings(0).Debug)
+        Dim read = New Settings().MainSettings(0)
+        Assert.Equal({1, 0}, {read.Debug, read.AutoUpdate})
         ' No user Settings key is left for CheckV1Settings to convert or delete.
         Assert.Null(Registry.CurrentUser.OpenSubKey(MainRegpath & "\Settings"))
     End Sub

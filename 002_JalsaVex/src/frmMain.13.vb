@@ -29,7 +29,7 @@ Partial Public Class frmMain
         Else
             sessionSettings.MainSettings(0).AutoUpdate = 0
         End If
-        My.Computer.Registry.SetValue(RegpathHKCU & "\Settings", LannotoRegPath.Autoupdate, sessionSettings.MainSettings(0).AutoUpdate)
+        My.Computer.Registry.SetValue(RegpathHKCU & "\Booster", LannotoRegPath.Autoupdate, sessionSettings.MainSettings(0).AutoUpdate)
 
     End Sub
     Sub ProzessBeenden(Prozessname As String, Prozessanzeigename As String)
