@@ -10,18 +10,18 @@ Imports Xunit
 Public Class MainWindowJobsTests
     Implements IDisposable
 
-    Private ReadOnly hklm As String = RegpathHKLM
+    Private ReadOnly lm As String = RegpathHKLM
 
     Public Sub New()
         ResetProgramRegistry()
         Registry.LocalMachine.CreateSubKey(MainRegpath & "14532").Dispose()
         ' Two versions in the slots 3 and 4 (their reads were inverted).
-        Registry.SetValue(hklm & "\Booster", "SOLIDWORKS3", "2021")
-        Registry.SetValue(hklm & "\Booster", "SOLIDWORKS2021", 1)
-        Registry.SetValue(hklm & "\Booster", "SOLIDWORKS4", "2022")
-        Registry.SetValue(hklm & "\Booster", "SOLIDWORKS2022", 1)
-        Registry.SetValue(hklm & "\SolidworksInstance2021", "Path2021", "/fehlt/")
-        Registry.SetValue(hklm & "\SolidworksInstance2022", "Path2022", "/fehlt/")
+        Registry.SetValue(lm & "\Booster", "SOLIDWORKS3", "2021")
+        Registry.SetValue(lm & "\Booster", "SOLIDWORKS2021", 1)
+        Registry.SetValue(lm & "\Booster", "SOLIDWORKS4", "2022")
+        Registry.SetValue(lm & "\Booster", "SOLIDWORKS2022", 1)
+        Registry.SetValue(lm & "\SolidworksInstance2021", "Path2021", "/fehlt/")
+        Registry.SetValue(lm & "\SolidworksInstance2022", "Path2022", "/fehlt/")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -41,16 +41,16 @@ Public Class MainWindowJobsTests
 
     <Fact>
     Public Sub TabsShowWhatTheOptionsConfigured()
-        Registry.SetValue(hklm & "\Booster", "MaxxDB", 1)
-        Registry.SetValue(hklm & "\Booster", "PDM", 1)
+        Registry.SetValue(lm & "\Booster", "MaxxDB", 1)
+        Registry.SetValue(lm & "\Booster", "PDM", 1)
         Registry.SetValue(RegpathHKCU, "Admin", 1)
-        Registry.SetValue(hklm & "\MaxxDB", "Name1Maxx", "Werk")
-        Registry.SetValue(hklm & "\RegProfile", "Name1", "Konstrukteur")
-        Registry.SetValue(hklm & "\RegProfile", "Version1", "SOLIDWORKS 2021")
-        Registry.SetValue(hklm & "\Programs", "Name1", "Editor")
-        Registry.SetValue(hklm & "\Programs", "Name2", "Rechner")
-        Registry.SetValue(hklm & "\FolderReset", "Destination1FolderReset", "Vorlagen")
-        Registry.SetValue(hklm & "\DatabaseReset", "Name1Maxx", "Testdaten")
+        Registry.SetValue(lm & "\MaxxDB", "Name1Maxx", "Werk")
+        Registry.SetValue(lm & "\RegProfile", "Name1", "Konstrukteur")
+        Registry.SetValue(lm & "\RegProfile", "Version1", "SOLIDWORKS 2021")
+        Registry.SetValue(lm & "\Programs", "Name1", "Editor")
+        Registry.SetValue(lm & "\Programs", "Name2", "Rechner")
+        Registry.SetValue(lm & "\FolderReset", "Destination1FolderReset", "Vorlagen")
+        Registry.SetValue(lm & "\DatabaseReset", "Name1Maxx", "Testdaten")
 
         Dim main = Open()
         Assert.Equal({False, False, True, True}, {main.grpSolidworksVers1.Visible, main.grpSolidworksVers2.Visible, main.grpSolidworksVers3.Visible, main.grpSolidworksVers4.Visible})
@@ -63,7 +63,7 @@ Public Class MainWindowJobsTests
         Assert.Contains(main.TP_PROGRAMME, main.tcrMain.TabPages.Cast(Of TabPage))
         Assert.Contains(main.TP_ORDNERZURUECKSETZEN, main.tcrMain.TabPages.Cast(Of TabPage))
         Assert.Contains(main.TP_DATENBANKENZURUECKSETZEN, main.tcrMain.TabPages.Cast(Of TabPage))
-        Assert.Equal({"Vorlagen", "ORDNER ZURÜCKSETZEN"}.Length, main.FLP_Ordner_Controls.Controls.Count)
+        Assert.Equal(2, main.FLP_Ordner_Controls.Controls.Count) ' the box and its button
         Assert.Equal("Vorlagen", main.FLP_Ordner_Controls.Controls(0).Text)
         Assert.Equal("Testdaten", main.FLP_DatenbankenZuruecksetzen_CONTROLS.Controls(0).Text)
     End Sub
@@ -77,9 +77,9 @@ Public Class MainWindowJobsTests
 
     <Fact>
     Public Sub SavedChoicesComeBackAtTheNextStart()
-        Registry.SetValue(hklm & "\Booster", "PDM", 1)
-        Registry.SetValue(hklm & "\RegProfile", "Name1", "Konstrukteur")
-        Registry.SetValue(hklm & "\RegProfile", "Version1", "SOLIDWORKS 2022")
+        Registry.SetValue(lm & "\Booster", "PDM", 1)
+        Registry.SetValue(lm & "\RegProfile", "Name1", "Konstrukteur")
+        Registry.SetValue(lm & "\RegProfile", "Version1", "SOLIDWORKS 2022")
         Dim main = Open()
         main.rbtPDM.Checked = True
         main.cboRegVer4.Text = "Konstrukteur"
