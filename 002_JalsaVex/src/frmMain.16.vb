@@ -291,7 +291,7 @@ Partial Public Class frmMain
             For Each datenbank As String In ausgewaehlteDatenbanken
                 anzahlZurueckgesetzt += 1
                 ' anzahlZurueckgesetzt is the 1-based position within the selection, e.g. 2 of 3.
-                My.Forms.frmProgress.DatenbankZurücksetzen(datenbank, anzahlZurueckgesetzt, anzahlAusgewaehlt, "Datenbank zurücksetzen", datenbankListe, 1)
+                My.Forms.frmProgress.DatenbankZurücksetzen(datenbank, anzahlZurueckgesetzt, anzahlAusgewaehlt, "SQLRestore", datenbankListe, 1)
 
                 ' Boxes are matched by text, so every box sharing a reset name is cleared and a
                 ' rerun will not reset it again.
@@ -311,14 +311,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub DatenbankZurücksetzenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DatenbankZurücksetzenToolStripMenuItem.Click
-        ' The dialog opens only if at least one value name contains "Datenbank". Contains is
-        ' case-sensitive.
-        Dim datenbankKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\Datenbanken")
+        ' The dialog opens only if at least one database-reset entry is there: value names
+        ' "Name<N>Maxx", counted as Settings counts them. Contains is case-sensitive.
+        Dim datenbankKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\DatabaseReset")
         Dim anzahlDatenbanken As Integer = 0
 
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\Datenbanken", False) IsNot Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\DatabaseReset", False) IsNot Nothing Then
             For Each valueName As String In datenbankKey.GetValueNames()
-                If valueName.Contains("Datenbank") Then
+                If valueName.Contains("Name") Then
                     anzahlDatenbanken += 1
                 End If
             Next

@@ -47,12 +47,12 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub servicemenue_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ' Service names are the first word of the menu text, or the first two words for PDM and
-        ' SQL Server, e.g. "SQL Server ..." gives "SQL Server". Such texts need at least two
-        ' space-separated words, or strSplit(1) throws.
-        Dim strSplit() As String = Split(sender.Text, " ")
+        ' The item's text is the action alone; its name is the display name and the action
+        ' (LoadServiceMenueItems). Service names are the first word of the name, or the first two
+        ' words for PDM and SQL Server, e.g. "SQL Server ..." gives "SQL Server".
+        Dim strSplit() As String = Split(sender.Name, " ")
         Dim ServiceName As String = Nothing
-        If sender.Text.ToString.Contains("PDM") Or sender.Text.ToString.Contains("SQL Server") Then
+        If sender.Name.ToString.Contains("PDM") Or sender.Name.ToString.Contains("SQL Server") Then
             ServiceName = strSplit(0) & " " & strSplit(1)
         Else
             ServiceName = strSplit(0)

@@ -155,6 +155,7 @@ Partial Public Class frmMain
     Private Sub LoadServiceMenueItems()
         If sessionSettings.MainSettings(0).Admin = 1 Then
             WriteLogFile("Add Servicemenu with Instancecheck")
+            DiensteStripMenuItem.DropDownItems.Clear()
             For i = 0 To sessionSettings.ServiceInstances.Count - 1
                 WriteLogFile("+++++++++++++++++++++++++" & sessionSettings.ServiceInstances(i).Displayname & "++++++++++++++++++++++++")
                 ' The parent item is named by the display name. Each child is named by the display
@@ -163,8 +164,7 @@ Partial Public Class frmMain
                 Dim ServicestartMenuItem As New ToolStripMenuItem(Msg("210").ToString(), Nothing, Nothing, (sessionSettings.ServiceInstances(i).Displayname & " " & Msg("210").ToString()))
                 Dim ServicestopMenuItem As New ToolStripMenuItem(Msg("211").ToString(), Nothing, Nothing, (sessionSettings.ServiceInstances(i).Displayname & " " & Msg("211").ToString()))
                 Dim ServicerestartMenuItem As New ToolStripMenuItem(Msg("212").ToString(), Nothing, Nothing, (sessionSettings.ServiceInstances(i).Displayname & " " & Msg("212").ToString()))
-                ' Entries are appended and existing ones are not removed, so a second call adds a
-                ' second set.
+                ' The entries of an earlier call were cleared above, so a second call gives one set.
                 DiensteStripMenuItem.DropDownItems.Add(SuperFancyMenuItem)
                 SuperFancyMenuItem.DropDownItems.Add(ServicestartMenuItem)
                 SuperFancyMenuItem.DropDownItems.Add(ServicestopMenuItem)

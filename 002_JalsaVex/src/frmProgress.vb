@@ -419,7 +419,8 @@ Public Class frmProgress
                 Dim Datei_Rel As String = Datei.Replace(String.Format(Quellpfad), "")
 
                 If Dateipruefung = 1 Then
-                    'Abgleich der Änderungsdaten
+                    'Abgleich der Änderungsdaten (ohne Zieldatei bleibt kein Datum der vorigen Datei stehen)
+                    ZielDatum = Nothing
                     If System.IO.File.Exists((Quellpfad + Datei_Rel)) = True Then
                         Try
                             QuellDatum = FileDateTime(Quellpfad + Datei_Rel).ToString
@@ -701,11 +702,13 @@ Public Class frmProgress
         KopierenVerzeichnis(Daten, Daten_Kopiervorlage, Dateipruefung)
         'Alte Dateien löschen und neue aus einer Referenz kopieren
         Dim DirInfOrigin As New DirectoryInfo(SQLData_Kopiervorlage)
+        ' FileNm.Name, not ToString: ToString is the name alone on .NET Framework but the full path
+        ' under Mono.
         For Each FileNm As FileInfo In DirInfOrigin.GetFiles()
             ' tempdb files are not copied, since SQL Server recreates tempdb at every start.
-            If Not FileNm.ToString.Contains("tempdb") Then
-                LoeschenDatei(SQLData + "\" + FileNm.ToString)
-                KopierenDatei(SQLData, SQLData_Kopiervorlage, FileNm.ToString)
+            If Not FileNm.Name.Contains("tempdb") Then
+                LoeschenDatei(SQLData + "\" + FileNm.Name)
+                KopierenDatei(SQLData, SQLData_Kopiervorlage, FileNm.Name)
             End If
         Next
         'Dienste starten
@@ -752,9 +755,9 @@ Public Class frmProgress
 
         'Daten kopieren
         For Each FileNm As FileInfo In DirInfOrigin.GetFiles()
-            If Not FileNm.ToString.Contains("tempdb") Then
-                LoeschenDatei(SQLData_Kopiervorlage + "\" + FileNm.ToString)
-                KopierenDatei(SQLData_Kopiervorlage, SQLData, FileNm.ToString)
+            If Not FileNm.Name.Contains("tempdb") Then
+                LoeschenDatei(SQLData_Kopiervorlage + "\" + FileNm.Name)
+                KopierenDatei(SQLData_Kopiervorlage, SQLData, FileNm.Name)
             End If
         Next
         ServiceStartStop(SQLServerInstanzDienst, "2")

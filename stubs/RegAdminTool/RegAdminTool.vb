@@ -51,8 +51,10 @@ Module RegAdminTool
     End Function
 
     Function CopyFile(target As String, source As String, name As String) As Integer
+        ' The program passes a path relative to both folders, with a leading separator (\sub\a.txt).
+        name = name.Replace("\"c, Path.DirectorySeparatorChar).TrimStart(Path.DirectorySeparatorChar)
         If Not IO.File.Exists(Path.Combine(source, name)) Then Return 2
-        Directory.CreateDirectory(target)
+        Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(target, name)))
         IO.File.Copy(Path.Combine(source, name), Path.Combine(target, name), True)
         Return 0
     End Function
