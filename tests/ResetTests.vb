@@ -20,6 +20,7 @@ Public Class ResetTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseMainWindow()
+        JalsaVex.My.MyProject.Forms.frmDatabasesSave = Nothing
         ResetProgramRegistry()
         DeleteKey(Registry.LocalMachine, ServiceController.ServicesKey)
         If Directory.Exists(dir) Then Directory.Delete(dir, True)
