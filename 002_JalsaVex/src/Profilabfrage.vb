@@ -81,8 +81,9 @@ Public Class Profilabfrage
                 SchluesselList.Add(regItem)
             Next
             For Each item As String In SchluesselList
-                ' "All" deletes every subkey under Software\SolidWorks except these two names.
-                If item <> "SOLIDWORKS 2018" AndAlso item <> "SOLIDWORKS 2020" Then
+                ' "All" deletes every subkey under Software\SolidWorks except these two names (in any
+                ' case, as registry names ignore it).
+                If item.ToUpper <> "SOLIDWORKS 2018" AndAlso item.ToUpper <> "SOLIDWORKS 2020" Then
                     My.Computer.Registry.CurrentUser.DeleteSubKeyTree("Software\SolidWorks\" & item)
                 End If
             Next

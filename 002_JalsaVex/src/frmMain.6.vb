@@ -93,15 +93,15 @@ Partial Public Class frmMain
     Private Sub SaveTemplates()
         ' The registry ignores case, so "Solidworks" matches "SolidWorks". With Jahr "2022" this
         ' gives Software\SolidWorks\Solidworks 2022\User Templates.
-        Dim Test_1 As String = "Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(0).Jahr + "\User Templates"
-        Dim Test_2 As String = "Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(1).Jahr + "\User Templates"
-        Dim Test_3 As String = "Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(2).Jahr + "\User Templates"
-        Dim Test_4 As String = "Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(3).Jahr + "\User Templates"
+        Dim Test_1 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(0).Jahr + "\User Templates"
+        Dim Test_2 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(1).Jahr + "\User Templates"
+        Dim Test_3 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(2).Jahr + "\User Templates"
+        Dim Test_4 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(3).Jahr + "\User Templates"
 
-        Dim Test_1a As String = "Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(0).Jahr + "\Weldment Profiles"
-        Dim Test_2a As String = "Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(1).Jahr + "\Weldment Profiles"
-        Dim Test_3a As String = "Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(2).Jahr + "\Weldment Profiles"
-        Dim Test_4a As String = "Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(3).Jahr + "\Weldment Profiles"
+        Dim Test_1a As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(0).Jahr + "\Weldment Profiles"
+        Dim Test_2a As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(1).Jahr + "\Weldment Profiles"
+        Dim Test_3a As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(2).Jahr + "\Weldment Profiles"
+        Dim Test_4a As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(3).Jahr + "\Weldment Profiles"
 
 
         ' The file names come from Jahr, for example windowsTemp + "\User_Templates_2022.reg".
@@ -144,29 +144,29 @@ Partial Public Class frmMain
         Dim Carr_7 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(2).Jahr + "\Weldment Profiles"
         Dim Carr_8 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(3).Jahr + "\Weldment Profiles"
 
-        If Not RegistryCheckKeyCU(Carr_1) Then
+        If RegistryCheckKeyCU(Carr_1) Then
             My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_1)
         End If
-        If Not RegistryCheckKeyCU(Carr_2) Then
+        If RegistryCheckKeyCU(Carr_2) Then
             My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_2)
         End If
-        If Not RegistryCheckKeyCU(Carr_3) Then
+        If RegistryCheckKeyCU(Carr_3) Then
             My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_3)
         End If
-        If Not RegistryCheckKeyCU(Carr_4) Then
+        If RegistryCheckKeyCU(Carr_4) Then
             My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_4)
         End If
 
-        If Not RegistryCheckKeyCU(Carr_5) Then
+        If RegistryCheckKeyCU(Carr_5) Then
             My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_5)
         End If
-        If Not RegistryCheckKeyCU(Carr_6) Then
+        If RegistryCheckKeyCU(Carr_6) Then
             My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_6)
         End If
-        If Not RegistryCheckKeyCU(Carr_7) Then
+        If RegistryCheckKeyCU(Carr_7) Then
             My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_7)
         End If
-        If Not RegistryCheckKeyCU(Carr_8) Then
+        If RegistryCheckKeyCU(Carr_8) Then
             My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_8)
         End If
 

@@ -295,8 +295,9 @@ Partial Public Class frmMain
         datum = Now.ToShortDateString()
         Dim user As String = Environment.UserName
 
-        ' windowsTemp is joined without a separator, so it must already end with one.
-        Dim BackUpFile As String = windowsTemp & "backup_" & user & "_" & datum & ".reg"
+        ' windowsTemp is joined without a separator, so it must already end with one. The date is
+        ' written as yyyyMMdd, since a short date may hold "/".
+        Dim BackUpFile As String = windowsTemp & "backup_" & user & "_" & datum.ToString("yyyyMMdd") & ".reg"
 
         Dim RegistrieSolidWorksOriginal As String = windowsTemp & "PLM_SolidWorksProfileBackup " & SWX_Version & ".reg"
 
@@ -381,7 +382,7 @@ Partial Public Class frmMain
         Else
 
             ' Funktion is set before the modal dialog opens.
-            Funktion = "Export"
+            Funktion = "ExportProfil"
             Profilabfrage.ShowDialog()
 
         End If
@@ -401,7 +402,7 @@ Partial Public Class frmMain
             ' ShowDialog blocks, so the offered export finishes before ImportProfile runs.
             If MsgBox(Msg(120), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
-                Funktion = "Export"
+                Funktion = "ExportProfil"
                 Profilabfrage.ShowDialog()
                 Call ImportProfile()
 

@@ -25,10 +25,10 @@ Partial Public Class frmMain
             End If
         End If
 
-        ' The two questions are independent, so the user can load, delete, do both or do neither.
+        ' The two questions are independent, so the user can export, delete, do both or do neither.
         ' Funktion is assigned just before each ShowDialog call.
         If MsgBox(Msg("237"), vbYesNo) = MsgBoxResult.Yes Then
-            Funktion = "load"
+            Funktion = "ExportProfil"
             Profilabfrage.ShowDialog()
 
         End If
@@ -41,7 +41,7 @@ Partial Public Class frmMain
                 End If
             End If
 
-            Funktion = "delete"
+            Funktion = "DeleteProfil"
             Profilabfrage.ShowDialog()
         End If
         ' This runs on every path past the early return, even when both questions were answered
