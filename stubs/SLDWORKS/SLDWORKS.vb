@@ -3,19 +3,16 @@
 ' programs swDocMgr.exe and FxDocMgr.exe (frmMain.ComposerStart: <ComposerPath>\<name>). It stays
 ' running until it is killed, and records each start as one line "<pid> <arguments>" in the file
 ' "<its exe>.log" beside it.
-' Mono runs a managed exe as "mono <exe>", and Process.GetProcessesByName names another process after
-' the file of its executable (/proc/<pid>/exe), which is then "mono-sgen". So the stand-in goes on in
-' the same process (execv, same pid) as a copy of Mono's executable named after its own file without
-' ".exe", kept in the temporary folder: SLDWORKS.exe is then found as "SLDWORKS", as the "already
-' running" check and "SOLIDWORKS beenden" look for it.
+' Mono runs a managed exe as "mono <exe>", and Process.GetProcessesByName names such a process
+' "mono-sgen" (after the file of its executable), and a process it started itself by the full path of
+' that file. So the stand-in hands over at once to a second process, no child of the program, that
+' runs it again with a copy of Mono's executable named after the stand-in's file without ".exe", kept
+' in the temporary folder: SLDWORKS.exe is then found as "SLDWORKS", as the "already running" check
+' and "SOLIDWORKS beenden" look for it.
 Imports System.IO
 Imports System.Runtime.InteropServices
 
 Module SLDWORKS
-
-    <DllImport("libc", SetLastError:=True)>
-    Private Function execv(path As String, argv As String()) As Integer
-    End Function
 
     <DllImport("libc", SetLastError:=True)>
     Private Function chmod(path As String, mode As Integer) As Integer
@@ -25,10 +22,10 @@ Module SLDWORKS
         ' The path as started (by the program with "\" before the file name).
         Dim exe = Reflection.Assembly.GetEntryAssembly().Location.Replace("\"c, Path.DirectorySeparatorChar)
         Dim name = Path.GetFileNameWithoutExtension(exe)
-        If File.Exists("/proc/self/cmdline") Then
+        If File.Exists("/proc/self/exe") Then
             Dim host = Path.Combine(Path.GetTempPath(), "standin-" & name, name)
-            Dim words = File.ReadAllText("/proc/self/cmdline").TrimEnd(ChrW(0)).Split(ChrW(0))
-            If words(0) <> host Then
+            Dim first = File.ReadAllText("/proc/self/cmdline").Split(ChrW(0))(0)
+            If Path.GetFileName(first) <> name Then
                 If Not File.Exists(host) Then
                     Directory.CreateDirectory(Path.GetDirectoryName(host))
                     Dim part = host & "." & Process.GetCurrentProcess().Id
@@ -40,8 +37,9 @@ Module SLDWORKS
                         File.Delete(part) ' another start was first
                     End Try
                 End If
-                words(0) = host
-                execv(host, words.Concat({Nothing}).ToArray())
+                Dim words = {exe}.Concat(args).Select(Function(a) """" & a.Replace("""", "\""") & """")
+                Process.Start(New ProcessStartInfo(host, String.Join(" ", words)) With {.UseShellExecute = False})
+                Return
             End If
         End If
         File.AppendAllText(exe & ".log", Process.GetCurrentProcess().Id & " " & String.Join(" ", args) & Environment.NewLine)
