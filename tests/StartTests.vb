@@ -81,6 +81,28 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub AddInProfileOfTheChosenProfileIsImportedAndKeepsItsToolboxPath()
+        Registry.SetValue(machine & "\Booster", "Regprofile", 1)
+        Registry.SetValue(machine & "\Setup", "Jahr1", "2023")
+        Registry.SetValue(machine & "\Profiles", "Default_Profile_Name_1", "SWX 2023")
+        Registry.SetValue(machine & "\Profiles", "Profile_Name_1", "Konstruktion")
+        Registry.SetValue(machine & "\AddIns", "AddIn1", "Konstruktion")
+        Registry.SetValue(machine & "\AddIns", "Plattform1", "SOLIDWORKS 2023")
+        Registry.SetValue(machine & "\AddIns", "ProfilImport1", RegFile("AddIn.reg",
+            "[HKEY_CURRENT_USER\" & Ver & "\User Macro\Directory]", """Toolbox""=""/toolbox/profil"""))
+        StandIn("SLDWORKS.exe")
+        Dim main = ShownMainWindow()
+        main.rbtOhneDB.Checked = True
+        main.cboRegVer2.SelectedIndex = 1
+
+        Assert.Empty(Answering(Sub() main.btnSolidworksVers2.PerformClick()))
+
+        Started("SLDWORKS.exe")
+        Assert.Equal("/toolbox/profil", Registry.GetValue("HKEY_CURRENT_USER\" & Ver & "\User Macro\Directory", "Toolbox", Nothing))
+        Assert.Equal("Konstruktion", Registry.GetValue(RegpathHKCU & "Optionen", "LastLaunchRev2023", Nothing))
+    End Sub
+
+    <Fact>
     Public Sub ComposerButtonImportsItsProfileAndStartsComposer()
         Registry.SetValue(machine & "\Booster", "Regprofile", 1)
         Registry.SetValue(machine & "\SolidworksInstance2023", "ComposerPath2023", dir)
