@@ -76,16 +76,15 @@ Public Class StartTests
         Assert.Equal("Liste B", Registry.GetValue(RegpathHKCU & "MaxxDatabasePath", "partIdentificationList", Nothing))
         Assert.Equal("/toolbox/maxx", Registry.GetValue("HKEY_CURRENT_USER\" & Ver & "\User Macro\Directory", "Toolbox", Nothing))
         Assert.Equal(2, Registry.GetValue("HKEY_CURRENT_USER\" & Ver & "\General", "UnitSystems", Nothing))
-        Assert.Equal("DB", Registry.GetValue(RegpathHKCU & "Optionen", "DBServer", Nothing))
+        Assert.Equal("MaxxDB", Registry.GetValue(RegpathHKCU & strRegPathMainProgFix, "DATABASE", Nothing))
         Assert.True(main.IsDisposed)
     End Sub
 
     <Fact>
     Public Sub AddInProfileOfTheChosenProfileIsImportedAndKeepsItsToolboxPath()
         Registry.SetValue(machine & "\Booster", "Regprofile", 1)
-        Registry.SetValue(machine & "\Setup", "Jahr1", "2023")
-        Registry.SetValue(machine & "\Profiles", "Default_Profile_Name_1", "SWX 2023")
-        Registry.SetValue(machine & "\Profiles", "Profile_Name_1", "Konstruktion")
+        Registry.SetValue(machine & "\RegProfile", "Name1", "Konstruktion")
+        Registry.SetValue(machine & "\RegProfile", "Version1", "SOLIDWORKS 2023")
         Registry.SetValue(machine & "\AddIns", "AddIn1", "Konstruktion")
         Registry.SetValue(machine & "\AddIns", "Plattform1", "SOLIDWORKS 2023")
         Registry.SetValue(machine & "\AddIns", "ProfilImport1", RegFile("AddIn.reg",
@@ -99,16 +98,13 @@ Public Class StartTests
 
         Started("SLDWORKS.exe")
         Assert.Equal("/toolbox/profil", Registry.GetValue("HKEY_CURRENT_USER\" & Ver & "\User Macro\Directory", "Toolbox", Nothing))
-        Assert.Equal("Konstruktion", Registry.GetValue(RegpathHKCU & "Optionen", "LastLaunchRev2023", Nothing))
+        Assert.Equal("Konstruktion", Registry.GetValue(RegpathHKCU & strRegPathMainProgFix, "LastSWX_Ver2023", Nothing))
     End Sub
 
     <Fact>
     Public Sub ComposerButtonImportsItsProfileAndStartsComposer()
         Registry.SetValue(machine & "\Booster", "Regprofile", 1)
         Registry.SetValue(machine & "\SolidworksInstance2023", "ComposerPath2023", dir)
-        Registry.SetValue(machine & "\Setup", "Jahr1", "2023")
-        Registry.SetValue(machine & "\Profiles", "Default_Application_1", " Composer2023")
-        Registry.SetValue(machine & "\Profiles", "Profile_Name_1", "Montage")
         Registry.SetValue(machine & "\RegProfile", "Name1", "Montage")
         Registry.SetValue(machine & "\RegProfile", "Version1", "ComposerVersion2023")
         Registry.SetValue(machine & "\RegProfile", "SWXDelete1", "False")
@@ -124,7 +120,7 @@ Public Class StartTests
         Started("FxDocMgr.exe")
         Assert.Equal("Profil", Registry.GetValue("HKEY_CURRENT_USER\Software\SolidWorks\Composer\Ansicht", "Modus", Nothing))
         Assert.Null(Registry.GetValue("HKEY_CURRENT_USER\Software\SolidWorks\Composer", "Alt", Nothing))
-        Assert.Equal("Montage", Registry.GetValue(RegpathHKCU & "Optionen", "LastComposerLaunchRev2023", Nothing))
+        Assert.Equal("Montage", Registry.GetValue(RegpathHKCU & strRegPathMainProgFix, "LastSWX_Composer_Ver2023", Nothing))
         Assert.True(main.IsDisposed)
     End Sub
 
