@@ -107,6 +107,87 @@ Public Class OptionListsTests
         Assert.Equal(1, Opt_Profilzuordnung.dgvProfilzuordnung.RowCount)
     End Sub
 
+    <Fact>
+    Public Sub FolderResetRoundTripAndProtectedFolder()
+        For Each d In {"quelle", "ziel1", "ziel2", "profil"}
+            IO.Directory.CreateDirectory(IO.Path.Combine(tmp, d))
+        Next
+        Rufe("LoadOrdnerZuruecksetzen")
+        Dim grid = Opt_OrdnerZuruecksetzen.dgvResetFolder
+        Klick(grid, -1, -1, Sub() OrdnerFuellen("Vorlagen", "quelle", "ziel1"))
+        Klick(grid, -1, -1, Sub() OrdnerFuellen("Makros", "quelle", "ziel2"))
+        Klick(grid, 0, 0, Sub()
+                              JalsaVex.My.MyProject.Forms.frmFolderResetAdd.txtName.Text = "Vorlagen neu"
+                              JalsaVex.My.MyProject.Forms.frmFolderResetAdd.chkDifference.Checked = True
+                              JalsaVex.My.MyProject.Forms.frmFolderResetAdd.btnSave.PerformClick()
+                          End Sub)
+        Loeschen(grid, Opt_OrdnerZuruecksetzen.ZeileLöschenToolStripMenuItem, 1)
+        Rufe("SaveOptionsOrdnerZuruecksetzen")
+
+        Dim o = New Settings().FolderResetInstances.Single()
+        Assert.Equal({"Vorlagen neu", IO.Path.Combine(tmp, "quelle"), IO.Path.Combine(tmp, "ziel1"), "True"}, {o.Name, o.SourcePath, o.TargetPath, CStr(o.OnlyDifferece)})
+        ' The user's profile folder is refused as a source, with a message and no row.
+        Environment.SetEnvironmentVariable("userprofile", IO.Path.Combine(tmp, "profil"))
+        Dim shown As List(Of String) = Nothing
+        Klick(grid, -1, -1, Sub()
+                                shown = Answering(Sub() OrdnerFuellen("Profil", "profil", "ziel2"))
+                                JalsaVex.My.MyProject.Forms.frmFolderResetAdd.btnCancel.PerformClick()
+                            End Sub)
+        Assert.StartsWith("Protected folder", shown.Single())
+        Assert.Equal(1, grid.RowCount)
+    End Sub
+
+    <Fact>
+    Public Sub ProgramsRoundTrip()
+        Registry.SetValue(RegpathHKLM & "\Programs", "Name1", "Editor")
+        Registry.SetValue(RegpathHKLM & "\Programs", "Path1", "/usr/bin/editor")
+        Registry.SetValue(RegpathHKLM & "\Programs", "Name2", "Rechner")
+        Registry.SetValue(RegpathHKLM & "\Programs", "Path2", "/usr/bin/rechner")
+        Neu()
+        Rufe("LoadOptionsZusatzprogramme")
+        Loeschen(Opt_Zusatzprogramme.dgvZusatzprogramme, Opt_Zusatzprogramme.ZeileLöschenToolStripMenuItem, 0)
+        Rufe("SaveOptions_Zusatzprogramme")
+
+        Dim p = New Settings().ProgramInstances.Single()
+        Assert.Equal({"Rechner", "/usr/bin/rechner"}, {p.Name, p.Path})
+    End Sub
+
+    <Fact>
+    Public Sub AddInAssignmentRoundTripAndManagedFlags()
+        ' Two add-ins of the list count as installed when their class is registered.
+        Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Classes\CLSID\MeltzVBCustomCommand.VBConnector", "", "Meltz")
+        Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Classes\CLSID\EPDMAddin.EPDMSwAddin", "", "EPDM-Add-In")
+        Neu()
+        Rufe("LoadZusatzanwendungenZuordnung")
+        Dim grid = Opt_Zusatzanwendungen.dgvZusatzanwendungen
+        Klick(grid, -1, -1, Sub() AddInFuellen("MaxxDB", True, False))
+        Klick(grid, -1, -1, Sub() AddInFuellen("- keine -", False, False))
+        Klick(grid, 0, 1, Sub() AddInFuellen("- keine -", False, True))
+        Loeschen(grid, Opt_Zusatzanwendungen.ZeileLöschenToolStripMenuItem, 0)
+        Rufe("SaveOptionsZusatzanwendungZuordnung")
+        Rufe("LoadZusatzanwendungenVerwalten")
+        Opt_Addins.FLP_Zusatzanwendungen_Controls.Controls.OfType(Of CheckBox).First().Checked = False
+        Rufe("SaveOptionsZusatzanwendungenVerwalten")
+
+        Dim s As New Settings
+        Assert.Equal({"- keine -:SolidWorks.Meltz:False", "- keine -:EPDM:True"}, s.AddInAssignmentInstances.Select(Function(a) a.Database & ":" & a.AddIn & ":" & CStr(a.Active)).ToArray())
+        Assert.Equal({"SolidWorks.Meltz:False", "EPDM:True"}, s.AddInInstances.Where(Function(a) a.Installed).Select(Function(a) a.Name & ":" & a.Manage).ToArray())
+        Neu()
+        Rufe("LoadZusatzanwendungenZuordnung")
+        Assert.Equal({"- keine -", "False", "True"}, Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows(0).Cells.Cast(Of DataGridViewCell).Skip(1).Select(Function(c) CStr(c.Value)).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub TheAddInAssignmentNodeOpensItsPage()
+        Opt_Versionen = New ctlSWXVersions
+        Opt_Datenbanken = New ctlDatabases With {.Visible = True}
+        Opt_Datenbanken.chkMaxxDB.Checked = True
+        opt.UpdateTreeView()
+        Dim node = opt.trvOptionsmenue.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).Single(Function(n) n.Text = CStr(Msg("9071")))
+        GetType(frmOptions).GetMethod("TVOptionsmenue_NodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(opt, {opt.trvOptionsmenue, New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0)})
+        Assert.Same(Opt_Zusatzanwendungen, opt.pnlOptions.Controls(0))
+    End Sub
+
     ''' <summary>Runs a method of the options window (the loaders and savers), public or not.</summary>
     Private Sub Rufe(name As String)
         GetType(frmOptions).GetMethod(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(opt, Nothing)
@@ -168,6 +249,25 @@ Public Class OptionListsTests
         JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.cboSQLPass.Text = "admin"
         JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.txtLicstring.Text = "LIC"
         JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.btnSave.PerformClick()
+    End Sub
+
+    Private Sub OrdnerFuellen(name As String, quelle As String, ziel As String)
+        With JalsaVex.My.MyProject.Forms.frmFolderResetAdd
+            .txtName.Text = name
+            .txtPathSource.Text = IO.Path.Combine(tmp, quelle)
+            .txtPathTarget.Text = IO.Path.Combine(tmp, ziel)
+            .btnSave.PerformClick()
+        End With
+    End Sub
+
+    Private Sub AddInFuellen(db As String, ParamArray haken As Boolean())
+        With JalsaVex.My.MyProject.Forms.frmSWXAddInsAssignmentAdd
+            .cboDatenbank.Text = db
+            For i = 0 To haken.Length - 1
+                .FLP_Zusatzanwendungen_Controls.Controls.OfType(Of CheckBox)()(i).Checked = haken(i)
+            Next
+            .btnSAVE.PerformClick()
+        End With
     End Sub
 
     Private Sub ZuordnungFuellen(db As String)
