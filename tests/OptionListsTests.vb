@@ -15,11 +15,21 @@ Public Class OptionListsTests
 
     Public Sub New()
         ResetProgramRegistry()
+        Registry.LocalMachine.CreateSubKey(MainRegpath & "14532").Dispose()
         Registry.SetValue(RegpathHKLM & "\Booster", "MaxxDB", 1)
         Neu()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The dialogs go before the window that owns them.
+        With JalsaVex.My.MyProject.Forms
+            .frmMaxxDBAdd = Nothing
+            .frmSWXRegProfilesAdd = Nothing
+            .frmSWXRegProfileAssignmentAdd = Nothing
+            .frmDatabasesResetAdd = Nothing
+            .frmFolderResetAdd = Nothing
+            .frmSWXAddInsAssignmentAdd = Nothing
+        End With
         CloseMainWindow()
         ResetProgramRegistry()
         If IO.Directory.Exists(tmp) Then IO.Directory.Delete(tmp, True)
@@ -44,6 +54,45 @@ Public Class OptionListsTests
         Neu()
         Rufe("LoadOptionsMaxxDBParameter")
         Assert.Equal("Labor", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(1, 0).Value)
+        ' A saved name again, and an empty name, are refused with a message each.
+        Dim shown As New List(Of String)
+        Klick(Opt_MaxxDBParameter.dgvMaxxDBParameter, -1, -1, Sub()
+                                                                  shown.AddRange(Answering(Sub() MaxxDBFuellen("Labor")))
+                                                                  shown.AddRange(Answering(Sub() MaxxDBFuellen("")))
+                                                                  JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.btnCancel.PerformClick()
+                                                              End Sub)
+        Assert.EndsWith(CStr(Msg("36")), shown(0))
+        Assert.EndsWith(CStr(Msg("KW_muss_ausgefuellt_werden")), shown(1))
+        Assert.Equal(1, Opt_MaxxDBParameter.dgvMaxxDBParameter.RowCount)
+        Assert.Equal({"Labor"}, HauptFenster().cboMaxxDB.Items.Cast(Of String)())
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseResetRoundTrip()
+        Registry.SetValue(RegpathHKCU, "Admin", 1)
+        For Each d In {"MSSQL$TEST:MSSQL$TEST", "SQLAgent$TEST:SQL Agent TEST"}
+            Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\" & d.Split(":"c)(0), "DisplayName", d.Split(":"c)(1))
+            Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\" & d.Split(":"c)(0), "Name", d.Split(":"c)(0))
+        Next
+        For Each d In {"sql", "sqlvorlage", "daten", "datenvorlage"}
+            IO.Directory.CreateDirectory(IO.Path.Combine(tmp, d))
+        Next
+        IO.File.WriteAllText(IO.Path.Combine(tmp, "sql", "root.aspx"), "")
+        IO.File.WriteAllText(IO.Path.Combine(tmp, "sqlvorlage", "root.aspx"), "")
+        Neu()
+        Rufe("LoadOptionsDatenbankenZuruecksetzen")
+        Dim grid = Opt_DatenbankenZuruecksetzen.dgvResetDatabases
+        For Each n In {"Demo", "Test"}
+            Klick(grid, -1, -1, Sub() DatenbankFuellen(n))
+        Next
+        Klick(grid, 0, 0, Sub() DatenbankFuellen("Demo neu"))
+        Loeschen(grid, Opt_DatenbankenZuruecksetzen.ZeileLöschenToolStripMenuItem, 1)
+        Rufe("SaveOptionsDatenbankenZuruecksetzen")
+
+        Dim d0 = New Settings().DatabaseResetInstances.Single()
+        Assert.Equal({"Demo neu", "Konfigurationsmanagement", IO.Path.Combine(tmp, "sql"), IO.Path.Combine(tmp, "datenvorlage"), "MSSQL$TEST", "SQL Agent TEST"},
+                     {d0.Name, d0.Database, d0.SQLDataPath, d0.DataCopyPath, d0.SQLServerService, d0.SQLServerAgentService})
+        Assert.Contains("Demo neu", HauptFenster().FLP_DatenbankenZuruecksetzen_CONTROLS.Controls.OfType(Of CheckBox).Select(Function(c) c.Text))
     End Sub
 
     <Fact>
@@ -135,6 +184,7 @@ Public Class OptionListsTests
                             End Sub)
         Assert.StartsWith("Protected folder", shown.Single())
         Assert.Equal(1, grid.RowCount)
+        Assert.Contains("Vorlagen neu", HauptFenster().FLP_Ordner_Controls.Controls.OfType(Of CheckBox).Select(Function(c) c.Text))
     End Sub
 
     <Fact>
@@ -249,6 +299,26 @@ Public Class OptionListsTests
         JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.cboSQLPass.Text = "admin"
         JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.txtLicstring.Text = "LIC"
         JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.btnSave.PerformClick()
+    End Sub
+
+    ''' <summary>The main window as the program loads it with the saved settings.</summary>
+    Private Function HauptFenster() As frmMain
+        Dim main As frmMain = Nothing
+        Answering(Sub() main = OpenMainWindow())
+        Return main
+    End Function
+
+    Private Sub DatenbankFuellen(name As String)
+        With JalsaVex.My.MyProject.Forms.frmDatabasesResetAdd
+            .cboDatabase.Text = "Konfigurationsmanagement"
+            .cboSQLServerService.Text = "MSSQL$TEST"
+            .cboName.Text = name
+            .txtSQLServerDataPath.Text = IO.Path.Combine(tmp, "sql")
+            .txtSQLServerDataSourcePath.Text = IO.Path.Combine(tmp, "sqlvorlage")
+            .txtDataPath.Text = IO.Path.Combine(tmp, "daten")
+            .txtDataSourcePath.Text = IO.Path.Combine(tmp, "datenvorlage")
+            .btnSave.PerformClick()
+        End With
     End Sub
 
     Private Sub OrdnerFuellen(name As String, quelle As String, ziel As String)
