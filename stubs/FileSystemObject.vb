@@ -1,6 +1,6 @@
-' Stand-in for the scripting runtime's file system object (ProgID Scripting.FileSystemObject). The
-' main program creates it in Funktionen.CheckFolder and CreateFolder and calls nothing on it; the
-' folder work itself is done with System.IO.
+' Stand-in for the scripting file system object that the main program creates by its ProgID
+' (Funktionen.CheckFolder and CreateFolder). Both only create it and then work with System.IO, so
+' no member of it is called and this class has none.
 Imports System.Runtime.InteropServices
 
 <ProgId("Scripting.FileSystemObject")>

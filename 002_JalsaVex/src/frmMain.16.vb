@@ -51,15 +51,15 @@ Partial Public Class frmMain
         End If
 
         'Windows TEMP-Ordner
-        Dim winUsrPath As String = windowsTemp + "\CaldarexUserSettingBackup\"
+        Dim winUsrPath As String = windowsTemp + "\CaldarexUserSettingBackup.reg"
         Dim winUsrSubkey As String = "Software\SolidWorks"
 
         ' The export has to run before the subtree is deleted further down, or the kept settings
         ' would be lost with it.
-        If Me.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True Then Call RegistryExport(winUsrSubkey, winUsrPath)
+        If Me.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True Then Call RegistryExport("HKEY_CURRENT_USER\" & winUsrSubkey, winUsrPath)
 
         'CaldarexApps Position festlegen
-        If My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", False) IsNot Nothing Then WindowsPos = My.Computer.Registry.GetValue(MainRegpath, "WindowsPos", Nothing)
+        If My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", False) IsNot Nothing Then WindowsPos = My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", Nothing)
 
         'Registry exportieren (Advanced Mode)
         Dim UsrSubkey As String = Nothing
@@ -72,12 +72,12 @@ Partial Public Class frmMain
 
             For Each registryValueName As String In registryValueNames
                 ' Only subkeys that hold a WindowsPos value under General\<name>\GeneralSetting1
-                ' are exported, each into its own folder. UsrSubkey keeps only the last matching
-                ' path, so the import below restores only that one.
+                ' are exported, each into its own file. UsrSubkey keeps only the last matching
+                ' file, so the import below restores only that one.
                 If Not My.Computer.Registry.GetValue(registryKey.ToString + "\General\" + registryValueName + "\GeneralSetting1", "WindowsPos", False) Is Nothing Then
                     ' Example: ComposerVersion "2020" and subkey "A" give
-                    ' windowsTemp\CaldarexUserSettingBackup\2020\A\.
-                    UsrSubkey = windowsTemp + "\CaldarexUserSettingBackup\" + ComposerVersion + "\" + registryValueName + "\"
+                    ' windowsTemp\CaldarexUserSettingBackup_2020_A.reg.
+                    UsrSubkey = windowsTemp + "\CaldarexUserSettingBackup_" + ComposerVersion + "_" + registryValueName + ".reg"
 
                     'Schreiben
                     RegistryExport(registryKey.ToString + "\General\" + registryValueName + "\GeneralSetting1", UsrSubkey)
@@ -87,7 +87,7 @@ Partial Public Class frmMain
         End If
 
         'Registry speichern (selbst definierte Composer-Registry-Exports)
-        If Profilfeld.Checked = True Then Call VersRegProfilComposer(ComposerVersion, Profilfeld)
+        If Profilfeld.SelectedIndex > 0 Then Call VersRegProfilComposer(ComposerVersion, Profilfeld)
 
         'Registry (WindowsPos) importieren und Temporäre Datei löschen.
         If Me.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True Then
@@ -212,12 +212,12 @@ Partial Public Class frmMain
 #Region "Einstellungen"
     Private Sub MaxxDBJedesmalAktivierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MaxxDBJedesmalAktivierenToolStripMenuItem.Click
         If Me.MaxxDBJedesmalAktivierenToolStripMenuItem.Checked = True Then
-            ' Checked writes &HDB and unchecked writes &HFF. The log shows 1 or 0 instead of the
-            ' stored value.
-            My.Computer.Registry.SetValue(RegpathHKCU, "PromptMessageSupressor", &HDB)
+            ' Checked writes "True" and unchecked "False" where LoadLastSettings reads it. The log
+            ' shows 1 or 0 instead of the stored value.
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, "MaxxDBJedesmalAktivieren", "True")
             WriteLogFile(Me.MaxxDBJedesmalAktivierenToolStripMenuItem.Text & " = 1")
         Else
-            My.Computer.Registry.SetValue(RegpathHKCU, "PromptMessageSupressor", &HFF)
+            My.Computer.Registry.SetValue(RegpathHKCU & strRegPathMainProgFix, "MaxxDBJedesmalAktivieren", "False")
             WriteLogFile(Me.MaxxDBJedesmalAktivierenToolStripMenuItem.Text & " = 0")
         End If
     End Sub
@@ -291,7 +291,7 @@ Partial Public Class frmMain
             For Each datenbank As String In ausgewaehlteDatenbanken
                 anzahlZurueckgesetzt += 1
                 ' anzahlZurueckgesetzt is the 1-based position within the selection, e.g. 2 of 3.
-                My.Forms.frmProgress.DatenbankZurücksetzen(datenbank, anzahlZurueckgesetzt, anzahlAusgewaehlt, "Datenbank zurücksetzen", datenbankListe, 1)
+                My.Forms.frmProgress.DatenbankZurücksetzen(datenbank, anzahlZurueckgesetzt, anzahlAusgewaehlt, "SQLRestore", datenbankListe, 1)
 
                 ' Boxes are matched by text, so every box sharing a reset name is cleared and a
                 ' rerun will not reset it again.
@@ -311,14 +311,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub DatenbankZurücksetzenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DatenbankZurücksetzenToolStripMenuItem.Click
-        ' The dialog opens only if at least one value name contains "Datenbank". Contains is
-        ' case-sensitive.
-        Dim datenbankKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\Datenbanken")
+        ' The dialog opens only if at least one database-reset entry is there: value names
+        ' "Name<N>Maxx", counted as Settings counts them. Contains is case-sensitive.
+        Dim datenbankKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\DatabaseReset")
         Dim anzahlDatenbanken As Integer = 0
 
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\Datenbanken", False) IsNot Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\DatabaseReset", False) IsNot Nothing Then
             For Each valueName As String In datenbankKey.GetValueNames()
-                If valueName.Contains("Datenbank") Then
+                If valueName.Contains("Name") Then
                     anzahlDatenbanken += 1
                 End If
             Next
