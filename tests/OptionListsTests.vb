@@ -42,29 +42,34 @@ Public Class OptionListsTests
         For Each n In {"Werk", "Labor"}
             Klick(grid, -1, -1, Sub() MaxxDBFuellen(n))
         Next
+        ' An add-in assignment naming the instance follows its new name.
+        Rufe("LoadZusatzanwendungenZuordnung")
+        Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows.Add({"", "MaxxDB - Labor"})
         Klick(grid, 0, 1, Sub()
+                              JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.txtName.Text = "Halle"
                               JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.txtPath.Text = "/srv/neu"
                               JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.btnSave.PerformClick()
                           End Sub)
+        Assert.Equal("MaxxDB - Halle", Opt_Zusatzanwendungen.dgvZusatzanwendungen.Item(1, 0).Value)
         Loeschen(grid, Opt_MaxxDBParameter.ZeileLöschenToolStripMenuItem, 0)
         Rufe("SaveOptionsMaxxDBParameter")
 
         Dim m = New Settings().maxxDBInstances.Single()
-        Assert.Equal({"Labor", "/srv/neu", "ODBC-Labor", "MS-SQL", "sa", "admin", "LIC"}, {m.Name, m.Path, m.Odbc, m.Dbtype, m.SqlUser, m.SqlPass, m.Licstring})
+        Assert.Equal({"Halle", "/srv/neu", "ODBC-Labor", "MS-SQL", "sa", "admin", "LIC"}, {m.Name, m.Path, m.Odbc, m.Dbtype, m.SqlUser, m.SqlPass, m.Licstring})
         Neu()
         Rufe("LoadOptionsMaxxDBParameter")
-        Assert.Equal("Labor", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(1, 0).Value)
+        Assert.Equal("Halle", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(1, 0).Value)
         ' A saved name again, and an empty name, are refused with a message each.
         Dim shown As New List(Of String)
         Klick(Opt_MaxxDBParameter.dgvMaxxDBParameter, -1, -1, Sub()
-                                                                  shown.AddRange(Answering(Sub() MaxxDBFuellen("Labor")))
+                                                                  shown.AddRange(Answering(Sub() MaxxDBFuellen("Halle")))
                                                                   shown.AddRange(Answering(Sub() MaxxDBFuellen("")))
                                                                   JalsaVex.My.MyProject.Forms.frmMaxxDBAdd.btnCancel.PerformClick()
                                                               End Sub)
         Assert.EndsWith(CStr(Msg("36")), shown(0))
         Assert.EndsWith(CStr(Msg("KW_muss_ausgefuellt_werden")), shown(1))
         Assert.Equal(1, Opt_MaxxDBParameter.dgvMaxxDBParameter.RowCount)
-        Assert.Equal({"Labor"}, HauptFenster().cboMaxxDB.Items.Cast(Of String)())
+        Assert.Equal({"Halle"}, HauptFenster().cboMaxxDB.Items.Cast(Of String)())
     End Sub
 
     <Fact>
