@@ -16,7 +16,11 @@ Module Globale_Funktionen_Variablen
     ''' Read once, so a later change to the desktop folder is not picked up.
     ''' </summary>
     Public Downloadpath As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-    Public Updatedownloadpath As String = LogoAndAppIconPath & "\caldarex_solidworks_plmbooster_go\installation\Update_PLM_Booster_Go.MSI"
+    ''' <summary>
+    ''' Adresse des Updateservers (online) mit abschliessendem "/"; Settings liest sie aus RegpathHKLM
+    ''' "Updatedownloadpath", Standard ist dieser Rechner.
+    ''' </summary>
+    Public Updatedownloadpath As String
 
     ' Temp-Verzeichnis
     Public windowsTemp As String = IO.Path.GetTempPath

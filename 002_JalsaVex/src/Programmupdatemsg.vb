@@ -31,6 +31,8 @@ Public Class Programmupdatemsg
                 frmMain.WriteLogFile("ReleaseNotes: " & ex.ToString)
             End Try
         End If
+        ' Der Zielordner: DownloadFile legt ihn unter .NET Framework selbst an, unter Mono nicht.
+        CreateFolder(windowsTemp & "\PLMBooster")
         Try
             My.Computer.Network.DownloadFile(Updatedownloadpath & assemblyName & "_ReleaseNotes.txt", windowsTemp & "\PLMBooster\" & assemblyName & "_ReleaseNotes.txt")
         Catch ex As Exception

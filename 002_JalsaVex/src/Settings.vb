@@ -72,6 +72,7 @@ Public Class Settings
                                           .Regprofile = My.Computer.Registry.GetValue(RegpathHKLM & "\Booster", "Regprofile", 0)}
         ' Exactly one entry is added. Callers read it as MainSettings(0).
         MainSettings.Add(setting)
+        Updatedownloadpath = My.Computer.Registry.GetValue(RegpathHKLM, "Updatedownloadpath", "http://localhost/")
     End Sub
     Private Sub InitMaxxDBSettings()
 

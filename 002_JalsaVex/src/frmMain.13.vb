@@ -138,7 +138,7 @@ Partial Public Class frmMain
         Dim ProgramStarter As New Process
 
         For i As Integer = 0 To sessionSettings.ProgramInstances.Count - 1
-            If sender.Name = "Programmbutton" & i + 1 Then
+            If sender.Name = "btn_prog_" & i + 1 Then
                 If e.Button = System.Windows.Forms.MouseButtons.Right Then
                     Exit For
                 Else
@@ -166,14 +166,14 @@ Partial Public Class frmMain
         Dim keyValue As Integer = 0
         Dim ProgramStarter As New Process
         For Each valueName In key.GetValueNames
-            If valueName.Contains("label") = True Then
+            If valueName.Contains("Name") = True Then
                 keyValue = keyValue + 1
             End If
         Next
 
         For i = 1 To keyValue
             If sender.Tag.Equals(i) Then
-                StripStatusLabel1.Text = Beschriftungen.Msg("671") & " " & Chr(34) & My.Computer.Registry.GetValue(RegpathHKLM & LannotoRegPath.Programmfelder, "label" & i, Nothing) & Chr(34)
+                StripStatusLabel1.Text = Beschriftungen.Msg("671") & " " & Chr(34) & My.Computer.Registry.GetValue(RegpathHKLM & LannotoRegPath.Programmfelder, "Name" & i, Nothing) & Chr(34)
             End If
         Next
     End Sub

@@ -56,7 +56,7 @@ Partial Public Class frmMain
 
         Dim sysiconImg As System.Drawing.Icon = Nothing
 
-        Dim MainRK As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\SystemSettings\Programme\")
+        Dim MainRK As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & LannotoRegPath.Programmfelder)
 
         Dim icon1 As System.Drawing.Icon
         Dim valuecount = 0
@@ -64,28 +64,23 @@ Partial Public Class frmMain
         FLP_Programme.Controls.Clear()
         FLP_Programme.Width = 0
         FLP_Programme.Height = 0
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\SystemSettings\Programme\", False) IsNot Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & LannotoRegPath.Programmfelder, False) IsNot Nothing Then
             ' Buttons are numbered 1 to valuecount from this count. Values must therefore be
             ' numbered without gaps from 1, or the higher numbers are never read.
-            Dim subVK As String() = MainRK.GetValueNames
-            For Each itm As String In subVK
-                If itm.Contains(mc("Bwjn5", "c")) Then
-                    valuecount += 1
-                End If
-            Next
+            valuecount = sessionSettings.ProgramInstances.Count
 
             'Buttons erzeugen
             For i As Integer = 0 To valuecount - 1
 
-                ' Registry value names are 1-based, so i = 0 reads Pfad_1.
-                If CheckFile(My.Computer.Registry.GetValue(RegpathHKLM & "\SystemSettings\Programme\", "Pfad_" & i + 1, Nothing)) = True Then
+                ' Registry value names are 1-based, so i = 0 reads Path1 (LannotoRegPath.Programmfelder, as Settings reads it).
+                If CheckFile(My.Computer.Registry.GetValue(RegpathHKLM & LannotoRegPath.Programmfelder, "Path" & i + 1, Nothing)) = True Then
 
 
 
                     Dim strpath As String = ""
 
 
-                    strpath = CType(ChangeEnvVar(CType(My.Computer.Registry.GetValue(RegpathHKLM & "\SystemSettings\Programme\", "Pfad_" & i + 1, Nothing), String)), String)
+                    strpath = CType(ChangeEnvVar(CType(My.Computer.Registry.GetValue(RegpathHKLM & LannotoRegPath.Programmfelder, "Path" & i + 1, Nothing), String)), String)
 
                     Try
                         sysiconImg = icon1.ExtractAssociatedIcon(strpath)
@@ -110,7 +105,7 @@ Partial Public Class frmMain
                     AddHandler btn.MouseHover, AddressOf Programmbutton_MouseHover
                     AddHandler btn.MouseLeave, AddressOf Programmbutton_MouseLeave
                     AddHandler ctx.Click, AddressOf Contextmenue_Click
-                    ' The menu carries the same 1-based number as the button's Pfad_ value.
+                    ' The menu carries the same 1-based number as the button's Path value.
                     ctx.Name = i + 1
                     ctx.Items.Add(Msg("347"))
 
@@ -125,6 +120,7 @@ Partial Public Class frmMain
                         .BackgroundImage = CType(sysiconImg.ToBitmap, Image)
                         .BackgroundImageLayout = ImageLayout.Stretch
                         .Name = "btn_prog_" & i + 1
+                        .Tag = i + 1
                         .Margin = New Padding(0, 0, 3, 3)
                         .ContextMenuStrip = ctx
                     End With
@@ -151,7 +147,7 @@ Partial Public Class frmMain
                 Else
                     ' The configured path failed CheckFile, so no button is made for this number
                     ' and the numbering moves on.
-                    MsgBox("""" & My.Computer.Registry.GetValue(RegpathHKLM & "\SystemSettings\Programme\", mc("Bwjn5", "c") & i + 1, Nothing) & """" & mc("GPjKr", "c") & Msg("510"), MsgBoxStyle.Critical)
+                    MsgBox("""" & My.Computer.Registry.GetValue(RegpathHKLM & LannotoRegPath.Programmfelder, mc("Bwjn5", "c") & i + 1, Nothing) & """" & mc("GPjKr", "c") & Msg("510"), MsgBoxStyle.Critical)
                 End If
             Next i
 
@@ -166,7 +162,7 @@ Partial Public Class frmMain
         sender.Select()
         ' The "runas" verb takes effect only with UseShellExecute set to True. Any start failure,
         ' including a declined elevation prompt, is swallowed.
-        p.StartInfo.FileName = CType(ChangeEnvVar(CType(My.Computer.Registry.GetValue(RegpathHKLM & "\SystemSettings\Programme\", "Pfad_" & sender.Name, Nothing), String)), String)
+        p.StartInfo.FileName = CType(ChangeEnvVar(CType(My.Computer.Registry.GetValue(RegpathHKLM & LannotoRegPath.Programmfelder, "Path" & sender.Name, Nothing), String)), String)
         p.StartInfo.Verb = "runas"
         p.StartInfo.UseShellExecute = True
         Try
