@@ -67,12 +67,7 @@ Partial Public Class frmMain
         If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & LannotoRegPath.Programmfelder, False) IsNot Nothing Then
             ' Buttons are numbered 1 to valuecount from this count. Values must therefore be
             ' numbered without gaps from 1, or the higher numbers are never read.
-            Dim subVK As String() = MainRK.GetValueNames
-            For Each itm As String In subVK
-                If itm.Contains(mc("Bwjn5", "c")) Then
-                    valuecount += 1
-                End If
-            Next
+            valuecount = sessionSettings.ProgramInstances.Count
 
             'Buttons erzeugen
             For i As Integer = 0 To valuecount - 1
@@ -125,6 +120,7 @@ Partial Public Class frmMain
                         .BackgroundImage = CType(sysiconImg.ToBitmap, Image)
                         .BackgroundImageLayout = ImageLayout.Stretch
                         .Name = "btn_prog_" & i + 1
+                        .Tag = i + 1
                         .Margin = New Padding(0, 0, 3, 3)
                         .ContextMenuStrip = ctx
                     End With
