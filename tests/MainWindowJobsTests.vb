@@ -48,7 +48,9 @@ Public Class MainWindowJobsTests
         Registry.SetValue(lm & "\RegProfile", "Name1", "Konstrukteur")
         Registry.SetValue(lm & "\RegProfile", "Version1", "SOLIDWORKS 2021")
         Registry.SetValue(lm & "\Programs", "Name1", "Editor")
+        Registry.SetValue(lm & "\Programs", "Path1", "/bin/true")
         Registry.SetValue(lm & "\Programs", "Name2", "Rechner")
+        Registry.SetValue(lm & "\Programs", "Path2", "/bin/false")
         Registry.SetValue(lm & "\FolderReset", "Destination1FolderReset", "Vorlagen")
         Registry.SetValue(lm & "\DatabaseReset", "Name1Maxx", "Testdaten")
 
