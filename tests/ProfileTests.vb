@@ -19,7 +19,7 @@ Public Class ProfileTests
     Public Sub New()
         ResetProgramRegistry()
         Registry.LocalMachine.CreateSubKey(MainRegpath & "14532").Dispose()
-        Put(RegpathHKLM & "\Booster", "SOLIDWORKS1", "2019")
+        Registry.SetValue(RegpathHKLM & "\Booster", "SOLIDWORKS1", "2019")
         Answering(Sub() main = OpenMainWindow())
         year = sessionSettings.swxInstances(2).Jahr
         profile = "HKEY_CURRENT_USER\Software\SolidWorks\SOLIDWORKS " & year
@@ -36,8 +36,8 @@ Public Class ProfileTests
 
     <Fact>
     Public Sub ExportedProfileIsImportedBackKeepingTheTemplatePaths()
-        Put(profile & "\General", "Farbe", "blau")
-        Put(profile & "\User Templates", "Pfad", "/vorlagen/alt")
+        Registry.SetValue(profile & "\General", "Farbe", "blau")
+        Registry.SetValue(profile & "\User Templates", "Pfad", "/vorlagen/alt")
         Registry.CurrentUser.CreateSubKey("Software\Microsoft\Office\" & year).Dispose()
         Dim file = Path.Combine(folder, "profil.reg")
         AnsweringDialogs(Sub() main.ProfilExportierenToolStripMenuItem.PerformClick(), file)
@@ -45,7 +45,7 @@ Public Class ProfileTests
 
         DeleteKey(Registry.CurrentUser, "Software\SolidWorks")
         DeleteKey(Registry.CurrentUser, "Software\Microsoft\Office")
-        Put(profile & "\User Templates", "Pfad", "/vorlagen/neu")
+        Registry.SetValue(profile & "\User Templates", "Pfad", "/vorlagen/neu")
         Registry.CurrentUser.CreateSubKey("Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " & year & "\User Templates").Dispose()
         Dim shown = AnsweringDialogs(Sub() main.ProfilImportierenToolStripMenuItem.PerformClick(), file, DialogResult.Yes)
         Assert.Equal({Msg("60463"), Msg("60464")}, shown)
@@ -68,8 +68,8 @@ Public Class ProfileTests
     <Fact>
     Public Sub RenamedProfileIsRenamedBackAsItWas()
         Dim office = "HKEY_CURRENT_USER\Software\Microsoft\Office\" & year
-        Put(office, "Name", "Wert")
-        Put(office & "\Sub", "Zahl", 7)
+        Registry.SetValue(office, "Name", "Wert")
+        Registry.SetValue(office & "\Sub", "Zahl", 7)
         Answering(Sub() main.ProfilUmbenennenToolStripMenuItem.PerformClick(), DialogResult.Yes)
         Assert.Null(Registry.GetValue(office, "Name", Nothing))
         Assert.Equal(7, Registry.GetValue(office & "\CALDAREXP_\Sub", "Zahl", Nothing))
@@ -134,17 +134,5 @@ Public Class ProfileTests
             timer.Dispose()
         End Try
     End Function
-
-    ''' <summary>
-    ''' Registry.SetValue, saved at once: Mono writes a key's values out later, and the reg tool, in
-    ''' a process of its own, reads them from disk.
-    ''' </summary>
-    Private Shared Sub Put(key As String, name As String, value As Object)
-        Dim parts = key.Split({"\"c}, 2)
-        Using k = If(parts(0) = "HKEY_LOCAL_MACHINE", Registry.LocalMachine, Registry.CurrentUser).CreateSubKey(parts(1))
-            k.SetValue(name, value)
-            k.Flush()
-        End Using
-    End Sub
 
 End Class

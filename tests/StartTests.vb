@@ -54,7 +54,7 @@ Public Class StartTests
         Registry.SetValue("HKEY_CURRENT_USER\" & Ver & "\Recent File List", "File1", "meine.sldprt")
         Registry.SetValue("HKEY_CURRENT_USER\" & Ver & "\Measurement", "Genauigkeit", "3")
         Registry.SetValue("HKEY_CURRENT_USER\" & Ver & "\Alt", "Wert", "alt")
-        UserValue(Ver & "\ClientDlg", "Lage", "oben")
+        Registry.SetValue("HKEY_CURRENT_USER\" & Ver & "\ClientDlg", "Lage", "oben")
         StandIn("SLDWORKS.exe")
         Dim main = ShownMainWindow()
         main.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True
@@ -127,7 +127,7 @@ Public Class StartTests
     <Fact>
     Public Sub ComposerKeepingRecentDocumentsRestoresTheUsersSettings()
         Registry.SetValue(machine & "\SolidworksInstance2023", "ComposerPath2023", dir)
-        UserValue("Software\SolidWorks\Composer", "Zuletzt", "teil.smg")
+        Registry.SetValue("HKEY_CURRENT_USER\" & "Software\SolidWorks\Composer", "Zuletzt", "teil.smg")
         StandIn("FxDocMgr.exe")
         Dim main = ShownMainWindow()
         main.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True
@@ -222,17 +222,6 @@ Public Class StartTests
         pids.Add(pid)
         Return pid
     End Function
-
-    ''' <summary>
-    ''' Sets a value of the user's and writes it out at once (Mono's registry writes later), as the
-    ''' reg tool, another process, reads it from disk.
-    ''' </summary>
-    Private Sub UserValue(key As String, name As String, value As String)
-        Using k = Registry.CurrentUser.CreateSubKey(key)
-            k.SetValue(name, value)
-            k.Flush()
-        End Using
-    End Sub
 
     ''' <summary>
     ''' Clicks a Composer button as such: whether its tab is there when the window is shown is the
