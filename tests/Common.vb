@@ -29,6 +29,14 @@ Module Common
         Return texts
     End Function
 
+    ''' <summary>
+    ''' Clicks a button whether or not its tab is shown (PerformClick clicks only a shown one):
+    ''' which tabs show is the main window's matter, not the job's.
+    ''' </summary>
+    Public Sub ClickButton(button As Button)
+        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>Removes a key tree of the test registry, if it is there.</summary>
     Public Sub DeleteKey(root As RegistryKey, path As String)
         root.DeleteSubKeyTree(path, False)

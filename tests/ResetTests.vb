@@ -59,7 +59,7 @@ Public Class ResetTests
             box.Checked = True
         Next
         Dim b = If(button, panel.Controls.OfType(Of Button).Single())
-        Return Answering(Sub() GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {EventArgs.Empty}), DialogResult.Yes)
+        Return Answering(Sub() ClickButton(b), DialogResult.Yes)
     End Function
 
     Private Function FolderResetEntry(target As String, onlyDifference As Boolean) As String

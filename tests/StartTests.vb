@@ -115,7 +115,7 @@ Public Class StartTests
         Dim main = ShownMainWindow()
         main.cboRegComposerVers2.SelectedIndex = 1
 
-        Assert.Empty(Answering(Sub() Click(main.btnComposerVers2)))
+        Assert.Empty(Answering(Sub() ClickButton(main.btnComposerVers2)))
 
         Started("FxDocMgr.exe")
         Assert.Equal("Profil", Registry.GetValue("HKEY_CURRENT_USER\Software\SolidWorks\Composer\Ansicht", "Modus", Nothing))
@@ -132,7 +132,7 @@ Public Class StartTests
         Dim main = ShownMainWindow()
         main.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True
 
-        Assert.Empty(Answering(Sub() Click(main.btnComposerVers2)))
+        Assert.Empty(Answering(Sub() ClickButton(main.btnComposerVers2)))
 
         Started("FxDocMgr.exe")
         Assert.Equal("teil.smg", Registry.GetValue("HKEY_CURRENT_USER\Software\SolidWorks\Composer", "Zuletzt", Nothing))
@@ -222,13 +222,5 @@ Public Class StartTests
         pids.Add(pid)
         Return pid
     End Function
-
-    ''' <summary>
-    ''' Clicks a Composer button as such: whether its tab is there when the window is shown is the
-    ''' main window's matter.
-    ''' </summary>
-    Private Sub Click(button As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
-    End Sub
 
 End Class
