@@ -46,21 +46,23 @@ Namespace Global.System.ServiceProcess
 
         Public ReadOnly Property ServiceName As String
             Get
-                Dim n = KeyName()
-                Using key = Registry.LocalMachine.OpenSubKey(ServicesKey & "\" & n)
-                    Return CStr(key.GetValue("Name", n))
-                End Using
+                Return NameValue("Name")
             End Get
         End Property
 
         Public ReadOnly Property DisplayName As String
             Get
-                Dim n = KeyName()
-                Using key = Registry.LocalMachine.OpenSubKey(ServicesKey & "\" & n)
-                    Return CStr(key.GetValue("DisplayName", n))
-                End Using
+                Return NameValue("DisplayName")
             End Get
         End Property
+
+        ''' <summary>A name value of the service's key; the key's name when it is missing.</summary>
+        Private Function NameValue(valueName As String) As String
+            Dim n = KeyName()
+            Using key = Registry.LocalMachine.OpenSubKey(ServicesKey & "\" & n)
+                Return CStr(key.GetValue(valueName, n))
+            End Using
+        End Function
 
         Public ReadOnly Property Status As ServiceControllerStatus
             Get
