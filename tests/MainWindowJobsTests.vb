@@ -176,7 +176,7 @@ Public Class MainWindowJobsTests
             Answering(Sub() item.PerformClick(), DialogResult.Yes)
             Assert.True(p.WaitForExit(5000))
         Finally
-            If Not p.HasExited Then p.Kill()
+            If Not p.HasExited Then p.Kill() : p.WaitForExit()
             IO.File.Delete(exe)
         End Try
     End Sub

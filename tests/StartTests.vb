@@ -36,7 +36,10 @@ Public Class StartTests
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each pid In pids
             Try
-                Process.GetProcessById(pid).Kill()
+                ' Waited for, so that no later test finds the program still running.
+                Dim started = Process.GetProcessById(pid)
+                started.Kill()
+                started.WaitForExit()
             Catch ex As ArgumentException ' already ended
             End Try
         Next

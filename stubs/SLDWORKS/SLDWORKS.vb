@@ -5,8 +5,8 @@
 ' "<its exe>.log" beside it.
 ' Mono runs a managed exe as "mono <exe>", and Process.GetProcessesByName names such a process
 ' "mono-sgen" (after the file of its executable), and a process it started itself by the full path of
-' that file. So the stand-in hands over at once to a second process, no child of the program, that
-' runs it again with a copy of Mono's executable named after the stand-in's file without ".exe", kept
+' that file. So the stand-in hands over at once to a second process, no child of the program (this
+' first one waits for it), that runs it again with a copy of Mono's executable named after the stand-in's file without ".exe", kept
 ' in the temporary folder: SLDWORKS.exe is then found as "SLDWORKS", as the "already running" check
 ' and "SOLIDWORKS beenden" look for it.
 Imports System.IO
@@ -38,7 +38,9 @@ Module SLDWORKS
                     End Try
                 End If
                 Dim words = {exe}.Concat(args).Select(Function(a) """" & a.Replace("""", "\""") & """")
-                Process.Start(New ProcessStartInfo(host, String.Join(" ", words)) With {.UseShellExecute = False})
+                ' Waited for, so that the second process, when it is killed, is reaped by its parent
+                ' and does not stay behind under its name as a zombie.
+                Process.Start(New ProcessStartInfo(host, String.Join(" ", words)) With {.UseShellExecute = False}).WaitForExit()
                 Return
             End If
         End If
