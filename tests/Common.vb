@@ -45,14 +45,20 @@ Module Common
     ''' <summary>
     ''' Loads the main window (the default instance the modules address) as Form1_Load does, from
     ''' the settings to the window behind the licence check. Its Load handler, which would run the
-    ''' check (always refused here) when the window is shown, is detached first.
+    ''' check (always refused here) when the window is shown, is detached first. With inLoad the
+    ''' window is filled inside its Load event and shown, as the program does.
     ''' </summary>
-    Public Function OpenMainWindow() As JalsaVex.frmMain
+    Public Function OpenMainWindow(Optional inLoad As Boolean = False) As JalsaVex.frmMain
         Dim main = JalsaVex.My.MyProject.Forms.frmMain
         RemoveHandler main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), main, "Form1_Load"), EventHandler)
         JalsaVex.sessionSettings = New JalsaVex.Settings
         JalsaVex.SetLanguageDescription()
-        main.LoadWindow()
+        If inLoad Then
+            AddHandler main.Load, Sub() main.LoadWindow()
+            main.Show()
+        Else
+            main.LoadWindow()
+        End If
         Return main
     End Function
 

@@ -128,14 +128,18 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub ComposerKeepingRecentDocumentsRestoresTheUsersSettings()
+    Public Sub ComposerTabOfAVersionWithAComposerPathStartsComposerKeepingTheUsersSettings()
         Registry.SetValue(machine & "\SolidworksInstance2023", "ComposerPath2023", dir)
         Registry.SetValue("HKEY_CURRENT_USER\" & "Software\SolidWorks\Composer", "Zuletzt", "teil.smg")
         StandIn("FxDocMgr.exe")
-        Dim main = ShownMainWindow()
+        Dim main As frmMain = Nothing
+        Answering(Sub() main = OpenMainWindow(inLoad:=True))
         main.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True
+        Assert.Contains(main.TP_COMPOSER, main.tcrMain.TabPages.Cast(Of TabPage))
+        main.tcrMain.SelectedTab = main.TP_COMPOSER
+        Assert.True(main.grpComposerVers2.Visible)
 
-        Assert.Empty(Answering(Sub() ClickButton(main.btnComposerVers2)))
+        Assert.Empty(Answering(Sub() main.btnComposerVers2.PerformClick()))
 
         Started("FxDocMgr.exe")
         Assert.Equal("teil.smg", Registry.GetValue("HKEY_CURRENT_USER\Software\SolidWorks\Composer", "Zuletzt", Nothing))
@@ -180,6 +184,7 @@ Public Class StartTests
         Dim shown = Answering(Sub() main.btnSolidworksVers2.PerformClick())
 
         Assert.StartsWith("SOLIDWORKS 2023 ", shown.Single())
+        Assert.DoesNotContain(main.TP_COMPOSER, main.tcrMain.TabPages.Cast(Of TabPage))
         Assert.Null(Registry.CurrentUser.OpenSubKey(Ver))
         Assert.Null(Registry.CurrentUser.OpenSubKey(MainRegpath & "Optionen"))
         Assert.False(main.IsDisposed)

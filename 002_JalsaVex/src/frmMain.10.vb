@@ -48,9 +48,9 @@ Partial Public Class frmMain
         Else
             grpComposerVers4.Visible = False
         End If
-        ' The tab is dropped only when all four Composer groups are hidden, so the four checks
-        ' above must run first.
-        If Not grpComposerVers1.Visible AndAlso Not grpComposerVers2.Visible AndAlso Not grpComposerVers3.Visible AndAlso Not grpComposerVers4.Visible Then
+        ' The tab is dropped only when no version shows a Composer group, decided from the same
+        ' settings: Visible read back is False on a tab page or window not yet shown.
+        If Not sessionSettings.swxInstances.Take(4).Any(Function(s) s.Active = 1 AndAlso s.ComposerPath <> "") Then
             tcrMain.TabPages.Remove(TP_COMPOSER)
         End If
 
