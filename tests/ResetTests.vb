@@ -127,13 +127,23 @@ Public Class ResetTests
     End Sub
 
     <Fact>
-    Public Sub BackupFromTheMenuWritesTheCurrentStateToTheCopyFolders()
+    Public Sub BackupFromTheMenuOpensOnlyWithTheSwitchAndWritesTheCurrentStateToTheCopyFolders()
         DatabaseEntry()
+        Registry.SetValue(RegpathHKLM & "\DatabaseReset", "Name2Maxx", "Archiv")
         Dim main = OpenMainWindow()
         Dim dialog = JalsaVex.My.MyProject.Forms.frmDatabasesSave
-        Dim shown As List(Of String) = Nothing
-        AddHandler dialog.Shown, Sub() shown = CheckAllAndClick(dialog.FLP_Datenbanken, dialog.btnSave)
+        Dim listed As String() = Nothing, shown As List(Of String) = Nothing
+        AddHandler dialog.Shown, Sub()
+                                     Dim boxes = dialog.FLP_Datenbanken.Controls.OfType(Of CheckBox)().ToArray()
+                                     listed = boxes.Select(Function(b) b.Text).ToArray()
+                                     boxes(0).Checked = True
+                                     shown = Answering(Sub() ClickButton(dialog.btnSave), DialogResult.Yes)
+                                 End Sub
         main.DatenbankZurücksetzenToolStripMenuItem.PerformClick()
+        Assert.Null(listed)
+        Registry.SetValue(RegpathHKLM & "\Datenbanken", "Datenbank1", "")
+        main.DatenbankZurücksetzenToolStripMenuItem.PerformClick()
+        Assert.Equal({"Tresor", "Archiv"}, listed)
         Assert.Equal("Datenbanken Tresor wurden gesichert.", shown.Last())
         Assert.Equal(Content(Path.Combine(dir, "data")), Content(Path.Combine(dir, "datacopy")))
         Assert.Equal({"/Tresor.ldf=live", "/Tresor.mdf=live"}, Content(Path.Combine(dir, "sqlcopy")))

@@ -311,14 +311,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub DatenbankZurücksetzenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DatenbankZurücksetzenToolStripMenuItem.Click
-        ' The dialog opens only if at least one database-reset entry is there: value names
-        ' "Name<N>Maxx", counted as Settings counts them. Contains is case-sensitive.
-        Dim datenbankKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\DatabaseReset")
+        ' The dialog opens only if at least one value name contains "Datenbank". Contains is
+        ' case-sensitive.
+        Dim datenbankKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\Datenbanken")
         Dim anzahlDatenbanken As Integer = 0
 
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\DatabaseReset", False) IsNot Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath + "\Datenbanken", False) IsNot Nothing Then
             For Each valueName As String In datenbankKey.GetValueNames()
-                If valueName.Contains("Name") Then
+                If valueName.Contains("Datenbank") Then
                     anzahlDatenbanken += 1
                 End If
             Next
