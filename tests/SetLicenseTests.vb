@@ -48,6 +48,33 @@ Public Class SetLicenseTests
     End Sub
 
     <Fact>
+    Public Sub TheMainProgramHandsTheToolItsRegistryPathWithItsBackslashes()
+        ' The CAD stand-in as swsmw.exe records the arguments it receives.
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "setlicense-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SLDWORKS.exe"), IO.Path.Combine(dir, "swsmw.exe"))
+        Registry.SetValue("HKEY_LOCAL_MACHINE\" & JalsaVex.MainRegpath, "Pfad", dir)
+        Try
+            Dim main As JalsaVex.frmMain = Nothing
+            Answering(Sub() main = OpenMainWindow())
+            Dim started = Threading.Tasks.Task.Run(Sub() main.Call_SetLicense())
+            Dim log = IO.Path.Combine(dir, "swsmw.exe.log")
+            Dim until = Date.Now.AddSeconds(30)
+            While Not IO.File.Exists(log) AndAlso Date.Now < until
+                Threading.Thread.Sleep(100)
+            End While
+            Dim line = IO.File.ReadAllText(log).TrimEnd()
+            Process.GetProcessById(CInt(line.Split(" "c)(0))).Kill()
+            Assert.True(started.Wait(30000))
+            Assert.Equal(JalsaVex.MainRegpath, line.Split({",SWSMW,"}, StringSplitOptions.None)(1))
+        Finally
+            CloseMainWindow()
+            ResetProgramRegistry()
+            IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SerialIsCopiedFromTheCadKey()
         Registry.SetValue("HKEY_LOCAL_MACHINE\" & CadKey, "Solidworks", Serial)
         Dim dlg As LicenseInput = Nothing

@@ -27,8 +27,9 @@ Partial Public Class frmMain
 
             ' The four fields are joined with ",SWSMW," as the separator, in this order: assembly
             ' name, main registry path, type, version. The receiving tool splits on that token, so
-            ' neither the order nor the separator may change on one side only.
-            pProcess.StartInfo.Arguments = (assemblyName & ",SWSMW," & Globale_Funktionen_Variablen.MainRegpath & ",SWSMW," & Globale_Funktionen_Variablen.TYPE & ",SWSMW," & Globale_Funktionen_Variablen.VERSION)
+            ' neither the order nor the separator may change on one side only. In double quotes as
+            ' one argument, so that the path keeps its backslashes and spaces (Mono splits by shell rules).
+            pProcess.StartInfo.Arguments = """" & (assemblyName & ",SWSMW," & Globale_Funktionen_Variablen.MainRegpath & ",SWSMW," & Globale_Funktionen_Variablen.TYPE & ",SWSMW," & Globale_Funktionen_Variablen.VERSION) & """"
 
             Try
                 WriteLogFile("Start der swsmw.exe via PrAm-Schnittstelle")
