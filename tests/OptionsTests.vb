@@ -17,9 +17,10 @@ Public Class OptionsTests
     Public Sub New()
         ResetProgramRegistry()
         Registry.LocalMachine.CreateSubKey(MainRegpath & "14532").Dispose()
-        ' The stand-in CAD folder: what the save's checks look for in the chosen folders.
+        ' The stand-in CAD folder: what the save's checks look for in the chosen folders, named as
+        ' the start names them.
         IO.Directory.CreateDirectory(cad)
-        For Each f In {"sldworks.exe", "SWToolBoxCmd.exe", "epdmcmd.exe", "JalsaVex.exe", "optionen.reg"}
+        For Each f In {"SLDWORKS.exe", "SWToolBoxCmd.exe", "epdmcmd.exe", "JalsaVex.exe", "optionen.reg"}
             IO.File.WriteAllText(IO.Path.Combine(cad, f), "")
         Next
         Answering(Sub() OpenMainWindow())
@@ -73,6 +74,27 @@ Public Class OptionsTests
         Assert.True(Opt_Datenbanken.chkPDM.Checked)
         Assert.True(Opt_Allgemein.rbtUpdateOffline.Checked)
         Assert.Equal({cad, IO.Path.Combine(cad, "optionen.reg")}, {Opt_Allgemein.txtUpdateOfflinePath.Text, Opt_Allgemein.txtOptionsRefile.Text})
+    End Sub
+
+    <Fact>
+    Public Sub ASavedListIsInTheRegistrysFilesBeforeTheRestart()
+        Registry.SetValue(RegpathHKLM & "\Booster", "SOLIDWORKS1", "2019")
+        Registry.SetValue(RegpathHKLM & "\Booster", "SOLIDWORKS2019", "1")
+        Registry.SetValue(RegpathHKLM & "\SolidworksInstance2019", "Path2019", cad)
+        Registry.SetValue(RegpathHKLM & "\SolidworksInstance2019", "ToolboxPathMaxxDB", cad)
+        Registry.SetValue(RegpathHKLM & "\Programs", "Name1", "Editor")
+        Registry.SetValue(RegpathHKLM & "\Programs", "Path1", "/usr/bin/editor")
+        Registry.SetValue(RegpathHKLM & "\Programs", "Name2", "Rechner")
+        Registry.SetValue(RegpathHKLM & "\Programs", "Path2", "/usr/bin/rechner")
+        sessionSettings = New Settings
+        Assert.Empty(Save(OpenOptions()))
+        ' Another process reads the registry from its files, as the restarted program does.
+        Dim file = IO.Path.Combine(cad, "programs.reg")
+        Dim info As New ProcessStartInfo(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "reg.exe"), "export ""HKLM\" & MainRegpath & "\Programs"" """ & file & """") With {.UseShellExecute = False}
+        Process.Start(info).WaitForExit()
+        Dim text = IO.File.ReadAllText(file)
+        Assert.Contains("""Name1""=""Editor""", text)
+        Assert.Contains("""Path2""=""/usr/bin/rechner""", text)
     End Sub
 
     <Fact>

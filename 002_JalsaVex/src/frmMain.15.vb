@@ -112,6 +112,7 @@ Partial Public Class frmMain
         ChinesischvereinfachtToolStripMenuItem.Checked = False
         ' The restart follows at once, so the checks set above are visible only until the form
         ' closes.
+        MonoRegistry.Sync()
         Application.Restart()
     End Sub
 
@@ -120,6 +121,7 @@ Partial Public Class frmMain
         EnglischToolStripMenuItem.Checked = True
         DeutschToolStripMenuItem.Checked = False
         ChinesischvereinfachtToolStripMenuItem.Checked = False
+        MonoRegistry.Sync()
         Application.Restart()
     End Sub
 
@@ -128,6 +130,7 @@ Partial Public Class frmMain
         EnglischToolStripMenuItem.Checked = False
         DeutschToolStripMenuItem.Checked = False
         ChinesischvereinfachtToolStripMenuItem.Checked = True
+        MonoRegistry.Sync()
         Application.Restart()
     End Sub
 

@@ -129,7 +129,7 @@ Partial Public Class frmOptions
                         CallByName(Me, varMethod, CallType.Method)
                         optsoli.txtPathToolboxOhneDB.Focus()
                         Exit Sub
-                    ElseIf CheckFile(settingsList(i).Path + "\sldworks.exe") = False Then
+                    ElseIf CheckFile(settingsList(i).Path + "\SLDWORKS.exe") = False Then
                         MsgBox(settingsList(i).Jahr & Msg(87))
                         CallByName(Me, varMethod, CallType.Method)
                         optsoli.txtPathSolidworks.Focus()
@@ -263,7 +263,8 @@ Partial Public Class frmOptions
         SaveOptionsDatenbankenZuruecksetzen()
 
         ' Ends this instance and starts a new one that reads the saved settings. Every save above
-        ' must finish first.
+        ' must finish first, and be on disk for the new one (Mono writes the registry late).
+        MonoRegistry.Sync()
         Application.Restart()
     End Sub
 
