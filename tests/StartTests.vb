@@ -84,6 +84,28 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub AfterAMenuToggleAndARestartAVersionStartsAndItsChoicesAreShownAgain()
+        Registry.SetValue(machine & "\Booster", "SOLIDWORKS2022", 1)
+        Registry.SetValue(machine & "\SolidworksInstance2022", "Path2022", dir & "/")
+        Registry.SetValue(RegpathHKCU & "\Booster", "Language2022", "EN")
+        StandIn("SLDWORKS.exe")
+        ShownMainWindow().MaterialfavoritenBeibehaltenToolStripMenuItem.PerformClick()
+        CloseMainWindow()
+        Dim main = ShownMainWindow()
+        Assert.Equal({True, True}, {main.rbtVer1English.Checked, main.rbtVer2German.Checked})
+        main.rbtMaxxDB.Checked = True
+        main.cboMaxxDB.SelectedIndex = 1
+
+        Assert.Empty(Answering(Sub() main.btnSolidworksVers2.PerformClick()))
+
+        Started("SLDWORKS.exe")
+        CloseMainWindow()
+        main = ShownMainWindow()
+        Assert.Equal({True, True, True}, {main.rbtVer1English.Checked, main.rbtVer2German.Checked, main.rbtMaxxDB.Checked})
+        Assert.Equal("Werk B", main.cboMaxxDB.Text)
+    End Sub
+
+    <Fact>
     Public Sub AddInProfileOfTheChosenProfileIsImportedAndKeepsItsToolboxPath()
         Registry.SetValue(machine & "\Booster", "Regprofile", 1)
         Registry.SetValue(machine & "\RegProfile", "Name1", "Konstruktion")

@@ -95,9 +95,10 @@ Partial Public Class frmMain
         cboRegComposerVers3.Text = If(LastSWX_Composer_Ver3_Reg = "", Beschriftungen.Msg("11062"), LastSWX_Composer_Ver3_Reg)
         cboRegComposerVers4.Text = If(LastSWX_Composer_Ver4_Reg = "", Beschriftungen.Msg("11063"), LastSWX_Composer_Ver4_Reg)
 
-        ' The global Language value is used only for a version whose own Language is neither "DE"
-        ' nor "EN". If this value is also neither, both buttons of that version stay as they were.
-        Dim CurrentSetLanguage As String = My.Computer.Registry.GetValue(RegpathHKCU & "Software\CaldarexPLM\CaldarexPDMSettings\frmOption", "Language", Nothing)
+        ' The global language is used only for a version whose own Language is neither "DE" nor
+        ' "EN": the menu language SaveSettings writes as SWLang, "1033" English, else (also when
+        ' missing) German as on a first start.
+        Dim CurrentSetLanguage As String = If(My.Computer.Registry.GetValue(RegpathHKCU & "Software\CaldarexPLM\CaldarexPDMSettings\frmOption", "SWLang", Nothing) = "1033", "EN", "DE")
         'VER1
         If sessionSettings.swxInstances(0).Language = "DE" Then
             Me.rbtVer1German.Checked = True
