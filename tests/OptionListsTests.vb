@@ -194,17 +194,23 @@ Public Class OptionListsTests
 
     <Fact>
     Public Sub ProgramsRoundTrip()
-        Registry.SetValue(RegpathHKLM & "\Programs", "Name1", "Editor")
-        Registry.SetValue(RegpathHKLM & "\Programs", "Path1", "/usr/bin/editor")
-        Registry.SetValue(RegpathHKLM & "\Programs", "Name2", "Rechner")
-        Registry.SetValue(RegpathHKLM & "\Programs", "Path2", "/usr/bin/rechner")
-        Neu()
+        IO.Directory.CreateDirectory(tmp)
         Rufe("LoadOptionsZusatzprogramme")
+        For Each n In {"editor.exe", "rechner.exe"}
+            IO.File.WriteAllText(IO.Path.Combine(tmp, n), "")
+            ' The file dialog: its file name box and its open button.
+            Klick(Opt_Zusatzprogramme.dgvZusatzprogramme, -1, -1, Sub()
+                                                                      Dim dialog = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Modal)
+                                                                      dialog.Controls.OfType(Of ComboBox).Single(Function(c) c.TabIndex = 1).Text = IO.Path.Combine(tmp, n)
+                                                                      dialog.Controls.OfType(Of Button).Single(Function(b) b.TabIndex = 4).PerformClick()
+                                                                  End Sub)
+        Next
         Loeschen(Opt_Zusatzprogramme.dgvZusatzprogramme, Opt_Zusatzprogramme.ZeileLöschenToolStripMenuItem, 0)
         Rufe("SaveOptions_Zusatzprogramme")
 
         Dim p = New Settings().ProgramInstances.Single()
-        Assert.Equal({"Rechner", "/usr/bin/rechner"}, {p.Name, p.Path})
+        Assert.Equal({"rechner.exe", IO.Path.Combine(tmp, "rechner.exe")}, {p.Name, p.Path})
+        Assert.Single(HauptFenster().FLP_Programme.Controls.OfType(Of Button))
     End Sub
 
     <Fact>
@@ -278,13 +284,21 @@ Public Class OptionListsTests
         If zeile >= 0 Then grid.CurrentCell = grid.Rows(zeile).Cells(spalte)
         timer.Start()
         Try
-            ' The page's own CellClick handler (Mono's DataGridView.OnCellClick looks up a cell
-            ' even for the corner).
-            Dim page As Control = grid.Parent
-            Do Until TypeOf page Is UserControl
-                page = page.Parent
-            Loop
-            page.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance).Single(Function(m) m.Name.EndsWith("_CellClick")).Invoke(page, {grid, New DataGridViewCellEventArgs(spalte, zeile)})
+            If zeile < 0 Then
+                ' Button down and up at the corner cell (3, 3), handed to the grid as the window
+                ' system hands a mouse click, so through the grid's own events.
+                Dim wndProc = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+                For Each taste In {&H201, &H202}
+                    wndProc.Invoke(grid, {System.Windows.Forms.Message.Create(grid.Handle, taste, New IntPtr(1), New IntPtr(3 << 16 Or 3))})
+                Next
+            Else
+                ' The page's own CellClick handler for the cell.
+                Dim page As Control = grid.Parent
+                Do Until TypeOf page Is UserControl
+                    page = page.Parent
+                Loop
+                page.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance).Single(Function(m) m.Name.EndsWith("_CellClick")).Invoke(page, {grid, New DataGridViewCellEventArgs(spalte, zeile)})
+            End If
         Finally
             timer.Dispose()
         End Try

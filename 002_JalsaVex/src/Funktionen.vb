@@ -246,6 +246,15 @@ Module Funktionen
         proc.Close()
     End Sub
 
+    ''' <summary>
+    ''' A mouse click on a list grid's top-left corner cell, where the runtime raises no CellClick
+    ''' for it: .NET raises CellClick with -1/-1, Mono only MouseClick. The list pages add an entry
+    ''' on that cell, once per click on either.
+    ''' </summary>
+    Function CornerClickWithoutCellClick(grid As DataGridView, e As MouseEventArgs) As Boolean
+        Return System.Type.GetType("Mono.Runtime") IsNot Nothing AndAlso grid.HitTest(e.X, e.Y).Type = DataGridViewHitTestType.TopLeftHeader
+    End Function
+
     Function CheckFile(ByVal filename As String)
         If IO.File.Exists(ChangeEnvVar(filename)) Then
             Return True

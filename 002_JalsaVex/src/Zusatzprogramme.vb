@@ -14,6 +14,10 @@ Public Class Zusatzprogramme
     ''' </summary>
     Dim mdindex As Integer
 
+    Private Sub DGV_Zusatzprogramme_MouseClick(sender As Object, e As MouseEventArgs) Handles dgvZusatzprogramme.MouseClick
+        If CornerClickWithoutCellClick(dgvZusatzprogramme, e) Then DGV_Zusatzprogramme_CellClick(sender, New DataGridViewCellEventArgs(-1, -1))
+    End Sub
+
     Private Sub DGV_Zusatzprogramme_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvZusatzprogramme.CellClick
         ' Both indexes at -1 means the top-left header corner was clicked, which adds a new row.
         If e.ColumnIndex = -1 AndAlso e.RowIndex = -1 Then

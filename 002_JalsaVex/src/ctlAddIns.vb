@@ -11,6 +11,10 @@ Public Class ctlAddIns
 
     End Sub
 
+    Private Sub DGV_Zusatzanwendungen_MouseClick(sender As Object, e As MouseEventArgs) Handles dgvZusatzanwendungen.MouseClick
+        If CornerClickWithoutCellClick(dgvZusatzanwendungen, e) Then DGV_Zusatzanwendungen_CellClick(sender, New DataGridViewCellEventArgs(-1, -1))
+    End Sub
+
     Private Sub DGV_Zusatzanwendungen_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvZusatzanwendungen.CellClick
 
         frmSWXAddInsAssignmentAdd.cboDatenbank.Items.Clear()

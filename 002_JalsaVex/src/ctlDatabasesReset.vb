@@ -10,6 +10,10 @@ Public Class ctlDatabasesReset
 #End Region
 
 #Region "DGV_Spezial"
+    Private Sub DGV_DatenbankenZuruecksetzen_MouseClick(sender As Object, e As MouseEventArgs) Handles dgvResetDatabases.MouseClick
+        If CornerClickWithoutCellClick(dgvResetDatabases, e) Then DGV_DatenbankenZuruecksetzen_CellClick(sender, New DataGridViewCellEventArgs(-1, -1))
+    End Sub
+
     Private Sub DGV_DatenbankenZuruecksetzen_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvResetDatabases.CellClick
 
         ' The top-left header cell (column and row both -1) opens the dialog in add mode, with

@@ -3,6 +3,10 @@ Public Class ctlFolderReset
     Private mdrect As Rectangle
     Private mdindex As Integer
 
+    Private Sub DGV_OrdnerZuruecksetzen_MouseClick(sender As Object, e As MouseEventArgs) Handles dgvResetFolder.MouseClick
+        If CornerClickWithoutCellClick(dgvResetFolder, e) Then DGV_OrdnerZuruecksetzen_CellClick(sender, New DataGridViewCellEventArgs(-1, -1))
+    End Sub
+
     Private Sub DGV_OrdnerZuruecksetzen_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvResetFolder.CellClick
 
         ' A click on the top-left header cell opens the dialog with empty fields for a new entry.

@@ -2,6 +2,10 @@ Public Class ctlMaxxDB
 
     Dim mdrect As Rectangle
     Dim mdindex As Integer
+    Private Sub DGV_MaxxDBParameter_MouseClick(sender As Object, e As MouseEventArgs) Handles dgvMaxxDBParameter.MouseClick
+        If CornerClickWithoutCellClick(dgvMaxxDBParameter, e) Then DGV_MaxxDBParameter_CellClick(sender, New DataGridViewCellEventArgs(-1, -1))
+    End Sub
+
     Private Sub DGV_MaxxDBParameter_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvMaxxDBParameter.CellClick
         ' A click on the top-left corner header cell (row and column both -1) opens the dialog to
         ' add an entry, so every field is cleared first.

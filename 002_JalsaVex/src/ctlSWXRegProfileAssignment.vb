@@ -16,6 +16,11 @@ Public Class ctlSWXRegProfileAssignment
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
 
     End Sub
+
+    Private Sub DGV_Profilzuordnung_MouseClick(sender As Object, e As MouseEventArgs) Handles dgvProfilzuordnung.MouseClick
+        If CornerClickWithoutCellClick(dgvProfilzuordnung, e) Then DGV_Profilzuordnung_CellClick(sender, New DataGridViewCellEventArgs(-1, -1))
+    End Sub
+
     ''' <summary>
     ''' The combo lists are rebuilt on every click. The header corner cell opens an empty dialog,
     ''' and the button of column 0 opens the dialog with the row's values.

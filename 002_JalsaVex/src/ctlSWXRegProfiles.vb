@@ -4,6 +4,10 @@ Public Class ctlSWXRegProfiles
     Private mdrect As Rectangle
     Private mdindex As Integer
 
+    Private Sub DGV_Regprofile_MouseClick(sender As Object, e As MouseEventArgs) Handles dgvRegprofile.MouseClick
+        If CornerClickWithoutCellClick(dgvRegprofile, e) Then DGV_Regprofile_CellClick(sender, New DataGridViewCellEventArgs(-1, -1))
+    End Sub
+
     ''' <summary>
     ''' Refills the version list on every click: an empty entry first, then Version and
     ''' ComposerVersion of each instance whose Active is 1.
