@@ -108,14 +108,18 @@ Public Class OptionListsTests
         Neu()
         Rufe("LoadOptionsSWXRegprofile")
         Dim grid = Opt_SWX_Regprofile.dgvRegprofile
-        For Each n In {"Konstruktion", "Vertrieb"}
+        ' Two profiles for two of the versions offered, which name no bitness: the path opens for both.
+        Dim offen As New List(Of Boolean)
+        For Each n In {"Konstruktion:SOLIDWORKS 2024", "Vertrieb:ComposerVersion2024"}
             Klick(grid, -1, -1, Sub()
-                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.txtName.Text = n
-                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.cboSolidworksVersion.Text = "SOLIDWORKS 2024"
-                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.txtPathRegprofil.Text = "/srv/" & n & ".reg"
+                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.txtName.Text = n.Split(":"c)(0)
+                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.cboSolidworksVersion.Text = n.Split(":"c)(1)
+                                    offen.Add(JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.txtPathRegprofil.Enabled)
+                                    JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.txtPathRegprofil.Text = "/srv/" & n.Split(":"c)(0) & ".reg"
                                     JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.btnSave.PerformClick()
                                 End Sub)
         Next
+        Assert.Equal({True, True}, offen)
         Klick(grid, 0, 0, Sub()
                               JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.txtName.Text = "Konstruktion neu"
                               JalsaVex.My.MyProject.Forms.frmSWXRegProfilesAdd.chkDeleteProfile.Checked = True

@@ -105,25 +105,39 @@ Public Class StartTests
         Assert.Equal("Werk B", main.cboMaxxDB.Text)
     End Sub
 
-    <Fact>
-    Public Sub AddInProfileOfTheChosenProfileIsImportedAndKeepsItsToolboxPath()
+    <Theory>
+    <InlineData(1, "Profil", "/toolbox/profil")>
+    <InlineData(0, Nothing, "/toolbox/maxx")>
+    Public Sub TheRegistryProfileChosenForAVersionIsImportedAtItsStartStandardprofilNone(chosen As Integer, background As String, toolbox As String)
+        ' Two profiles for two versions, as the options save them.
         Registry.SetValue(machine & "\Booster", "Regprofile", 1)
-        Registry.SetValue(machine & "\RegProfile", "Name1", "Konstruktion")
-        Registry.SetValue(machine & "\RegProfile", "Version1", "SOLIDWORKS 2023")
-        Registry.SetValue(machine & "\AddIns", "AddIn1", "Konstruktion")
-        Registry.SetValue(machine & "\AddIns", "Plattform1", "SOLIDWORKS 2023")
-        Registry.SetValue(machine & "\AddIns", "ProfilImport1", RegFile("AddIn.reg",
-            "[HKEY_CURRENT_USER\" & Ver & "\User Macro\Directory]", """Toolbox""=""/toolbox/profil"""))
+        For Each p In {"1:Konstruktion:SOLIDWORKS 2023", "2:Vertrieb:SOLIDWORKS 2022"}
+            Dim f = p.Split(":"c)
+            Registry.SetValue(machine & "\RegProfile", "Name" & f(0), f(1))
+            Registry.SetValue(machine & "\RegProfile", "Version" & f(0), f(2))
+            Registry.SetValue(machine & "\RegProfile", "Path" & f(0), RegFile(f(1) & ".reg",
+                "[HKEY_CURRENT_USER\" & Ver & "\Colors]", """Hintergrund""=""Profil""",
+                "[HKEY_CURRENT_USER\" & Ver & "\User Macro\Directory]", """Toolbox""=""/toolbox/profil"""))
+            Registry.SetValue(machine & "\RegProfile", "SWXDelete" & f(0), "False")
+            Registry.SetValue(machine & "\RegProfile", "Toolbox" & f(0), "False")
+        Next
+        Registry.SetValue("HKEY_CURRENT_USER\" & Ver & "\Recent File List", "File1", "meine.sldprt")
+        Registry.SetValue("HKEY_CURRENT_USER\" & Ver & "\Alt", "Wert", "alt")
         StandIn("SLDWORKS.exe")
         Dim main = ShownMainWindow()
+        main.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True
         main.rbtOhneDB.Checked = True
-        main.cboRegVer2.SelectedIndex = 1
+        Assert.Equal({Msg("302"), "Konstruktion"}, main.cboRegVer2.Items.Cast(Of String)())
+        main.cboRegVer2.SelectedIndex = chosen
 
         Assert.Empty(Answering(Sub() main.btnSolidworksVers2.PerformClick()))
 
         Started("SLDWORKS.exe")
-        Assert.Equal("/toolbox/profil", Registry.GetValue("HKEY_CURRENT_USER\" & Ver & "\User Macro\Directory", "Toolbox", Nothing))
-        Assert.Equal("Konstruktion", Registry.GetValue(RegpathHKCU & strRegPathMainProgFix, "LastSWX_Ver2023", Nothing))
+        Assert.Equal(background, Registry.GetValue("HKEY_CURRENT_USER\" & Ver & "\Colors", "Hintergrund", Nothing))
+        Assert.Equal(chosen = 0, Registry.CurrentUser.OpenSubKey(Ver & "\Alt") IsNot Nothing)
+        Assert.Equal("meine.sldprt", Registry.GetValue("HKEY_CURRENT_USER\" & Ver & "\Recent File List", "File1", Nothing))
+        Assert.Equal(toolbox, Registry.GetValue("HKEY_CURRENT_USER\" & Ver & "\User Macro\Directory", "Toolbox", Nothing))
+        Assert.Equal(main.cboRegVer2.Items(chosen), Registry.GetValue(RegpathHKCU & strRegPathMainProgFix, "LastSWX_Ver2023", Nothing))
     End Sub
 
     <Fact>

@@ -13,9 +13,9 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Finds the add-in entry whose expanded path equals Profilfeld.Text and whose platform equals
-    ''' SOLIDWORKSVersion, then imports that entry's profile into the user's registry. It does
-    ''' nothing unless Regprofile is 1.
+    ''' Finds the registry profile (RegProfile) whose expanded name equals Profilfeld.Text and whose
+    ''' version equals SOLIDWORKSVersion, then imports that profile's file into the user's registry.
+    ''' It does nothing unless Regprofile is 1.
     ''' </summary>
     Private Sub VersRegProfil(ByVal SOLIDWORKSVersion As String, ByVal Profilfeld As Object)
         If sessionSettings.MainSettings(0).Regprofile = 1 Then
@@ -23,15 +23,15 @@ Partial Public Class frmMain
             Dim regSOLIDWORKSKey As Microsoft.Win32.RegistryKey
             Dim OpenKeyRead As String = MainRegpath
 
-            regSOLIDWORKSKey = My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\AddIns")
+            regSOLIDWORKSKey = My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\RegProfile")
             Dim count As Integer
             Dim Anz As Integer = 0
-            ' Entries are numbered value triples (AddIn1, Plattform1, ProfilImport1, ...). Anz
-            ' counts every value name containing "AddIn", and the loop below probes indices 1 to
-            ' Anz. For example, AddIn1 and AddIn2 give Anz = 2.
-            If My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\AddIns", False) IsNot Nothing Then
+            ' Entries are numbered values (Name1, Version1, Path1, SWXDelete1, ...), as the options
+            ' save them. Anz counts every value name containing "Name", and the loop below probes
+            ' indices 1 to Anz. For example, Name1 and Name2 give Anz = 2.
+            If My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\RegProfile", False) IsNot Nothing Then
                 For Each subkeyName As String In regSOLIDWORKSKey.GetValueNames()
-                    If subkeyName.Contains("AddIn") Then
+                    If subkeyName.Contains("Name") Then
                         Anz = Anz + 1
                     End If
                 Next
@@ -40,13 +40,13 @@ Partial Public Class frmMain
             For count = 0 To Anz - 1
                 ' Both the path and the platform must match. Only the first match is handled,
                 ' because of the Exit For below.
-                If ChangeEnvVar(CStr(My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "AddIn" & CStr(count + 1), Nothing))) = Profilfeld.Text And (My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "Plattform" & CStr(count + 1), Nothing) = SOLIDWORKSVersion) Then
+                If ChangeEnvVar(CStr(My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Name" & CStr(count + 1), Nothing))) = Profilfeld.Text And (My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Version" & CStr(count + 1), Nothing) = SOLIDWORKSVersion) Then
 
 
                     WriteLogFile("Profile Settings")
-                    ' When the entry has no ProfilImport file, the user's whole settings tree for
-                    ' this version is deleted before the import.
-                    If My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "ProfilImport" & CStr(count + 1), Nothing) = "" Then
+                    ' Unless the entry's SWXDelete ("Profil nicht löschen") is set, the user's whole
+                    ' settings tree for this version is deleted before the import.
+                    If My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "SWXDelete" & CStr(count + 1), Nothing) = False Then
                         WriteLogFile("Keine Benutzereinstellungen für " & SOLIDWORKSVersion & " vorhanden.")
                         If My.Computer.Registry.CurrentUser.OpenSubKey("Software\SOLIDWORKS\" & SOLIDWORKSVersion, False) Is Nothing Then
                             WriteLogFile("SubKey Software\SOLIDWORKS\" & SOLIDWORKSVersion & " nicht  vorhanden")
@@ -61,13 +61,13 @@ Partial Public Class frmMain
                     Try
                         ' The import runs in both branches. RegProfilClean runs only if the import
                         ' did not throw.
-                        RegistryImport(ChangeEnvVar(CStr(My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "ProfilImport" & CStr(count + 1), Nothing))))
+                        RegistryImport(ChangeEnvVar(CStr(My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Path" & CStr(count + 1), Nothing))))
                         RegProfilClean(SOLIDWORKSVersion)
-                        WriteLogFile("Profilpfad:" & vbTab & """" & My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "AddIn" & CStr(count + 1), Nothing) & """" & vbTab & """" & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "ProfilImport" & CStr(count + 1), Nothing)) & """")
+                        WriteLogFile("Profilpfad:" & vbTab & """" & My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Name" & CStr(count + 1), Nothing) & """" & vbTab & """" & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Path" & CStr(count + 1), Nothing)) & """")
                     Catch ex As Exception
                         ' A failure logs the same line as success, and processing continues with
                         ' the next step of startup.
-                        WriteLogFile("Profilpfad:" & vbTab & """" & My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "AddIn" & CStr(count + 1), Nothing) & """" & vbTab & """" & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "ProfilImport" & CStr(count + 1), Nothing)) & """")
+                        WriteLogFile("Profilpfad:" & vbTab & """" & My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Name" & CStr(count + 1), Nothing) & """" & vbTab & """" & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Path" & CStr(count + 1), Nothing)) & """")
                     End Try
 
                     Exit For
@@ -79,7 +79,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Sets the user's Toolbox path for one version. Without profile handling (Regprofile not 1) or
     ''' with Profilfeld unchecked, the given Toolbox is written directly. Otherwise the matching
-    ''' add-in entry decides what is written.
+    ''' registry profile decides what is written.
     ''' </summary>
     Private Sub VersRegProfilTB(ByVal SOLIDWORKSVersion As String, ByVal Profilfeld As Object, ByVal Toolbox As String)
         If sessionSettings.MainSettings(0).Regprofile = 1 Then
@@ -87,21 +87,21 @@ Partial Public Class frmMain
             Dim regSOLIDWORKSKey As Microsoft.Win32.RegistryKey
             Dim OpenKeyRead As String = MainRegpath
 
-            regSOLIDWORKSKey = My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\AddIns")
+            regSOLIDWORKSKey = My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\RegProfile")
             Dim count As Integer
             Dim Anz As Integer = 0
-            If My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\AddIns", False) IsNot Nothing Then
+            If My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\RegProfile", False) IsNot Nothing Then
                 ' SelectedIndex and Text are read late-bound, so Profilfeld must be a combo box;
                 ' index 0 is its "no profile" entry (LoadSWXRegProfilesSettings).
                 If (Profilfeld.SelectedIndex > 0) Then
                     For Each subkeyName As String In regSOLIDWORKSKey.GetValueNames()
-                        If subkeyName.Contains("AddIn") Then
+                        If subkeyName.Contains("Name") Then
                             Anz = Anz + 1
                         End If
                     Next
                     For count = 0 To Anz - 1
-                        If ChangeEnvVar(CStr(My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "AddIn" & CStr(count + 1), Nothing))) = Profilfeld.Text And (My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "Plattform" & CStr(count + 1), Nothing) = SOLIDWORKSVersion) Then
-                            If My.Computer.Registry.GetValue(RegpathHKLM & "\AddIns", "ProfilImport" & CStr(count + 1), Nothing) = "" Then
+                        If ChangeEnvVar(CStr(My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Name" & CStr(count + 1), Nothing))) = Profilfeld.Text And (My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Version" & CStr(count + 1), Nothing) = SOLIDWORKSVersion) Then
+                            If My.Computer.Registry.GetValue(RegpathHKLM & "\RegProfile", "Path" & CStr(count + 1), Nothing) = "" Then
                                 WriteLogFile("Importierte Profile suchen")
                                 If My.Computer.Registry.CurrentUser.OpenSubKey("Software\SOLIDWORKS\" & SOLIDWORKSVersion, False) Is Nothing Then
                                     WriteLogFile("SubKey Software\SOLIDWORKS\" & SOLIDWORKSVersion & " nicht  vorhanden")
@@ -121,7 +121,7 @@ Partial Public Class frmMain
                                     Exit Sub
                                 End If
                             Else
-                                ' With a ProfilImport value set, the passed Toolbox is not
+                                ' With a profile file (Path) set, the passed Toolbox is not
                                 ' applied. The value already under the user's key is written back
                                 ' instead.
                                 WriteLogFile("Toolbox Pfad anpassen")
@@ -147,7 +147,7 @@ Partial Public Class frmMain
                 End If
             End If
         Else
-            ' Without profile handling, the path is written regardless of any add-in entry.
+            ' Without profile handling, the path is written regardless of any registry profile.
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SOLIDWORKS\" & SOLIDWORKSVersion & "\User Macro\Directory", "Toolbox", Toolbox)
             WriteLogFile(Toolbox & "-Pfad setzen.")
             Try

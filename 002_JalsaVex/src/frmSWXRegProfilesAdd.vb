@@ -28,9 +28,9 @@ Public Class frmSWXRegProfilesAdd
             Exit Sub
         End If
 
-        ' A version text containing both "64" and "32" takes the 32-bit branch. Text with neither
-        ' leaves the controls as they were.
-        If cboSolidworksVersion.Text.Contains("64") AndAlso Not cboSolidworksVersion.Text.Contains("32") Then
+        ' A version text containing "32" takes the 32-bit branch; any other, also one that names
+        ' no bitness (SWXSettings.Version, ComposerVersion), the 64-bit one.
+        If Not cboSolidworksVersion.Text.Contains("32") Then
             txtPathRegprofil.Enabled = True
             btnPathRegprofil.Enabled = True
             chkDeleteProfile.Enabled = True
