@@ -66,6 +66,18 @@ Module Common
         JalsaVex.My.MyProject.Forms.frmMain = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Waits (30 s at most) for the CAD stand-in's start record, the file "&lt;its exe&gt;.log", and
+    ''' returns it: "&lt;pid&gt; &lt;arguments&gt;".
+    ''' </summary>
+    Public Function StartRecord(log As String) As String
+        Dim until = Date.Now.AddSeconds(30)
+        While Not IO.File.Exists(log) AndAlso Date.Now < until
+            Threading.Thread.Sleep(100)
+        End While
+        Return IO.File.ReadAllText(log)
+    End Function
+
     ''' <summary>Empties the main program's keys (MainRegpath and its siblings) in both hives.</summary>
     Public Sub ResetProgramRegistry()
         Dim vendor = IO.Path.GetDirectoryName(JalsaVex.MainRegpath.Replace("\", "/"))

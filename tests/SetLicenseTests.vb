@@ -58,12 +58,7 @@ Public Class SetLicenseTests
             Dim main As JalsaVex.frmMain = Nothing
             Answering(Sub() main = OpenMainWindow())
             Dim started = Threading.Tasks.Task.Run(Sub() main.Call_SetLicense())
-            Dim log = IO.Path.Combine(dir, "swsmw.exe.log")
-            Dim until = Date.Now.AddSeconds(30)
-            While Not IO.File.Exists(log) AndAlso Date.Now < until
-                Threading.Thread.Sleep(100)
-            End While
-            Dim line = IO.File.ReadAllText(log).TrimEnd()
+            Dim line = StartRecord(IO.Path.Combine(dir, "swsmw.exe.log")).TrimEnd()
             Process.GetProcessById(CInt(line.Split(" "c)(0))).Kill()
             Assert.True(started.Wait(30000))
             Assert.Equal(JalsaVex.MainRegpath, line.Split({",SWSMW,"}, StringSplitOptions.None)(1))

@@ -257,12 +257,7 @@ Public Class StartTests
 
     ''' <summary>Waits for the stand-in's start record and returns its process id (killed at the end).</summary>
     Private Function Started(name As String) As Integer
-        Dim log = Path.Combine(dir, name & ".log")
-        Dim until = Date.Now.AddSeconds(30)
-        While Not File.Exists(log) AndAlso Date.Now < until
-            Threading.Thread.Sleep(100)
-        End While
-        Dim pid = CInt(File.ReadAllText(log).Split(" "c)(0))
+        Dim pid = CInt(StartRecord(Path.Combine(dir, name & ".log")).Split(" "c)(0))
         pids.Add(pid)
         Return pid
     End Function
