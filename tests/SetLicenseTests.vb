@@ -70,6 +70,30 @@ Public Class SetLicenseTests
     End Sub
 
     <Fact>
+    Public Sub TheToolStartedByTheMainProgramWithAKeyStoredGetsPastItsKeyCheck()
+        ' The real tool and the licence library stand-in beside it, in the tests' folder.
+        Registry.SetValue("HKEY_LOCAL_MACHINE\" & JalsaVex.MainRegpath, "Pfad", AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
+        Registry.SetValue("HKEY_LOCAL_MACHINE\" & JalsaVex.MainRegpath, "Serial", "STORED-KEY-1")
+        Registry.SetValue("HKEY_LOCAL_MACHINE\" & CadKey, "Solidworks", Serial)
+        MonoRuntime.MonoRegistry.Sync()
+        Try
+            Dim main As JalsaVex.frmMain = Nothing
+            Answering(Sub() main = OpenMainWindow())
+            Dim started = Threading.Tasks.Task.Run(Sub() main.Call_SetLicense())
+            ' Ended with DllNotFoundException within a second or two when the library was not found.
+            Assert.False(started.Wait(8000))
+            ' Mono names the tool's process mono-sgen: it is found by its command line.
+            For Each p In Process.GetProcessesByName("mono-sgen")
+                If IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("swsmw.exe") Then p.Kill()
+            Next
+            Assert.True(started.Wait(30000))
+        Finally
+            CloseMainWindow()
+            ResetProgramRegistry()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SerialIsCopiedFromTheCadKey()
         Registry.SetValue("HKEY_LOCAL_MACHINE\" & CadKey, "Solidworks", Serial)
         Dim dlg As LicenseInput = Nothing

@@ -18,8 +18,9 @@ Partial Public Class frmMain
         cmdLine = SecLib.RegValue(RegistryHive.LocalMachine, Globale_Funktionen_Variablen.MainRegpath, "Pfad", cmdTemp)
 
         ' The suffix is always appended, so the length check below always passes; whether
-        ' swsmw.exe is started depends on File.Exists alone.
-        cmdLine &= "\swsmw.exe"
+        ' swsmw.exe is started depends on File.Exists alone. Joined with the system's separator,
+        ' so that Mono finds the tool's folder, and the licence library beside it.
+        cmdLine &= Path.DirectorySeparatorChar & "swsmw.exe"
 
         If Len(cmdLine) > 0 AndAlso File.Exists(cmdLine) Then
 
