@@ -243,6 +243,25 @@ Public Class OptionListsTests
     End Sub
 
     <Fact>
+    Public Sub AFileDroppedOnARowLeavesEachList()
+        For Each laden In {"LoadOptionsMaxxDBParameter", "LoadOptionsDatenbankenZuruecksetzen", "LoadOptionsSWXRegprofile", "LoadOptionsProfilzuordnung", "LoadOrdnerZuruecksetzen", "LoadOptionsZusatzprogramme", "LoadZusatzanwendungenZuordnung"}
+            Rufe(laden)
+        Next
+        For Each grid In {Opt_MaxxDBParameter.dgvMaxxDBParameter, Opt_DatenbankenZuruecksetzen.dgvResetDatabases, Opt_SWX_Regprofile.dgvRegprofile, Opt_Profilzuordnung.dgvProfilzuordnung,
+                          Opt_OrdnerZuruecksetzen.dgvResetFolder, Opt_Zusatzprogramme.dgvZusatzprogramme, Opt_Zusatzanwendungen.dgvZusatzanwendungen}
+            grid.Rows.Add({"", "A"})
+            grid.Rows.Add({"", "B"})
+            ' A file from outside dropped onto the second row, as the window system hands it: enter, then drop.
+            Dim ziel = grid.PointToScreen(New Point(grid.RowHeadersWidth + 5, grid.ColumnHeadersHeight + grid.Rows(0).Height + 5))
+            Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, {"/tmp/plan.txt"}), 0, ziel.X, ziel.Y, DragDropEffects.All, DragDropEffects.None)
+            For Each ereignis In {"OnDragEnter", "OnDragDrop"}
+                GetType(Control).GetMethod(ereignis, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {e})
+            Next
+            Assert.Equal({"A", "B"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub TheAddInAssignmentNodeOpensItsPage()
         Opt_Versionen = New ctlSWXVersions
         Opt_Datenbanken = New ctlDatabases With {.Visible = True}

@@ -93,7 +93,7 @@ Public Class Zusatzprogramme
      End Sub
 
     Private Sub DGV_Zusatzprogramme_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles dgvZusatzprogramme.DragEnter
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(GetType(DataGridViewRow)) Then e.Effect = DragDropEffects.Move
     End Sub
 
     Private Sub DGV_Zusatzprogramme_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvZusatzprogramme.MouseMove

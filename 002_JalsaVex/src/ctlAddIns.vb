@@ -79,7 +79,7 @@ Public Class ctlAddIns
 
 
     Private Sub DGV_Zusatzanwendungen_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles dgvZusatzanwendungen.DragEnter
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(GetType(DataGridViewRow)) Then e.Effect = DragDropEffects.Move
     End Sub
 
     Private Sub DGV_Zusatzanwendungen_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles dgvZusatzanwendungen.MouseMove

@@ -99,7 +99,7 @@ Public Class ctlDatabasesReset
     End Sub
 
     Private Sub DGV_DatenbankenZuruecksetzen_DragEnter(sender As Object, e As DragEventArgs) Handles dgvResetDatabases.DragEnter
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(GetType(DataGridViewRow)) Then e.Effect = DragDropEffects.Move
     End Sub
 
     Private Sub DGV_DatenbankenZuruecksetzen_MouseMove(sender As Object, e As MouseEventArgs) Handles dgvResetDatabases.MouseMove

@@ -43,7 +43,7 @@ Public Class ctlFolderReset
     End Sub
 
     Private Sub DGV_OrdnerZuruecksetzen_DragEnter(sender As Object, e As DragEventArgs) Handles dgvResetFolder.DragEnter
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(GetType(DataGridViewRow)) Then e.Effect = DragDropEffects.Move
     End Sub
 
     Private Sub DGV_OrdnerZuruecksetzen_MouseMove(sender As Object, e As MouseEventArgs) Handles dgvResetFolder.MouseMove

@@ -44,7 +44,7 @@ Public Class ctlMaxxDB
 
     Private Sub DGV_MaxxDBParameter_DragEnter(ByVal sender As Object, _
        ByVal e As System.Windows.Forms.DragEventArgs) Handles dgvMaxxDBParameter.DragEnter
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(GetType(DataGridViewRow)) Then e.Effect = DragDropEffects.Move
     End Sub
 
     Private Sub DGV_MaxxDBParameter_MouseMove(ByVal sender As System.Object, _

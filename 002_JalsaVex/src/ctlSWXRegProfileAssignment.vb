@@ -95,7 +95,7 @@ Public Class ctlSWXRegProfileAssignment
     End Sub
 
     Private Sub DGV_Profilzuordnung_DragEnter(sender As Object, e As DragEventArgs) Handles dgvProfilzuordnung.DragEnter
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(GetType(DataGridViewRow)) Then e.Effect = DragDropEffects.Move
     End Sub
 
     Private Sub DGV_Profilzuordnung_MouseMove(sender As Object, e As MouseEventArgs) Handles dgvProfilzuordnung.MouseMove

@@ -63,7 +63,7 @@ Public Class ctlSWXRegProfiles
 
 
     Private Sub DGV_Regprofile_DragEnter(sender As Object, e As DragEventArgs) Handles dgvRegprofile.DragEnter
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(GetType(DataGridViewRow)) Then e.Effect = DragDropEffects.Move
     End Sub
 
     Private Sub DGV_Regprofile_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles dgvRegprofile.MouseMove
