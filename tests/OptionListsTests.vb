@@ -97,6 +97,16 @@ Public Class OptionListsTests
         Dim d0 = New Settings().DatabaseResetInstances.Single()
         Assert.Equal({"Demo neu", "Konfigurationsmanagement", IO.Path.Combine(tmp, "sql"), IO.Path.Combine(tmp, "datenvorlage"), "MSSQL$TEST", "SQL Agent TEST"},
                      {d0.Name, d0.Database, d0.SQLDataPath, d0.DataCopyPath, d0.SQLServerService, d0.SQLServerAgentService})
+        ' A row naming services of no known instance, edited after one that names them, shows none.
+        grid.Rows.Add({"", "Alt", "Konfigurationsmanagement", "", "", "", "", "MSSQL$ALT", "SQLAgent$ALT"})
+        Dim dienste As String() = Nothing
+        Klick(grid, 0, 1, Sub()
+                              With JalsaVex.My.MyProject.Forms.frmDatabasesResetAdd
+                                  dienste = {.cboSQLServerService.Text, .cboSQLServerAgentService.Text}
+                                  .btnCancel.PerformClick()
+                              End With
+                          End Sub)
+        Assert.Equal({"", ""}, dienste)
         Assert.Contains("Demo neu", HauptFenster().FLP_DatenbankenZuruecksetzen_CONTROLS.Controls.OfType(Of CheckBox).Select(Function(c) c.Text))
     End Sub
 

@@ -52,8 +52,10 @@ Public Class ctlDatabasesReset
                 dgvResetDatabases.Rows(e.RowIndex).Cells(e.ColumnIndex + 1).Value
 
             ' A stored service matches an instance by Name or Displayname. The combo shows the
-            ' Displayname, or DisplaynameAgent for the agent. With no match, the combo keeps its
-            ' earlier text.
+            ' Displayname, or DisplaynameAgent for the agent. With no match, the combo stays
+            ' empty.
+            frmDatabasesResetAdd.cboSQLServerService.Text = Nothing
+            frmDatabasesResetAdd.cboSQLServerAgentService.Text = Nothing
             For Dienste = 0 To sessionSettings.ServiceInstances.Count - 1
 
                 If dgvResetDatabases.Rows(e.RowIndex).Cells(e.ColumnIndex + 7).Value =
