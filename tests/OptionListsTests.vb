@@ -272,6 +272,27 @@ Public Class OptionListsTests
     End Sub
 
     <Fact>
+    Public Sub AStartupAddInRowIsDeletedThroughItsMenu()
+        Dim seite As New ctlStartupAddins
+        Using f As New Form
+            f.Controls.Add(seite)
+            f.Show()
+            Dim grid = seite.dgvAddinsStartup
+            grid.Columns.Add("Name", "Name")
+            grid.Rows.Add("A")
+            grid.Rows.Add("B")
+            ' Right button down and up on the second row, handed to the grid as the window system hands them.
+            Dim punkt = (grid.ColumnHeadersHeight + grid.Rows(0).Height + 5) << 16 Or (grid.RowHeadersWidth + 5)
+            For Each taste In {&H204, &H205}
+                GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {System.Windows.Forms.Message.Create(grid.Handle, taste, New IntPtr(2), New IntPtr(punkt))})
+            Next
+            Assert.True(seite.ContextMenuStrip1.Visible)
+            seite.ZeileLöschenToolStripMenuItem.PerformClick()
+            Assert.Equal({"A"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheAddInAssignmentNodeOpensItsPage()
         Opt_Versionen = New ctlSWXVersions
         Opt_Datenbanken = New ctlDatabases With {.Visible = True}

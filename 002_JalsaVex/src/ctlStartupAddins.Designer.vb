@@ -50,6 +50,7 @@ Partial Class ctlStartupAddins
         Me.dgvAddinsStartup.AllowUserToAddRows = False
         Me.dgvAddinsStartup.AllowUserToResizeRows = False
         Me.dgvAddinsStartup.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.dgvAddinsStartup.ContextMenuStrip = Me.ContextMenuStrip1
         Me.dgvAddinsStartup.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgvAddinsStartup.Location = New System.Drawing.Point(3, 17)
         Me.dgvAddinsStartup.MultiSelect = False
