@@ -61,7 +61,7 @@ Public Class ctlAddIns
             Dim cnt = frmSWXAddInsAssignmentAdd.FLP_Zusatzanwendungen_Controls.Controls.OfType(Of CheckBox).Count
             ' Column 1 holds the database text; the checkboxes map in control order to columns 2
             ' onward, so the first checkbox reads column 2.
-            For i = 2 To cnt
+            For i = 2 To cnt + 1
                 For Each chk In frmSWXAddInsAssignmentAdd.FLP_Zusatzanwendungen_Controls.Controls.OfType(Of CheckBox)
                     chk.Checked = dgvZusatzanwendungen.Rows(e.RowIndex).Cells(e.ColumnIndex + i).Value
                     i = i + 1

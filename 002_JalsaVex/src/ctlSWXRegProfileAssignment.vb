@@ -44,7 +44,7 @@ Public Class ctlSWXRegProfileAssignment
 
         tempreg = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\~CUSTOMER~DATABASES")
         zaehler = 0
-        If (My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\~CUSTOMER~DATABASES", False) IsNot Nothing) Then
+        If (tempreg IsNot Nothing) Then
             ' Only the count of matching names is used, so the values must be named ~DATABASE1 to
             ' ~DATABASEn with no gaps. The customer entries end up above the fixed ones in reverse
             ' order, for example CUST_3, CUST_2, CUST_1.
@@ -53,6 +53,7 @@ Public Class ctlSWXRegProfileAssignment
                     zaehler = zaehler + 1
                 End If
             Next
+            tempreg.Close()
             For i As Integer = 0 To (zaehler - 1)
                 frmSWXRegProfileAssignmentAdd.cboDatabase.Items.Insert(0, "CUST_" & My.Computer.Registry.GetValue(RegpathHKLM & "\~CUSTOMER~DATABASES", "~DATABASE" & (i + 1) & "", Nothing))
             Next
@@ -60,13 +61,14 @@ Public Class ctlSWXRegProfileAssignment
 
         tempreg = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\~PROFILES~")
         zaehler = 0
-        If (My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\~PROFILES~", False) IsNot Nothing) Then
+        frmSWXRegProfileAssignmentAdd.cboProfile.Items.Clear()
+        If (tempreg IsNot Nothing) Then
             For Each valname As String In tempreg.GetValueNames
                 If valname.Contains("PROFILE") Then
                     zaehler = zaehler + 1
                 End If
             Next
-            frmSWXRegProfileAssignmentAdd.cboProfile.Items.Clear()
+            tempreg.Close()
             For i As Integer = 0 To (zaehler - 1)
                 frmSWXRegProfileAssignmentAdd.cboProfile.Items.Add(My.Computer.Registry.GetValue(RegpathHKLM & "\~PROFILES~", "PROFILE" & (i + 1), Nothing))
             Next
