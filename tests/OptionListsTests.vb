@@ -189,9 +189,13 @@ Public Class OptionListsTests
         Dim shown As List(Of String) = Nothing
         Klick(grid, -1, -1, Sub()
                                 shown = Answering(Sub() OrdnerFuellen("Profil", "profil", "ziel2"))
+                                ' Also when the two differ in case and by a trailing backslash, as Windows takes them.
+                                Environment.SetEnvironmentVariable("userprofile", IO.Path.Combine(tmp, "PROFIL"))
+                                shown.AddRange(Answering(Sub() OrdnerFuellen("Profil", "profil\", "ziel2")))
                                 JalsaVex.My.MyProject.Forms.frmFolderResetAdd.btnCancel.PerformClick()
                             End Sub)
-        Assert.StartsWith("Protected folder", shown.Single())
+        Assert.Equal(2, shown.Count)
+        Assert.All(shown, Sub(s) Assert.StartsWith("Protected folder", s))
         Assert.Equal(1, grid.RowCount)
         Assert.Contains("Vorlagen neu", HauptFenster().FLP_Ordner_Controls.Controls.OfType(Of CheckBox).Select(Function(c) c.Text))
     End Sub

@@ -29,12 +29,14 @@ Public Class frmFolderResetAdd
         If Not bool Then Exit Sub
 
         ' The folder must exist before the protected test, which compares the entered text after
-        ' environment variable expansion.
+        ' environment variable expansion, as Windows compares folders: in any case, with or
+        ' without a trailing backslash.
+        Dim Ordner = Function(Pfad As String) CStr(ChangeEnvVar(Pfad)).TrimEnd("\"c).ToLower
         bool = CheckFolder(txtPathSource.Text)
         'Überprüfung, ob Verzeichnis existiert
         If bool Then
             'Schutz für Laufwerke und wichtige Verzeichnisse
-            If (txtPathSource.Text = "C:\" OrElse txtPathSource.Text = "C:") Or ChangeEnvVar(txtPathSource.Text) = ChangeEnvVar("%userprofile%") Or ChangeEnvVar(txtPathSource.Text) = ChangeEnvVar("%localappdata%") Or ChangeEnvVar(txtPathSource.Text) = ChangeEnvVar("%appdata%") Or ChangeEnvVar(txtPathSource.Text) = ChangeEnvVar("%allusersprofile%") Or ChangeEnvVar(txtPathSource.Text) = ChangeEnvVar("%programdata%") Then
+            If (Ordner(txtPathSource.Text) = Ordner("C:\") OrElse Ordner(txtPathSource.Text) = Ordner("C:")) Or Ordner(txtPathSource.Text) = Ordner("%userprofile%") Or Ordner(txtPathSource.Text) = Ordner("%localappdata%") Or Ordner(txtPathSource.Text) = Ordner("%appdata%") Or Ordner(txtPathSource.Text) = Ordner("%allusersprofile%") Or Ordner(txtPathSource.Text) = Ordner("%programdata%") Then
                 'Dialog
                 MsgBox("Protected folder " & txtPathSource.Text & " cannot be used as source!" & Msg("MsgBox_Title_Warning"))
                 txtPathSource.Focus()
@@ -49,7 +51,7 @@ Public Class frmFolderResetAdd
         'Überprüfung, ob Verzeichnis existiert
         If bool Then
             'Schutz für Laufwerke und wichtige Verzeichnisse
-            If (txtPathTarget.Text = "C:\" OrElse txtPathTarget.Text = "C:") Or ChangeEnvVar(txtPathTarget.Text) = ChangeEnvVar("%userprofile%") Or ChangeEnvVar(txtPathTarget.Text) = ChangeEnvVar("%localappdata%") Or ChangeEnvVar(txtPathTarget.Text) = ChangeEnvVar("%appdata%") Or ChangeEnvVar(txtPathTarget.Text) = ChangeEnvVar("%allusersprofile%") Or ChangeEnvVar(txtPathTarget.Text) = ChangeEnvVar("%programdata%") Then
+            If (Ordner(txtPathTarget.Text) = Ordner("C:\") OrElse Ordner(txtPathTarget.Text) = Ordner("C:")) Or Ordner(txtPathTarget.Text) = Ordner("%userprofile%") Or Ordner(txtPathTarget.Text) = Ordner("%localappdata%") Or Ordner(txtPathTarget.Text) = Ordner("%appdata%") Or Ordner(txtPathTarget.Text) = Ordner("%allusersprofile%") Or Ordner(txtPathTarget.Text) = Ordner("%programdata%") Then
                 'Dialog
                 MsgBox("Protected folder " & txtPathTarget.Text & " cannot be used as destination!" & Msg("MsgBox_Title_Warning"))
                 txtPathTarget.Focus()
