@@ -98,6 +98,37 @@ Public Class OptionListsTests
         Assert.Equal({"Demo neu", "Konfigurationsmanagement", IO.Path.Combine(tmp, "sql"), IO.Path.Combine(tmp, "datenvorlage"), "MSSQL$TEST", "SQL Agent TEST"},
                      {d0.Name, d0.Database, d0.SQLDataPath, d0.DataCopyPath, d0.SQLServerService, d0.SQLServerAgentService})
         Assert.Contains("Demo neu", HauptFenster().FLP_DatenbankenZuruecksetzen_CONTROLS.Controls.OfType(Of CheckBox).Select(Function(c) c.Text))
+        ' The instance list leaves out the system databases; a copy template folder chosen through
+        ' the folder dialog stays a folder, and the data copy template is made as its subfolder.
+        For Each f In {"master.mdf", "tempdb.mdf", "Verkauf.mdf"}
+            IO.File.WriteAllText(IO.Path.Combine(tmp, "sql", f), "")
+        Next
+        Dim namen As String() = Nothing
+        Klick(grid, -1, -1, Sub()
+                                With JalsaVex.My.MyProject.Forms.frmDatabasesResetAdd
+                                    .cboSQLServerService.Text = "MSSQL$TEST"
+                                    .txtSQLServerDataPath.Text = IO.Path.Combine(tmp, "sql")
+                                    .cboDatabase.Text = "Artificial Intelligence"
+                                    namen = .cboName.Items.Cast(Of String).ToArray()
+                                    .cboDatabase.Text = "Konfigurationsmanagement"
+                                    .cboName.Text = "Kopie"
+                                    .txtDataPath.Text = IO.Path.Combine(tmp, "daten")
+                                    .txtSQLServerDataSourcePath.Text = IO.Path.Combine(tmp, "sqlvorlage")
+                                    Dim ok As New Timer With {.Interval = 50}
+                                    AddHandler ok.Tick, Sub()
+                                                            Dim d = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso x IsNot JalsaVex.My.MyProject.Forms.frmDatabasesResetAdd)
+                                                            If d IsNot Nothing Then ok.Stop() : d.AcceptButton.PerformClick()
+                                                        End Sub
+                                    ok.Start()
+                                    ClickButton(.B_SELPATH_SQLServerData_Kopiervorlage)
+                                    ok.Dispose()
+                                    Answering(Sub() .btnSave.PerformClick(), DialogResult.Yes)
+                                End With
+                            End Sub)
+        Assert.Equal({"Verkauf"}, namen)
+        Assert.Equal({IO.Path.Combine(tmp, "sqlvorlage"), IO.Path.Combine(tmp, "sqlvorlage") & "\Kopie"}, {grid.Item(4, 1).Value, grid.Item(6, 1).Value})
+        Assert.True(IO.Directory.Exists(IO.Path.Combine(tmp, "sqlvorlage", "Kopie")))
+        Assert.False(IO.Directory.Exists(IO.Path.Combine(tmp, "sqlvorlage", "Kopie.bak")))
     End Sub
 
     <Fact>

@@ -14,13 +14,14 @@ Public Class frmDatabasesResetAdd
         ' In VB a string compared with Nothing is compared with "", so this tests for a non-empty
         ' path.
         If txtSQLServerDataSourcePath.Text <> Nothing Then
-            ' File names are only appended when the chosen folder does not already contain the
-            ' instance name, ignoring case. For example, folder X with name DB1 gives X\DB1.bak
-            ' and X\DB1.txt. An empty name is contained in every path, so nothing is appended.
+            ' The fields hold folders, as the save and the reset take them. When the chosen folder
+            ' does not already contain the instance name, ignoring case, it stays the SQL copy
+            ' template (the save looks for <name>.bak in it) and its subfolder named after the
+            ' instance becomes the data copy template: folder X with name DB1 gives X and X\DB1.
+            ' An empty name is contained in every path, so nothing is appended.
             If Not txtSQLServerDataSourcePath.Text.ToLower.Contains(cboName.Text.ToLower) Then
                 Dim Pfad As String = txtSQLServerDataSourcePath.Text
-                txtSQLServerDataSourcePath.Text = Pfad & "\" & cboName.Text & ".bak"
-                txtDataSourcePath.Text = Pfad & "\" & cboName.Text & ".txt"
+                txtDataSourcePath.Text = Pfad & "\" & cboName.Text
             End If
         End If
 
@@ -163,7 +164,7 @@ Public Class frmDatabasesResetAdd
                 Try
                     Dim di As New IO.DirectoryInfo(txtSQLServerDataPath.Text)
                     For Each aFile As IO.FileInfo In di.GetFiles("*.mdf")
-                        If aFile.Name <> "L_DATABASENAME" AndAlso aFile.Name <> "master" AndAlso aFile.Name <> "tempdb" AndAlso aFile.Name <> "MSDB" Then
+                        If IO.Path.GetFileNameWithoutExtension(aFile.Name) <> "L_DATABASENAME" AndAlso IO.Path.GetFileNameWithoutExtension(aFile.Name) <> "master" AndAlso IO.Path.GetFileNameWithoutExtension(aFile.Name) <> "tempdb" AndAlso IO.Path.GetFileNameWithoutExtension(aFile.Name) <> "MSDB" Then
                             ' The extension is stripped from the file name, so "Sales.mdf" becomes
                             ' "Sales".
                             Dim Name As String = aFile.Name.Replace(aFile.Extension, "")
