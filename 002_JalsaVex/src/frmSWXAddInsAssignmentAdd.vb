@@ -33,21 +33,22 @@ Public Class frmSWXAddInsAssignmentAdd
                     End If
                 Next
                 ' The row is "anzeige", then the database, then the check state of each panel check
-                ' box in panel order. A ";" inside any value splits into extra cells.
-                myrowinhalt = "anzeige" & ";" & cboDatenbank.Text
+                ' box in panel order. The cells are joined by vbNullChar, which no name holds, so a
+                ' ";" in a database name stays in its cell.
+                myrowinhalt = "anzeige" & vbNullChar & cboDatenbank.Text
                 For Each tbox As Object In FLP_Zusatzanwendungen_Controls.Controls
-                    myrowinhalt &= ";" & tbox.Checked
+                    myrowinhalt &= vbNullChar & tbox.Checked
                 Next
 
-                splitData = Split(myrowinhalt, ";")
+                splitData = Split(myrowinhalt, vbNullChar)
 
                 Opt_Zusatzanwendungen.dgvZusatzanwendungen.Rows.Add(splitData)
             ElseIf Funktion = Beschriftungen.Msg("Geändert") Then
-                myrowinhalt = "anzeige" & ";" & cboDatenbank.Text
+                myrowinhalt = "anzeige" & vbNullChar & cboDatenbank.Text
                 For Each tbox As Object In FLP_Zusatzanwendungen_Controls.Controls
-                    myrowinhalt &= ";" & tbox.Checked
+                    myrowinhalt &= vbNullChar & tbox.Checked
                 Next
-                rowdata = Split(myrowinhalt, ";") 'Splitten, damit er in das Grid eingefügt werden kann
+                rowdata = Split(myrowinhalt, vbNullChar) 'Splitten, damit er in das Grid eingefügt werden kann
                 
             End If
             Me.Close()
