@@ -39,7 +39,8 @@ Public Class ctlGeneral
 
 
         Dim objOpenFileDialog As New OpenFileDialog 'Klasse öffnen
-        Dim strFileContent As String
+        ' Empty until the file is read, so a file that can't be read is refused below.
+        Dim strFileContent As String = ""
         Dim objFilePath As String
 
         With objOpenFileDialog
