@@ -108,6 +108,37 @@ Public Class OptionListsTests
                           End Sub)
         Assert.Equal({"", ""}, dienste)
         Assert.Contains("Demo neu", HauptFenster().FLP_DatenbankenZuruecksetzen_CONTROLS.Controls.OfType(Of CheckBox).Select(Function(c) c.Text))
+        ' The instance list leaves out the system databases; a copy template folder chosen through
+        ' the folder dialog stays a folder, and the data copy template is made as its subfolder.
+        For Each f In {"master.mdf", "tempdb.mdf", "Verkauf.mdf"}
+            IO.File.WriteAllText(IO.Path.Combine(tmp, "sql", f), "")
+        Next
+        Dim namen As String() = Nothing
+        Klick(grid, -1, -1, Sub()
+                                With JalsaVex.My.MyProject.Forms.frmDatabasesResetAdd
+                                    .cboSQLServerService.Text = "MSSQL$TEST"
+                                    .txtSQLServerDataPath.Text = IO.Path.Combine(tmp, "sql")
+                                    .cboDatabase.Text = "Artificial Intelligence"
+                                    namen = .cboName.Items.Cast(Of String).ToArray()
+                                    .cboDatabase.Text = "Konfigurationsmanagement"
+                                    .cboName.Text = "Kopie"
+                                    .txtDataPath.Text = IO.Path.Combine(tmp, "daten")
+                                    .txtSQLServerDataSourcePath.Text = IO.Path.Combine(tmp, "sqlvorlage")
+                                    Dim ok As New Timer With {.Interval = 50}
+                                    AddHandler ok.Tick, Sub()
+                                                            Dim d = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso x IsNot JalsaVex.My.MyProject.Forms.frmDatabasesResetAdd)
+                                                            If d IsNot Nothing Then ok.Stop() : d.AcceptButton.PerformClick()
+                                                        End Sub
+                                    ok.Start()
+                                    ClickButton(.B_SELPATH_SQLServerData_Kopiervorlage)
+                                    ok.Dispose()
+                                    Answering(Sub() .btnSave.PerformClick(), DialogResult.Yes)
+                                End With
+                            End Sub)
+        Assert.Equal({"Verkauf"}, namen)
+        Assert.Equal({IO.Path.Combine(tmp, "sqlvorlage"), IO.Path.Combine(tmp, "sqlvorlage") & "\Kopie"}, {grid.Item(4, 1).Value, grid.Item(6, 1).Value})
+        Assert.True(IO.Directory.Exists(IO.Path.Combine(tmp, "sqlvorlage", "Kopie")))
+        Assert.False(IO.Directory.Exists(IO.Path.Combine(tmp, "sqlvorlage", "Kopie.bak")))
     End Sub
 
     <Fact>
@@ -199,9 +230,13 @@ Public Class OptionListsTests
         Dim shown As List(Of String) = Nothing
         Klick(grid, -1, -1, Sub()
                                 shown = Answering(Sub() OrdnerFuellen("Profil", "profil", "ziel2"))
+                                ' Also when the two differ in case and by a trailing backslash, as Windows takes them.
+                                Environment.SetEnvironmentVariable("userprofile", IO.Path.Combine(tmp, "PROFIL"))
+                                shown.AddRange(Answering(Sub() OrdnerFuellen("Profil", "profil\", "ziel2")))
                                 JalsaVex.My.MyProject.Forms.frmFolderResetAdd.btnCancel.PerformClick()
                             End Sub)
-        Assert.StartsWith("Protected folder", shown.Single())
+        Assert.Equal(2, shown.Count)
+        Assert.All(shown, Sub(s) Assert.StartsWith("Protected folder", s))
         Assert.Equal(1, grid.RowCount)
         Assert.Contains("Vorlagen neu", HauptFenster().FLP_Ordner_Controls.Controls.OfType(Of CheckBox).Select(Function(c) c.Text))
     End Sub
