@@ -59,6 +59,10 @@ Public Class OptionListsTests
         Neu()
         Rufe("LoadOptionsMaxxDBParameter")
         Assert.Equal("Halle", Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(1, 0).Value)
+        ' The SQL user shows under its own header; the password is kept in the row, not shown.
+        Dim spalten = Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns
+        Assert.Equal({CStr(Msg("SQL User:")), "sa", "admin"}, {spalten(5).HeaderText, Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(5, 0).Value, Opt_MaxxDBParameter.dgvMaxxDBParameter.Item(6, 0).Value})
+        Assert.False(spalten(6).Visible)
         ' A saved name again, and an empty name, are refused with a message each.
         Dim shown As New List(Of String)
         Klick(Opt_MaxxDBParameter.dgvMaxxDBParameter, -1, -1, Sub()

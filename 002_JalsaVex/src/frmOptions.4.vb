@@ -306,13 +306,15 @@ Partial Public Class frmOptions
         Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(3).Width = 80
         Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(3).ReadOnly = True
 
-        Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(4).Name = CStr(Msg("Sprache"))
+        Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(4).Name = CStr(Msg("SQL User:"))
         Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(4).Width = 65
         Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(4).ReadOnly = True
 
-        Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(5).Name = CStr(Msg("Server"))
+        ' The password stays in the row for editing and saving, but is not shown in the list.
+        Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(5).Name = CStr(Msg("SQL Pass:"))
         Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(5).Width = 65
         Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(5).ReadOnly = True
+        Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(5).Visible = False
 
         Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(6).Name = CStr(Msg("Lizenziert"))
         Opt_MaxxDBParameter.dgvMaxxDBParameter.Columns(6).Width = 110
