@@ -120,7 +120,7 @@ Partial Public Class frmOptions
                     End If
                 End If
 
-                rows.Cells(Msg("Anzumeldende_Zusatzanwendungen")).Value = user
+                rows.Cells(CStr(Msg("Benutzer"))).Value = user
                 For Each itm In AddInList
                     Try
                         ' A missing registry value reads as False. Any exception, such as a cell
