@@ -240,14 +240,15 @@ Partial Public Class frmOptions
         Dim Regcontent As String
 
         'Suche nach dem Pfad und erstelle ggf. nicht existente Pfade
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath, True) Is Nothing Then
-            Try
+        ' Without write access opening the key throws, which ends here as a missing key does.
+        Try
+            If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath, True) Is Nothing Then
                 My.Computer.Registry.LocalMachine.CreateSubKey(MainRegpath)
-            Catch ex As Exception
-                MsgBox(msg(84 << 7) & Delimiter & msg(351 Xor 604), MsgBoxStyle.Information)
-                Exit Sub
-            End Try
-        End If
+            End If
+        Catch ex As Exception
+            MsgBox(msg(84 << 7) & Delimiter & msg(351 Xor 604), MsgBoxStyle.Information)
+            Exit Sub
+        End Try
 
         'Suche nach dem Windows Uninstaller
         If My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Uninstall", False) IsNot Nothing Then
@@ -257,7 +258,7 @@ Partial Public Class frmOptions
         End If
         'Suche nach dem Windows Uninstaller -> Ende
         'Suche nach dem Registryinhalt
-        If My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Uninstall\PDM-Explorer-AddIns_is1", True) IsNot Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Uninstall\PDM-Explorer-AddIns_is1", False) IsNot Nothing Then
             Sichern = RegpathHKLM
         End If
 
@@ -353,7 +354,7 @@ Partial Public Class frmOptions
             End Try
         End If
 
-        If My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Uninstall\PDM-Explorer-AddIns_is1", True) IsNot Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Uninstall\PDM-Explorer-AddIns_is1", False) IsNot Nothing Then
 
             Try
                 My.Computer.Registry.LocalMachine.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Uninstall\PDM-Explorer-AddIns_is1")
@@ -362,7 +363,7 @@ Partial Public Class frmOptions
             End Try
         End If
 
-        If My.Computer.Registry.CurrentUser.OpenSubKey(MainRegpath, False) IsNot Nothing Then
+        If My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Uninstall\PDM-Explorer-AddIns_is1", False) IsNot Nothing Then
             Try
                 My.Computer.Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Uninstall\PDM-Explorer-AddIns_is1")
             Catch ex As Exception
