@@ -59,4 +59,10 @@ Public Class ToolTests
         Assert.Equal(2, ServiceStartStop("MSSQL$TEST", "2"))
     End Sub
 
+    <Fact>
+    Public Sub AServiceNotYetInstalledGoesToTheAdminToolForItsInstallByTheNameGiven()
+        ServiceStartStop("NEU$TEST", "Install")
+        Assert.EndsWith("NEU$TEST " & Msg("KW_wird_installiert"), CStr(JalsaVex.My.MyProject.Forms.frmProgress.lstFortschritt.Items.Cast(Of Object).Last()))
+    End Sub
+
 End Class

@@ -184,17 +184,18 @@ Module Funktionen
 
         Dim ServiceControllerTest As New ServiceProcess.ServiceController(servicename)
 
-        ' The elevated helper runs for a start, and otherwise only when the status name is anything
-        ' other than "Stopped": stopping a stopped service only advances the progress count.
-        If action = "Start" OrElse Not ServiceControllerTest.Status.ToString = "Stopped" Then
-            frmProgress.FortschrittAnzeige(ServiceControllerTest.DisplayName & " " & displayTextStart)
+        ' The elevated helper runs for a start or an install, and otherwise only when the status name
+        ' is anything other than "Stopped": stopping a stopped service only advances the progress
+        ' count. A service to be installed has no entry yet, so it goes by the name given.
+        If action = "Start" OrElse action = "Install" OrElse Not ServiceControllerTest.Status.ToString = "Stopped" Then
+            frmProgress.FortschrittAnzeige(If(action = "Install", servicename, ServiceControllerTest.DisplayName) & " " & displayTextStart)
             ' WaitForExit below blocks the UI thread, so pending paint messages are handled first
             ' to show the progress text.
             Application.DoEvents()
 
             Dim proc As Process = Nothing
             ' For example, action "Stop" with service name "MySvc" gives: Stop service "MySvc".
-            Dim args As String = action & " service """ + ServiceControllerTest.ServiceName + """"
+            Dim args As String = action & " service """ + If(action = "Install", servicename, ServiceControllerTest.ServiceName) + """"
 
             proc = Process.Start(adminStartTool, args)
             proc.WaitForExit()
