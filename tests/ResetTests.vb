@@ -87,6 +87,16 @@ Public Class ResetTests
     End Sub
 
     <Fact>
+    Public Sub AFileThatCannotBeCopiedIsNotCountedAsCopied()
+        ' A folder under a template file's name in the target: neither copy can write the file.
+        Dim target = Folder("target", "a.txt/x.txt", "im Weg")
+        FolderResetEntry(target, True)
+        Dim main = OpenMainWindow()
+        Dim shown = CheckAllAndClick(main.FLP_Ordner_Controls)
+        Assert.Equal("Der Ordner Vorlage " & Msg("4") & " 2 " & Msg("5"), shown.Last())
+    End Sub
+
+    <Fact>
     Public Sub TheDriveRootAsTargetIsRefused()
         FolderResetEntry("C:\", False)
         Dim main = OpenMainWindow()

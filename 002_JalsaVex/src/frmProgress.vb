@@ -376,13 +376,16 @@ Public Class frmProgress
                 My.Computer.FileSystem.CopyFile(Quellpfad + "\" + Dateiname, Zielpfad + "\" + Dateiname, True)
                 frmMain.WriteLogFile("Abgeschlossen")
             Catch ex As Exception
-                ' If the copy fails, this falls back to KopierenDateiAdmin. If that also throws,
-                ' the failure is dropped without a log entry, and the file still counts as a
-                ' progress step.
+                ' If the copy fails, this falls back to KopierenDateiAdmin. If the file is still
+                ' missing after that, the failure is logged. The file still counts as a progress
+                ' step.
                 Try
                     KopierenDateiAdmin(Zielpfad, Quellpfad, Dateiname)
                 Catch ex2 As Exception
                 End Try
+                If File.Exists(Zielpfad + "\" + Dateiname) = False Then
+                    frmMain.WriteLogFile("Fehler beim Kopieren " + Dateiname + ": " + ex.Message)
+                End If
             End Try
             Zaehlen()
         End If
@@ -451,7 +454,7 @@ Public Class frmProgress
                             LoeschenDatei(Zielpfad + Datei_Rel)
                             'Neue Datei kopieren
                             KopierenDatei(Zielpfad, Quellpfad, Datei_Rel)
-                            DatenMengeKopiert.Add(Datei_Rel)
+                            If File.Exists(Zielpfad + Datei_Rel) Then DatenMengeKopiert.Add(Datei_Rel)
                             Zaehlen()
                         Catch ex As Exception
                             frmMain.WriteLogFile("Fehler: " + ex.Message)
