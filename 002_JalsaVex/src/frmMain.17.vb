@@ -15,8 +15,14 @@ Partial Public Class frmMain
                     ' instance, and an entry is matched only when its text equals the service's
                     ' display name.
                     Dim sc As New ServiceController(sessionSettings.ServiceInstances(i).Displayname)
+                    ' A service that is not installed throws here and matches no entry.
+                    Dim scDisplayName As String = Nothing
+                    Try
+                        scDisplayName = sc.DisplayName
+                    Catch ex As InvalidOperationException
+                    End Try
 
-                    If sc.DisplayName = dropdownitem.Text Then
+                    If scDisplayName = dropdownitem.Text Then
                         Select Case sc.Status
                             Case ServiceControllerStatus.Running
                                 dropdownitem.BackColor = System.Drawing.Color.LightGreen
@@ -55,9 +61,8 @@ Partial Public Class frmMain
                 Next
             Next
         Catch ex As Exception
-            ' Any exception, such as reading the status of a service that is not installed, ends
-            ' the whole check, so entries not yet visited keep their previous colour and enabled
-            ' state.
+            ' Any other exception ends the whole check, so entries not yet visited keep their
+            ' previous colour and enabled state.
             Environment.ExitCode = 0
         End Try
 
@@ -179,11 +184,15 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Opening with write access throws when the rights are missing, which gives False. A key that
-    ''' does not exist gives Nothing instead of an exception, so it also counts as True.
+    ''' does not exist gives Nothing instead of an exception, so then its nearest existing parent,
+    ''' under which it would be created, is opened with write access instead.
     ''' </summary>
     Private Function CheckRegistryPrivilegesHKLM(regPath As String)
         Try
-            My.Computer.Registry.LocalMachine.OpenSubKey(regPath, True)
+            Dim Schluesselpfad As String = regPath
+            Do While My.Computer.Registry.LocalMachine.OpenSubKey(Schluesselpfad, True) Is Nothing AndAlso Schluesselpfad.Contains("\")
+                Schluesselpfad = Schluesselpfad.Substring(0, Schluesselpfad.LastIndexOf("\"))
+            Loop
             WriteLogFile(24 & regPath & 25)
             Return True
         Catch ex As Exception
