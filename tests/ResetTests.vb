@@ -62,8 +62,8 @@ Public Class ResetTests
         Return Answering(Sub() ClickButton(b), DialogResult.Yes)
     End Function
 
-    Private Function FolderResetEntry(target As String, onlyDifference As Boolean) As String
-        Dim template = Folder("template", "a.txt", "A", "b.txt", "B", "sub/c.txt", "C")
+    Private Function FolderResetEntry(target As String, onlyDifference As Boolean, Optional name As String = "template") As String
+        Dim template = Folder(name, "a.txt", "A", "b.txt", "B", "sub/c.txt", "C")
         Registry.SetValue(RegpathHKLM & "\FolderReset", "Destination1FolderReset", "Vorlage")
         Registry.SetValue(RegpathHKLM & "\FolderReset", "Name1FolderReset", template)
         Registry.SetValue(RegpathHKLM & "\FolderReset", "Target1FolderReset", target)
@@ -87,10 +87,11 @@ Public Class ResetTests
     End Sub
 
     <Fact>
-    Public Sub AFileThatCannotBeCopiedIsNotCountedAsCopied()
-        ' A folder under a template file's name in the target: neither copy can write the file.
+    Public Sub AFileThatCannotBeCopiedIsNotCountedUnderATemplatePathWithBraces()
+        ' A folder under a template file's name in the target: neither copy can write the file. The
+        ' braces in the template's path are no format items.
         Dim target = Folder("target", "a.txt/x.txt", "im Weg")
-        FolderResetEntry(target, True)
+        FolderResetEntry(target, True, "vorlage{Kunde}")
         Dim main = OpenMainWindow()
         Dim shown = CheckAllAndClick(main.FLP_Ordner_Controls)
         Assert.Equal("Der Ordner Vorlage " & Msg("4") & " 2 " & Msg("5"), shown.Last())

@@ -315,7 +315,7 @@ Public Class frmProgress
             frmMain.WriteLogFile("Pfad " + Zielpfad + " wird erstellt")
             Directory.CreateDirectory(Zielpfad)
             For Each Name As Object In OrdnerListeErstellen(Quellpfad)
-                Dim Pfad As String = Name.Replace(String.Format(Quellpfad), "")
+                Dim Pfad As String = Name.Replace(Quellpfad, "")
                 Directory.CreateDirectory(Zielpfad + Pfad)
                 Zaehlen()
             Next
@@ -419,7 +419,7 @@ Public Class frmProgress
             frmMain.WriteLogFile("Pfad " + Zielpfad + " wird kopiert")
 
             For Each Datei As String In DatenListQuelle
-                Dim Datei_Rel As String = Datei.Replace(String.Format(Quellpfad), "")
+                Dim Datei_Rel As String = Datei.Replace(Quellpfad, "")
 
                 If Dateipruefung = 1 Then
                     'Abgleich der Änderungsdaten (ohne Zieldatei bleibt kein Datum der vorigen Datei stehen)
@@ -491,7 +491,7 @@ Public Class frmProgress
                 'OrdnerListe (Reverse) hinzufügen
                 DatenListZiel.AddRange(OrdnerListeErstellen(Zielpfad))
                 For Each sUnterVerzeichnis As DirectoryInfo In dirZiel.GetDirectories("*", IO.SearchOption.AllDirectories)
-                    Dim sUnterVerzeichnisRelativ As String = sUnterVerzeichnis.FullName.Replace(String.Format(Quellpfad), "")
+                    Dim sUnterVerzeichnisRelativ As String = sUnterVerzeichnis.FullName.Replace(Quellpfad, "")
                     'Datei aus Löschliste streichen, sobald im Zielpfad angelegt
                     DatenListZiel.Remove(Zielpfad + sUnterVerzeichnisRelativ)
                 Next
