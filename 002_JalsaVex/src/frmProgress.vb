@@ -315,7 +315,7 @@ Public Class frmProgress
             frmMain.WriteLogFile("Pfad " + Zielpfad + " wird erstellt")
             Directory.CreateDirectory(Zielpfad)
             For Each Name As Object In OrdnerListeErstellen(Quellpfad)
-                Dim Pfad As String = Name.Replace(String.Format(Quellpfad), "")
+                Dim Pfad As String = Name.Replace(Quellpfad, "")
                 Directory.CreateDirectory(Zielpfad + Pfad)
                 Zaehlen()
             Next
@@ -376,13 +376,16 @@ Public Class frmProgress
                 My.Computer.FileSystem.CopyFile(Quellpfad + "\" + Dateiname, Zielpfad + "\" + Dateiname, True)
                 frmMain.WriteLogFile("Abgeschlossen")
             Catch ex As Exception
-                ' If the copy fails, this falls back to KopierenDateiAdmin. If that also throws,
-                ' the failure is dropped without a log entry, and the file still counts as a
-                ' progress step.
+                ' If the copy fails, this falls back to KopierenDateiAdmin. If the file is still
+                ' missing after that, the failure is logged. The file still counts as a progress
+                ' step.
                 Try
                     KopierenDateiAdmin(Zielpfad, Quellpfad, Dateiname)
                 Catch ex2 As Exception
                 End Try
+                If File.Exists(Zielpfad + "\" + Dateiname) = False Then
+                    frmMain.WriteLogFile("Fehler beim Kopieren " + Dateiname + ": " + ex.Message)
+                End If
             End Try
             Zaehlen()
         End If
@@ -416,7 +419,7 @@ Public Class frmProgress
             frmMain.WriteLogFile("Pfad " + Zielpfad + " wird kopiert")
 
             For Each Datei As String In DatenListQuelle
-                Dim Datei_Rel As String = Datei.Replace(String.Format(Quellpfad), "")
+                Dim Datei_Rel As String = Datei.Replace(Quellpfad, "")
 
                 If Dateipruefung = 1 Then
                     'Abgleich der Änderungsdaten (ohne Zieldatei bleibt kein Datum der vorigen Datei stehen)
@@ -451,7 +454,7 @@ Public Class frmProgress
                             LoeschenDatei(Zielpfad + Datei_Rel)
                             'Neue Datei kopieren
                             KopierenDatei(Zielpfad, Quellpfad, Datei_Rel)
-                            DatenMengeKopiert.Add(Datei_Rel)
+                            If File.Exists(Zielpfad + Datei_Rel) Then DatenMengeKopiert.Add(Datei_Rel)
                             Zaehlen()
                         Catch ex As Exception
                             frmMain.WriteLogFile("Fehler: " + ex.Message)
@@ -488,7 +491,7 @@ Public Class frmProgress
                 'OrdnerListe (Reverse) hinzufügen
                 DatenListZiel.AddRange(OrdnerListeErstellen(Zielpfad))
                 For Each sUnterVerzeichnis As DirectoryInfo In dirZiel.GetDirectories("*", IO.SearchOption.AllDirectories)
-                    Dim sUnterVerzeichnisRelativ As String = sUnterVerzeichnis.FullName.Replace(String.Format(Quellpfad), "")
+                    Dim sUnterVerzeichnisRelativ As String = sUnterVerzeichnis.FullName.Replace(Quellpfad, "")
                     'Datei aus Löschliste streichen, sobald im Zielpfad angelegt
                     DatenListZiel.Remove(Zielpfad + sUnterVerzeichnisRelativ)
                 Next
