@@ -6,7 +6,7 @@ Public Class Programmupdatemsg
     Private Sub btnYes_Click(sender As Object, e As EventArgs) Handles btnYes.Click
         If sessionSettings.MainSettings(0).OnlineUpdate = 1 Then
             Try
-                My.Computer.Network.DownloadFile(Updatedownloadpath & assemblyName & ".exe", frmMain.DownloadUpdate, False, 500)
+                My.Computer.Network.DownloadFile(Updatedownloadpath & assemblyName & ".exe", frmMain.DownloadUpdate, "", "", False, 500, True)
                 Process.Start(filePath)
                 Application.Exit()
                 End

@@ -107,7 +107,7 @@ Partial Public Class frmMain
 
                 If sessionSettings.MainSettings(0).OnlineUpdate = 1 Then
                     Try
-                        My.Computer.Network.DownloadFile(Updatedownloadpath & assemblyName & ".exe", DownloadUpdate(), False, 500)
+                        My.Computer.Network.DownloadFile(Updatedownloadpath & assemblyName & ".exe", DownloadUpdate(), "", "", False, 500, True)
                         Process.Start(filePath)
                         Application.Exit()
                         End
