@@ -132,7 +132,7 @@ Partial Public Class frmMain
                 WriteLogFile("")
                 If CheckFolder(sessionSettings.MainSettings(0).Updatepath) = True Then
                     Try
-                        onlineVer = FileVersionInfo.GetVersionInfo(sessionSettings.MainSettings(0).Updatepath & "" & assemblyName & "").ProductVersion.Substring(0, 7)
+                        onlineVer = FileVersionInfo.GetVersionInfo(sessionSettings.MainSettings(0).Updatepath & "" & assemblyName & "").ProductVersion
                         WriteLogFile("" & actualVer & "")
                         WriteLogFile("" & onlineVer & "")
                     Catch ex As Exception
@@ -147,11 +147,10 @@ Partial Public Class frmMain
                 End If
             End If
         End If
-        ' The versions are compared as text, character by character, so this matches version order
-        ' only while both strings share the same digit layout. When the network is unavailable or
-        ' no version was read, onlineVer stays empty and never compares greater, so no dialog
+        ' The versions are compared part by part as numbers, so 1.10 is newer than 1.9. When the
+        ' network is unavailable or no version was read, onlineVer stays empty and no dialog
         ' appears.
-        If onlineVer > actualVer Then
+        If onlineVer <> "" AndAlso New Version(onlineVer) > New Version(actualVer) Then
             Programmupdatemsg.lblMessage.Text = Msg("") & "" & onlineVer & "" & Msg("")
             Programmupdatemsg.ShowDialog()
         End If

@@ -70,7 +70,7 @@ Partial Public Class frmMain
 
         Dim statusNetwork As Boolean = My.Computer.Network.IsAvailable
         Dim webverfügbarkeit As String = ""
-        Dim InstalledVersion As String = My.Application.Info.Version.ToString
+        Dim InstalledVersion As Version = My.Application.Info.Version
         If statusNetwork = True Then
             '# Check ob Online oder Netzwerk Version updatet wird.
             If sessionSettings.MainSettings.Item(0).OnlineUpdate = 1 Then
@@ -85,7 +85,7 @@ Partial Public Class frmMain
                 '# Check ob Updatepfad besteht und hole verfügbare Programmversion aus dem Netzpfad.
                 If CheckFolder(sessionSettings.MainSettings.Item(0).Updatepath) = True Then
                     Try
-                        webverfügbarkeit = FileVersionInfo.GetVersionInfo(sessionSettings.MainSettings.Item(0).Updatepath & "\" & assemblyName & ".exe").ProductVersion.Substring(0, 7)
+                        webverfügbarkeit = FileVersionInfo.GetVersionInfo(sessionSettings.MainSettings.Item(0).Updatepath & "\" & assemblyName & ".exe").ProductVersion
                     Catch ex As Exception
                         MsgBox(Beschriftungen.Msg("659") & " " & Beschriftungen.Msg("656"), MsgBoxStyle.Critical)
                         Exit Sub
@@ -97,11 +97,13 @@ Partial Public Class frmMain
             End If
         End If
 
-        If webverfügbarkeit > InstalledVersion Then
+        ' Compared part by part as numbers (1.10 is newer than 1.9); no version read counts as 0.0.
+        Dim verfügbar As Version = If(webverfügbarkeit = "", New Version(), New Version(webverfügbarkeit))
+        If verfügbar > InstalledVersion Then
             Programmupdate()
-        ElseIf webverfügbarkeit < InstalledVersion Then
+        ElseIf verfügbar < InstalledVersion Then
             MsgBox(Beschriftungen.Msg("664"), MsgBoxStyle.Information)
-        ElseIf webverfügbarkeit = InstalledVersion Then
+        ElseIf verfügbar = InstalledVersion Then
 
             If MsgBox(Beschriftungen.Msg("668") & " " & Chr(34) & webverfügbarkeit & Chr(34) & vbCrLf & Beschriftungen.Msg("670"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
