@@ -51,7 +51,7 @@ Partial Public Class frmMain
     Sub ProzessBeendenAktuelleVersion(Prozessname As String, Prozessanzeigename As String, Solidworkspfad As String)
         If Process.GetProcessesByName(Prozessname).Length > 0 Then
             For Each p In Process.GetProcessesByName(Prozessname)
-                If p.MainModule.FileName.ToLower = Replace(ChangeEnvVar(Solidworkspfad.ToLower), "swbooster_ole.exe", "SWBooster_Ole2.exe", 1, -1, CompareMethod.Binary) Then
+                If p.MainModule.FileName.ToLower = Replace(ChangeEnvVar(Solidworkspfad.ToLower), "swbooster_ole.exe", "swbooster_ole2.exe", 1, -1, CompareMethod.Binary) Then
                     Try
                         p.Kill()
                         WriteLogFile("Prozess " & Prozessname & " beendet")
