@@ -97,7 +97,7 @@ Partial Public Class frmMain
             End If
         End If
 
-        ' Compared part by part as numbers (1.10 is newer than 1.9); no version read counts as 0.0.
+        '# Versionen Teil für Teil als Zahlen vergleichen (1.10 ist neuer als 1.9), keine gelesene Version zählt als 0.0.
         Dim verfügbar As Version = If(webverfügbarkeit = "", New Version(), New Version(webverfügbarkeit))
         If verfügbar > InstalledVersion Then
             Programmupdate()
