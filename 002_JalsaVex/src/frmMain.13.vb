@@ -51,7 +51,7 @@ Partial Public Class frmMain
     Sub ProzessBeendenAktuelleVersion(Prozessname As String, Prozessanzeigename As String, Solidworkspfad As String)
         If Process.GetProcessesByName(Prozessname).Length > 0 Then
             For Each p In Process.GetProcessesByName(Prozessname)
-                If p.MainModule.FileName.ToLower = Replace(ChangeEnvVar(Solidworkspfad.ToLower), "swbooster_ole.exe", "SWBooster_Ole2.exe", 1, -1, CompareMethod.Binary) Then
+                If p.MainModule.FileName.ToLower = Replace(ChangeEnvVar(Solidworkspfad.ToLower), "swbooster_ole.exe", "swbooster_ole2.exe", 1, -1, CompareMethod.Binary) Then
                     Try
                         p.Kill()
                         WriteLogFile("Prozess " & Prozessname & " beendet")
@@ -70,7 +70,7 @@ Partial Public Class frmMain
 
         Dim statusNetwork As Boolean = My.Computer.Network.IsAvailable
         Dim webverfügbarkeit As String = ""
-        Dim InstalledVersion As String = My.Application.Info.Version.ToString
+        Dim InstalledVersion As Version = My.Application.Info.Version
         If statusNetwork = True Then
             '# Check ob Online oder Netzwerk Version updatet wird.
             If sessionSettings.MainSettings.Item(0).OnlineUpdate = 1 Then
@@ -85,7 +85,7 @@ Partial Public Class frmMain
                 '# Check ob Updatepfad besteht und hole verfügbare Programmversion aus dem Netzpfad.
                 If CheckFolder(sessionSettings.MainSettings.Item(0).Updatepath) = True Then
                     Try
-                        webverfügbarkeit = FileVersionInfo.GetVersionInfo(sessionSettings.MainSettings.Item(0).Updatepath & "\" & assemblyName & ".exe").ProductVersion.Substring(0, 7)
+                        webverfügbarkeit = FileVersionInfo.GetVersionInfo(sessionSettings.MainSettings.Item(0).Updatepath & "\" & assemblyName & ".exe").ProductVersion
                     Catch ex As Exception
                         MsgBox(Beschriftungen.Msg("659") & " " & Beschriftungen.Msg("656"), MsgBoxStyle.Critical)
                         Exit Sub
@@ -97,17 +97,19 @@ Partial Public Class frmMain
             End If
         End If
 
-        If webverfügbarkeit > InstalledVersion Then
+        '# Versionen Teil für Teil als Zahlen vergleichen (1.10 ist neuer als 1.9), keine gelesene Version zählt als 0.0.
+        Dim verfügbar As Version = If(webverfügbarkeit = "", New Version(), New Version(webverfügbarkeit))
+        If verfügbar > InstalledVersion Then
             Programmupdate()
-        ElseIf webverfügbarkeit < InstalledVersion Then
+        ElseIf verfügbar < InstalledVersion Then
             MsgBox(Beschriftungen.Msg("664"), MsgBoxStyle.Information)
-        ElseIf webverfügbarkeit = InstalledVersion Then
+        ElseIf verfügbar = InstalledVersion Then
 
             If MsgBox(Beschriftungen.Msg("668") & " " & Chr(34) & webverfügbarkeit & Chr(34) & vbCrLf & Beschriftungen.Msg("670"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
                 If sessionSettings.MainSettings(0).OnlineUpdate = 1 Then
                     Try
-                        My.Computer.Network.DownloadFile(Updatedownloadpath & assemblyName & ".exe", DownloadUpdate(), False, 500)
+                        My.Computer.Network.DownloadFile(Updatedownloadpath & assemblyName & ".exe", DownloadUpdate(), "", "", False, 500, True)
                         Process.Start(filePath)
                         Application.Exit()
                         End
