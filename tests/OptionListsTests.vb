@@ -140,7 +140,7 @@ Public Class OptionListsTests
                                 End With
                             End Sub)
         Assert.Equal({"Verkauf"}, namen)
-        Assert.Equal({IO.Path.Combine(tmp, "sqlvorlage"), IO.Path.Combine(tmp, "sqlvorlage") & "\Kopie"}, {grid.Item(4, 1).Value, grid.Item(6, 1).Value})
+        Assert.Equal({IO.Path.Combine(tmp, "sqlvorlage"), IO.Path.Combine(tmp, "sqlvorlage") & "\Kopie"}, {grid.Item(4, 2).Value, grid.Item(6, 2).Value})
         Assert.True(IO.Directory.Exists(IO.Path.Combine(tmp, "sqlvorlage", "Kopie")))
         Assert.False(IO.Directory.Exists(IO.Path.Combine(tmp, "sqlvorlage", "Kopie.bak")))
     End Sub
