@@ -81,6 +81,20 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
+    Public Sub AProfileWhoseExportFailsIsNotRenamed()
+        Dim office = "HKEY_CURRENT_USER\Software\Microsoft\Office\" & year
+        Registry.SetValue(office, "Name", "Wert")
+        Dim temp = windowsTemp
+        windowsTemp = Path.Combine(folder, "fehlt") & Path.DirectorySeparatorChar
+        Try
+            Answering(Sub() main.ProfilUmbenennenToolStripMenuItem.PerformClick(), DialogResult.Yes)
+        Finally
+            windowsTemp = temp
+        End Try
+        Assert.Equal("Wert", Registry.GetValue(office, "Name", Nothing))
+    End Sub
+
+    <Fact>
     Public Sub ExportedOptionsChangedAndImportedGiveBackTheExportedSettings()
         Dim file = Path.Combine(folder, "optionen.reg")
         AnsweringDialogs(Sub() main.OptionenExportierenToolStripMenuItem.PerformClick(), file)

@@ -319,8 +319,8 @@ Partial Public Class frmMain
             ' settings that the import restores.
             Call RegistryExport(Quellkey, RegistrieSolidWorksOriginal)
 
-            ' The path is rewritten only when the export file exists. The backup, delete and
-            ' import steps still run either way.
+            ' The path is rewritten only when the export file exists. Without it nothing could be
+            ' imported back, so the keys are left as they are.
             If CheckFile(RegistrieSolidWorksOriginal) = True Then
                 Using FileReader As StreamReader = New StreamReader(RegistrieSolidWorksOriginal)
                     line = FileReader.ReadToEnd
@@ -336,6 +336,8 @@ Partial Public Class frmMain
                     sw.Write(line)
                 End Using
 
+            Else
+                Exit Sub
             End If
 
             'Backup Registrierungsdatei erstellen
