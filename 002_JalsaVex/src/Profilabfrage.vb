@@ -148,9 +148,9 @@ Public Class Profilabfrage
         ' Index 2 preselects "All Files".
         SaveFileDialog1.FilterIndex = 2
         SaveFileDialog1.Title = Msg("4291")
-        ' Default name: "<profileVersion>_<user name>_<short date in current culture>_<application
-        ' version>.reg".
-        SaveFileDialog1.FileName = profileVersion & "_" & Username & "_" & CStr(datum) & "_" & My.Application.Info.Version.ToString & ".reg"
+        ' Default name: "<profileVersion>_<user name>_<date as yyyyMMdd, since a short date may
+        ' hold "/">_<application version>.reg".
+        SaveFileDialog1.FileName = profileVersion & "_" & Username & "_" & datum.ToString("yyyyMMdd") & "_" & My.Application.Info.Version.ToString & ".reg"
         If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
             Dim Regfile As String
             Regfile = SaveFileDialog1.FileName
@@ -273,10 +273,10 @@ Public Class Profilabfrage
 
             ' Every regedit export starts with its own "Windows Registry Editor Version" header,
             ' so the merged file has one header per export. Only the first is kept: three exports
-            ' give i = 3, and headers two and three are dropped. A line equal to the line just
-            ' before it is dropped as well.
+            ' give i = 3, and headers two and three are dropped. An empty line right after another
+            ' empty line is dropped as well; repeated data lines (long hex values) are kept.
             If Not zeile.Contains("Windows Registry Editor Version") OrElse i <= 1 Then
-                If zeileVorher <> zeile Then
+                If zeileVorher <> zeile OrElse zeile <> "" Then
                     gesamtInhalt &= zeile & Chr(13) & Chr(10)
                     zeileVorher = zeile
                 End If

@@ -171,8 +171,8 @@ Partial Public Class frmMain
 
     Private Sub OptionenExportierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OptionenExportierenToolStripMenuItem.Click
         Dim oSaveDialog As New SaveFileDialog
-        ' Cutting off the time means the file name holds only the date in the current culture's
-        ' short format.
+        ' Cutting off the time means the file name holds only the date, written as yyyyMMdd
+        ' since a short date may hold "/".
         Dim datum As Date = CDate(Now.ToShortDateString)
         Dim username As String = Environment.UserName
 
@@ -189,7 +189,7 @@ Partial Public Class frmMain
         oSaveDialog.Title = Msg(0084)
         oSaveDialog.InitialDirectory = AppdataPath & "\" & "Export"
 
-        oSaveDialog.FileName = "Reg_Export_" & username & "_" & datum & "_Booster_Go_" & My.Application.Info.Version.ToString & ".reg"
+        oSaveDialog.FileName = "Reg_Export_" & username & "_" & datum.ToString("yyyyMMdd") & "_Booster_Go_" & My.Application.Info.Version.ToString & ".reg"
 
         If oSaveDialog.ShowDialog = DialogResult.OK Then
             Dim tmp_path As String = windowsTemp & "Reg_Export_Booster_Go.reg"
