@@ -84,10 +84,13 @@ Partial Public Class frmMain
         SchluesselList.Add("Software\SolidWorks\" + Version + "\Settings")
 
         For Each Schluessel In SchluesselList
-            If My.Computer.Registry.CurrentUser.OpenSubKey(Schluessel, False) IsNot Nothing Then
+            Dim Vorhanden As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(Schluessel, False)
+            If Vorhanden IsNot Nothing Then
+                Vorhanden.Close()
                 My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Schluessel)
             End If
         Next
+        Testen?.Close()
     End Sub
 
     Private Sub SaveTemplates()
