@@ -97,12 +97,14 @@ Public Class ResetTests
         Assert.Equal("Der Ordner Vorlage " & Msg("4") & " 2 " & Msg("5"), shown.Last())
     End Sub
 
-    <Fact>
-    Public Sub TheDriveRootAsTargetIsRefused()
-        FolderResetEntry("C:\", False)
+    <Theory>
+    <InlineData("C:\")>
+    <InlineData("c:")>
+    Public Sub TheDriveRootAsTargetIsRefused(root As String)
+        FolderResetEntry(root, False)
         Dim main = OpenMainWindow()
         Dim shown = CheckAllAndClick(main.FLP_Ordner_Controls)
-        Assert.Equal({Msg(266), Msg(269) & "C:\" & Msg(270) & Msg(4)}, shown)
+        Assert.Equal({Msg(266), Msg(269) & root & Msg(270) & Msg(4)}, shown)
     End Sub
 
     ''' <summary>A PDM vault entry: live data, SQL and local-view folders with saved copies.</summary>

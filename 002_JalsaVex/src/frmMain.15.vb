@@ -190,12 +190,14 @@ Partial Public Class frmMain
                                 Dim ResetDifference As Boolean = sessionSettings.FolderResetInstances.Item(i).OnlyDifferece
 
                                 'Prüfen ob ein Pfad leergelassen wurde oder C:\ oder USERPROFILE drinsteht, was probelatisch wäre. MSGBox und Abbruch mit No
-                                If ResetSource = MnemonicsVar(0) Or ResetSource = MnemonicsVar(1) Or ChangeEnvVar(MnemonicsVar(2)) = ResetSource Or ChangeEnvVar(MnemonicsVar(3)) = ResetSource Or ChangeEnvVar(MnemonicsVar(4)) = ResetSource Or ChangeEnvVar(MnemonicsVar(5)) = ResetSource Or ChangeEnvVar(MnemonicsVar(6)) = ResetSource Then
+                                ' Ordner werden wie unter Windows verglichen: in jeder Schreibweise, mit oder ohne \ am Ende.
+                                Dim Ordner = Function(Pfad As String) CStr(ChangeEnvVar(Pfad)).TrimEnd("\"c).ToLower
+                                If Ordner(ResetSource) = Ordner(MnemonicsVar(0)) Or Ordner(ResetSource) = Ordner(MnemonicsVar(1)) Or Ordner(MnemonicsVar(2)) = Ordner(ResetSource) Or Ordner(MnemonicsVar(3)) = Ordner(ResetSource) Or Ordner(MnemonicsVar(4)) = Ordner(ResetSource) Or Ordner(MnemonicsVar(5)) = Ordner(ResetSource) Or Ordner(MnemonicsVar(6)) = Ordner(ResetSource) Then
                                     MsgBox(Msg(267) & ResetSource & Msg(268) & Msg(4), MsgBoxStyle.OkOnly)
                                     ' Exit Sub ends the whole batch. Folders already reset in this
                                     ' click stay reset, and any later checked boxes stay checked.
                                     Exit Sub
-                                ElseIf ResetTarget = MnemonicsVar(7) Or ResetTarget = MnemonicsFilename(16) Or ChangeEnvVar(MnemonicsVar(8)) = ResetTarget Or ChangeEnvVar(MnemonicsVar(9)) = ResetTarget Or ChangeEnvVar(MnemonicsVar(10)) = ResetTarget Or ChangeEnvVar(MnemonicsVar(11)) = ResetTarget Or ChangeEnvVar(MnemonicsVar(5)) = ResetTarget Then
+                                ElseIf Ordner(ResetTarget) = Ordner(MnemonicsVar(7)) Or Ordner(ResetTarget) = Ordner(MnemonicsFilename(16)) Or Ordner(MnemonicsVar(8)) = Ordner(ResetTarget) Or Ordner(MnemonicsVar(9)) = Ordner(ResetTarget) Or Ordner(MnemonicsVar(10)) = Ordner(ResetTarget) Or Ordner(MnemonicsVar(11)) = Ordner(ResetTarget) Or Ordner(MnemonicsVar(5)) = Ordner(ResetTarget) Then
                                     MsgBox(Msg(269) & ResetTarget & Msg(270) & Msg(4), MsgBoxStyle.OkOnly)
                                     Exit Sub
                                 Else
