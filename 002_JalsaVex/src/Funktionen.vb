@@ -78,8 +78,8 @@ Module Funktionen
             dlg.InitialDirectory = ChangeEnvVar(field.text)
         End If
         If dlg.ShowDialog() = DialogResult.OK Then
-            ' From here on, errors such as an unreadable file are skipped, and the field keeps its
-            ' old value.
+            ' From here on, errors are skipped. An unreadable file leaves value empty, so it matches
+            ' no profile and the field keeps its old value.
             On Error Resume Next
             Pfad = dlg.FileName
 
@@ -87,7 +87,8 @@ Module Funktionen
                 Exit Function
             End If
             ' alles klein machen, weil die Schreibweise bei DIS wenn angegeben immer klein ist.
-            Dim value = IO.File.ReadAllText(dlg.FileName)
+            Dim value As String = ""
+            value = IO.File.ReadAllText(dlg.FileName)
             value = value.ToLower
             ' For any Auswahl matching neither branch, the dialog result is dropped without a
             ' message.
