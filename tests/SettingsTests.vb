@@ -46,4 +46,21 @@ Public Class SettingsTests
         Assert.Equal("/tmp/ziel", s.FolderResetInstances.Single().TargetPath)
     End Sub
 
+    <Fact>
+    Public Sub YearAddInWhoseStartupKeyHasNoTitleIsNamedAfterItsName()
+        Registry.SetValue(RegpathHKLM & "\Booster", "SOLIDWORKS2", "2021")
+        Registry.SetValue(RegpathHKLM & "\Booster", "SOLIDWORKS2021", 1)
+        Registry.SetValue(RegpathHKLM & "\SolidworksInstance2021", "Path2021", "/opt/cad/2021/")
+        Registry.SetValue(RegpathHKLM & Regpath, "CLSID2021", 1)
+        Registry.SetValue(RegpathHKLM & Regpath & "2021\{c0}", "Description", "COMPASS")
+        Registry.LocalMachine.CreateSubKey(Regpathapp & "2021\AddInsStartup\{c0}").Dispose()
+        Try
+            Dim addIn = New Settings().AddInInstances.Single(Function(a) a.ClassID = "{c0}")
+            Assert.Equal({"COMPASS (64bit) für 2021", "COMPASS (64bit) für 2021"}, {addIn.Name, addIn.Title})
+            Assert.True(addIn.Installed)
+        Finally
+            DeleteKey(Registry.LocalMachine, "SOFTWARE\Microsoft\SOLIDWORKS")
+        End Try
+    End Sub
+
 End Class

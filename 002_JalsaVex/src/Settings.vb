@@ -555,7 +555,7 @@ Public Class Settings
                     Regkey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\SOLIDWORKS\SOLIDWORKS " & swxInstances(j).Jahr & "\AddInsStartup\" & Title, False)
                     If Not Regkey Is Nothing Then
                         Activite = True
-                        SWXTitle = Regkey.GetValue("Title", Nothing)
+                        SWXTitle = Regkey.GetValue("Title", Name)
                         If Not SWXTitle.Contains(swxInstances(j).Jahr) Then
                             SWXTitle = SWXTitle & " (64bit) für " & swxInstances(j).Jahr
                             ActTitle = Name & " (64bit) für " & swxInstances(j).Jahr
