@@ -323,7 +323,7 @@ Module Funktionen
 
     Function CheckAddinInstallation(ByVal addinName As String, ByVal classID As String)
 
-        If My.Computer.Registry.LocalMachine.OpenSubKey(Regpath & classID) Is Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(VersionsregpathhkLM & Regpath & classID) Is Nothing Then
             Return False
         Else
             Return True
@@ -342,7 +342,8 @@ Module Funktionen
         Dim installiert As Boolean = False
         ' Every year is checked, and one installed year is enough to return True.
         For Each s As String In Jahresliste
-            If Not My.Computer.Registry.LocalMachine.OpenSubKey(Regpath & s & "\" & CheckClassID(addinName, s)) Is Nothing Then
+            Dim classID As String = CheckClassID(addinName, s)
+            If Not classID Is Nothing AndAlso Not My.Computer.Registry.LocalMachine.OpenSubKey(VersionsregpathhkLM & Regpath & s & "\" & classID) Is Nothing Then
                 installiert = True
             End If
         Next
@@ -355,7 +356,7 @@ Module Funktionen
         Try
             ' A missing file is skipped silently. Delete errors are logged and not rethrown.
             If CheckFile(filename) Then
-                My.Computer.FileSystem.DeleteFile(filename)
+                My.Computer.FileSystem.DeleteFile(ChangeEnvVar(filename))
                 frmMain.WriteLogFile("Datei """ & filename & """ wurde erfolgreich gelöscht.")
             End If
         Catch ex As Exception
