@@ -63,4 +63,21 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AdminListsSqlInstancesWithTheirAgentAndSkipsOneWithout()
+        Registry.SetValue(RegpathHKCU, "Admin", 1)
+        Dim sql = "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Microsoft SQL Server\"
+        Registry.SetValue(sql & "Instance Names\SQL", "MSSQLSERVER", "MSSQL15.MSSQLSERVER")
+        Registry.SetValue(sql & "MSSQL15.MSSQLSERVER\MSSQLServer", "DefaultData", "/srv/sql")
+        Dim services = {"MSSQLSERVER", "SQLSERVERAGENT", "MSSQL$OHNEAGENT"}.Select(Function(n) ServiceProcess.ServiceController.ServicesKey & "\" & n).ToList()
+        services.ForEach(Sub(k) Registry.SetValue("HKEY_LOCAL_MACHINE\" & k, "DisplayName", k.Split("\"c).Last()))
+        Try
+            Dim service = New Settings().ServiceInstances.Single()
+            Assert.Equal({"MSSQLSERVER", "SQLSERVERAGENT", "/srv/sql"}, {service.Displayname, service.DisplaynameAgent, service.SQLDataPath})
+        Finally
+            services.ForEach(Sub(k) DeleteKey(Registry.LocalMachine, k))
+            DeleteKey(Registry.LocalMachine, "SOFTWARE\Microsoft\Microsoft SQL Server")
+        End Try
+    End Sub
+
 End Class

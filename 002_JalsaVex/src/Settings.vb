@@ -268,8 +268,9 @@ Public Class Settings
                     Dim RegInst As String = Nothing
                     Dim NameAgent As String = Nothing
                     Dim SQLDataPath As String = Nothing
-                    ' Starts as an empty controller so SQLServiceAgent is never Nothing when the
-                    ' entry is built below.
+                    Dim DisplaynameAgent As String = Nothing
+                    ' Starts as an empty controller. The agent's display name is read in the Try
+                    ' below, where an agent that is not there throws and so skips the service.
                     Dim SQLServiceAgent As New ServiceProcess.ServiceController
                     ' A named instance runs as "MSSQL$<instance>". The part after "$" is used to
                     ' find the instance and its agent.
@@ -291,6 +292,7 @@ Public Class Settings
                             ' this throws, Continue For skips the service without adding an entry.
                             NameAgent = "SQLAgent$" & Zusatzordner
                             SQLServiceAgent = New ServiceProcess.ServiceController(NameAgent)
+                            DisplaynameAgent = SQLServiceAgent.DisplayName
                         Catch ex As Exception
                             Continue For
                         End Try
@@ -304,6 +306,7 @@ Public Class Settings
                             ' exception in this block skips the service.
                             NameAgent = "SQLSERVERAGENT"
                             SQLServiceAgent = New ServiceProcess.ServiceController(NameAgent)
+                            DisplaynameAgent = SQLServiceAgent.DisplayName
                         Catch ex As Exception
                             Continue For
                         End Try
@@ -312,7 +315,7 @@ Public Class Settings
                     Dim SQLServiceInstance As ServiceSettings = New ServiceSettings With {.Name = service.ServiceName,
                                                              .Displayname = service.DisplayName,
                                                              .NameAgent = NameAgent,
-                                                             .DisplaynameAgent = SQLServiceAgent.DisplayName,
+                                                             .DisplaynameAgent = DisplaynameAgent,
                                                              .SQLDataPath = SQLDataPath}
                     ServiceInstances.Add(SQLServiceInstance)
                 End If
