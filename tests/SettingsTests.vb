@@ -80,4 +80,14 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub RegisteredUserAddInIsListedFromTheFirstStart()
+        Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\CLSID\{482B3FDC-50F2-4039-84B3-AE39F888CA4E}").Dispose()
+        Try
+            Assert.True(New Settings().AddInInstances.Single(Function(a) a.Name = "MaxxDBEDM-Addin").Installed)
+        Finally
+            DeleteKey(Registry.LocalMachine, "SOFTWARE\Classes")
+        End Try
+    End Sub
+
 End Class

@@ -455,8 +455,8 @@ Public Class Settings
     ''' <summary>
     ''' Acts only when the ClassID is registered under HKLM Classes\CLSID. It adds Name=ClassID when
     ''' no value with exactly that name exists, and never overwrites. Write failures, such as
-    ''' missing rights, are swallowed. When the UserAddIns key is absent, it writes under
-    ''' "\Booster\UserAddIns" instead.
+    ''' missing rights, are swallowed. When the UserAddIns key is absent, the write creates it, so
+    ''' BenutzerAddIns finds the value.
     ''' </summary>
     Private Sub UmbauBenutzerAddIns(ByVal Name As String, ByVal ClassID As String)
 
@@ -483,7 +483,7 @@ Public Class Settings
 
             Else
                 Try
-                    My.Computer.Registry.SetValue(RegpathHKLM & "\Booster\UserAddIns", Name, ClassID)
+                    My.Computer.Registry.SetValue(RegpathHKLM & "\UserAddIns", Name, ClassID)
                 Catch ex As Exception
                 End Try
             End If
