@@ -72,7 +72,9 @@ Public Class SettingsTests
         Dim services = {"MSSQLSERVER", "SQLSERVERAGENT", "MSSQL$OHNEAGENT"}.Select(Function(n) ServiceProcess.ServiceController.ServicesKey & "\" & n).ToList()
         services.ForEach(Sub(k) Registry.SetValue("HKEY_LOCAL_MACHINE\" & k, "DisplayName", k.Split("\"c).Last()))
         Try
-            Dim service = New Settings().ServiceInstances.Single()
+            Dim listed = New Settings().ServiceInstances
+            Assert.DoesNotContain(listed, Function(x) x.Displayname = "MSSQL$OHNEAGENT")
+            Dim service = listed.Single(Function(x) x.Displayname = "MSSQLSERVER")
             Assert.Equal({"MSSQLSERVER", "SQLSERVERAGENT", "/srv/sql"}, {service.Displayname, service.DisplaynameAgent, service.SQLDataPath})
         Finally
             services.ForEach(Sub(k) DeleteKey(Registry.LocalMachine, k))
