@@ -46,4 +46,50 @@ Public Class SettingsTests
         Assert.Equal("/tmp/ziel", s.FolderResetInstances.Single().TargetPath)
     End Sub
 
+    <Fact>
+    Public Sub YearAddInWhoseStartupKeyHasNoTitleIsNamedAfterItsName()
+        Registry.SetValue(RegpathHKLM & "\Booster", "SOLIDWORKS2", "2021")
+        Registry.SetValue(RegpathHKLM & "\Booster", "SOLIDWORKS2021", 1)
+        Registry.SetValue(RegpathHKLM & "\SolidworksInstance2021", "Path2021", "/opt/cad/2021/")
+        Registry.SetValue(RegpathHKLM & Regpath, "CLSID2021", 1)
+        Registry.SetValue(RegpathHKLM & Regpath & "2021\{c0}", "Description", "COMPASS")
+        Registry.LocalMachine.CreateSubKey(Regpathapp & "2021\AddInsStartup\{c0}").Dispose()
+        Try
+            Dim addIn = New Settings().AddInInstances.Single(Function(a) a.ClassID = "{c0}")
+            Assert.Equal({"COMPASS (64bit) für 2021", "COMPASS (64bit) für 2021"}, {addIn.Name, addIn.Title})
+            Assert.True(addIn.Installed)
+        Finally
+            DeleteKey(Registry.LocalMachine, "SOFTWARE\Microsoft\SOLIDWORKS")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AdminListsSqlInstancesWithTheirAgentAndSkipsOneWithout()
+        Registry.SetValue(RegpathHKCU, "Admin", 1)
+        Dim sql = "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Microsoft SQL Server\"
+        Registry.SetValue(sql & "Instance Names\SQL", "MSSQLSERVER", "MSSQL15.MSSQLSERVER")
+        Registry.SetValue(sql & "MSSQL15.MSSQLSERVER\MSSQLServer", "DefaultData", "/srv/sql")
+        Dim services = {"MSSQLSERVER", "SQLSERVERAGENT", "MSSQL$OHNEAGENT"}.Select(Function(n) ServiceProcess.ServiceController.ServicesKey & "\" & n).ToList()
+        services.ForEach(Sub(k) Registry.SetValue("HKEY_LOCAL_MACHINE\" & k, "DisplayName", k.Split("\"c).Last()))
+        Try
+            Dim listed = New Settings().ServiceInstances
+            Assert.DoesNotContain(listed, Function(x) x.Displayname = "MSSQL$OHNEAGENT")
+            Dim service = listed.Single(Function(x) x.Displayname = "MSSQLSERVER")
+            Assert.Equal({"MSSQLSERVER", "SQLSERVERAGENT", "/srv/sql"}, {service.Displayname, service.DisplaynameAgent, service.SQLDataPath})
+        Finally
+            services.ForEach(Sub(k) DeleteKey(Registry.LocalMachine, k))
+            DeleteKey(Registry.LocalMachine, "SOFTWARE\Microsoft\Microsoft SQL Server")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RegisteredUserAddInIsListedFromTheFirstStart()
+        Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\CLSID\{482B3FDC-50F2-4039-84B3-AE39F888CA4E}").Dispose()
+        Try
+            Assert.True(New Settings().AddInInstances.Single(Function(a) a.Name = "MaxxDBEDM-Addin").Installed)
+        Finally
+            DeleteKey(Registry.LocalMachine, "SOFTWARE\Classes")
+        End Try
+    End Sub
+
 End Class

@@ -268,8 +268,9 @@ Public Class Settings
                     Dim RegInst As String = Nothing
                     Dim NameAgent As String = Nothing
                     Dim SQLDataPath As String = Nothing
-                    ' Starts as an empty controller so SQLServiceAgent is never Nothing when the
-                    ' entry is built below.
+                    Dim DisplaynameAgent As String = Nothing
+                    ' Starts as an empty controller. The agent's display name is read in the Try
+                    ' below, where an agent that is not there throws and so skips the service.
                     Dim SQLServiceAgent As New ServiceProcess.ServiceController
                     ' A named instance runs as "MSSQL$<instance>". The part after "$" is used to
                     ' find the instance and its agent.
@@ -291,6 +292,7 @@ Public Class Settings
                             ' this throws, Continue For skips the service without adding an entry.
                             NameAgent = "SQLAgent$" & Zusatzordner
                             SQLServiceAgent = New ServiceProcess.ServiceController(NameAgent)
+                            DisplaynameAgent = SQLServiceAgent.DisplayName
                         Catch ex As Exception
                             Continue For
                         End Try
@@ -304,6 +306,7 @@ Public Class Settings
                             ' exception in this block skips the service.
                             NameAgent = "SQLSERVERAGENT"
                             SQLServiceAgent = New ServiceProcess.ServiceController(NameAgent)
+                            DisplaynameAgent = SQLServiceAgent.DisplayName
                         Catch ex As Exception
                             Continue For
                         End Try
@@ -312,7 +315,7 @@ Public Class Settings
                     Dim SQLServiceInstance As ServiceSettings = New ServiceSettings With {.Name = service.ServiceName,
                                                              .Displayname = service.DisplayName,
                                                              .NameAgent = NameAgent,
-                                                             .DisplaynameAgent = SQLServiceAgent.DisplayName,
+                                                             .DisplaynameAgent = DisplaynameAgent,
                                                              .SQLDataPath = SQLDataPath}
                     ServiceInstances.Add(SQLServiceInstance)
                 End If
@@ -452,8 +455,8 @@ Public Class Settings
     ''' <summary>
     ''' Acts only when the ClassID is registered under HKLM Classes\CLSID. It adds Name=ClassID when
     ''' no value with exactly that name exists, and never overwrites. Write failures, such as
-    ''' missing rights, are swallowed. When the UserAddIns key is absent, it writes under
-    ''' "\Booster\UserAddIns" instead.
+    ''' missing rights, are swallowed. When the UserAddIns key is absent, the write creates it, so
+    ''' BenutzerAddIns finds the value.
     ''' </summary>
     Private Sub UmbauBenutzerAddIns(ByVal Name As String, ByVal ClassID As String)
 
@@ -480,7 +483,7 @@ Public Class Settings
 
             Else
                 Try
-                    My.Computer.Registry.SetValue(RegpathHKLM & "\Booster\UserAddIns", Name, ClassID)
+                    My.Computer.Registry.SetValue(RegpathHKLM & "\UserAddIns", Name, ClassID)
                 Catch ex As Exception
                 End Try
             End If
@@ -555,7 +558,7 @@ Public Class Settings
                     Regkey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\SOLIDWORKS\SOLIDWORKS " & swxInstances(j).Jahr & "\AddInsStartup\" & Title, False)
                     If Not Regkey Is Nothing Then
                         Activite = True
-                        SWXTitle = Regkey.GetValue("Title", Nothing)
+                        SWXTitle = Regkey.GetValue("Title", Name)
                         If Not SWXTitle.Contains(swxInstances(j).Jahr) Then
                             SWXTitle = SWXTitle & " (64bit) für " & swxInstances(j).Jahr
                             ActTitle = Name & " (64bit) für " & swxInstances(j).Jahr
