@@ -59,7 +59,7 @@ Partial Public Class frmMain
         If Me.ZuletztGeöffneteDokumeneBeibehaltenToolStripMenuItem.Checked = True Then Call RegistryExport("HKEY_CURRENT_USER\" & winUsrSubkey, winUsrPath)
 
         'CaldarexApps Position festlegen
-        If My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", False) IsNot Nothing Then WindowsPos = My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", Nothing)
+        If My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", Nothing) IsNot Nothing Then WindowsPos = My.Computer.Registry.GetValue(RegpathHKCU, "WindowsPos", Nothing)
 
         'Registry exportieren (Advanced Mode)
         Dim UsrSubkey As String = Nothing
@@ -74,7 +74,7 @@ Partial Public Class frmMain
                 ' Only subkeys that hold a WindowsPos value under General\<name>\GeneralSetting1
                 ' are exported, each into its own file. UsrSubkey keeps only the last matching
                 ' file, so the import below restores only that one.
-                If Not My.Computer.Registry.GetValue(registryKey.ToString + "\General\" + registryValueName + "\GeneralSetting1", "WindowsPos", False) Is Nothing Then
+                If Not My.Computer.Registry.GetValue(registryKey.ToString + "\General\" + registryValueName + "\GeneralSetting1", "WindowsPos", Nothing) Is Nothing Then
                     ' Example: ComposerVersion "2020" and subkey "A" give
                     ' windowsTemp\CaldarexUserSettingBackup_2020_A.reg.
                     UsrSubkey = windowsTemp + "\CaldarexUserSettingBackup_" + ComposerVersion + "_" + registryValueName + ".reg"
