@@ -243,12 +243,15 @@ Partial Public Class frmMain
                                 ' The key is created only when it is missing. Then its default
                                 ' value is set as a DWORD from the check state. Any failure is
                                 ' only logged.
-                                If Not RegistryCheckKeyCU(String.Format("SOFTWARE\SolidWorks\Addins\{0}", sessionSettings.AddInInstances(i).ClassID)) Then rkAddins.CreateSubKey(sessionSettings.AddInInstances(i).ClassID)
-                                My.Computer.Registry.CurrentUser.OpenSubKey(String.Format("SOFTWARE\SolidWorks\Addins\{0}", sessionSettings.AddInInstances(i).ClassID), True).SetValue("", ChangeToInt(chkAddin.CheckState), RegistryValueKind.DWord)
+                                If Not RegistryCheckKeyCU(String.Format("SOFTWARE\SolidWorks\Addins\{0}", sessionSettings.AddInInstances(i).ClassID)) Then rkAddins.CreateSubKey(sessionSettings.AddInInstances(i).ClassID).Close()
+                                Using addinKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(String.Format("SOFTWARE\SolidWorks\Addins\{0}", sessionSettings.AddInInstances(i).ClassID), True)
+                                    addinKey.SetValue("", ChangeToInt(chkAddin.CheckState), RegistryValueKind.DWord)
+                                End Using
                                 WriteLogFile(String.Format("Add-in '{0}' Status gesetzt {1}", sessionSettings.AddInInstances(i).Name, ChangeToInt(chkAddin.CheckState)))
                             Catch
                                 WriteLogFile(String.Format("Speichern des Status für Add-in '{0}' fehlgeschlagen", sessionSettings.AddInInstances(i).Name))
                             End Try
+                            If rkAddins IsNot Nothing Then rkAddins.Close()
                             Exit For
                         End If
                     ElseIf sessionSettings.AddInInstances(i).Typ = mc("uOBb0", "c") OrElse sessionSettings.AddInInstances(i).Typ = mc("Ep78m", "c") Then
@@ -265,6 +268,7 @@ Partial Public Class frmMain
                                 End If
                             Next
                             Dim addinInventorRegPath As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(mc("Q4VI7", "v") & AddinRegPath, True)
+                            If addinInventorRegPath IsNot Nothing Then addinInventorRegPath.Close()
 
                             ' When checked, the ClassID is written as the key's default value.
                             If chk.Checked = True Then
