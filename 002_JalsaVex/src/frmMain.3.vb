@@ -121,7 +121,7 @@ Partial Public Class frmMain
         End If
 
         '3DConnexion
-        If My.Computer.Registry.GetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\{0}", SOLIDWORKSVersion), "Selected", False) IsNot Nothing Then
+        If My.Computer.Registry.GetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\{0}", SOLIDWORKSVersion), "Selected", Nothing) IsNot Nothing Then
             ' WindowsPos changes only when "Selected" exists. Otherwise it keeps its earlier
             ' value, which is still written back later.
             WindowsPos = CStr(My.Computer.Registry.GetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\{0}", SOLIDWORKSVersion), "Profile 0", Nothing))
