@@ -376,6 +376,14 @@ Module Funktionen
         Return wshshell.ExpandEnvironmentStrings(value)
     End Function
 
+    ''' <summary>
+    ''' A folder as Windows compares it: variables expanded, in any case, with or without a trailing
+    ''' backslash: "C:\" and "c:" give the same text.
+    ''' </summary>
+    Function Ordnervergleich(ByVal Pfad As String) As String
+        Return CStr(ChangeEnvVar(Pfad)).TrimEnd("\"c).ToLower
+    End Function
+
     Function ChangeToInt(ByVal value As Boolean)
         Dim tmpValue As Integer = 0
         ' True maps to 1 and False maps to 0.

@@ -164,7 +164,7 @@ Public Class frmDatabasesResetAdd
                 Try
                     Dim di As New IO.DirectoryInfo(txtSQLServerDataPath.Text)
                     For Each aFile As IO.FileInfo In di.GetFiles("*.mdf")
-                        If IO.Path.GetFileNameWithoutExtension(aFile.Name) <> "L_DATABASENAME" AndAlso IO.Path.GetFileNameWithoutExtension(aFile.Name) <> "master" AndAlso IO.Path.GetFileNameWithoutExtension(aFile.Name) <> "tempdb" AndAlso IO.Path.GetFileNameWithoutExtension(aFile.Name) <> "MSDB" Then
+                        If Not {"L_DATABASENAME", "master", "tempdb", "MSDB"}.Contains(IO.Path.GetFileNameWithoutExtension(aFile.Name)) Then
                             ' The extension is stripped from the file name, so "Sales.mdf" becomes
                             ' "Sales".
                             Dim Name As String = aFile.Name.Replace(aFile.Extension, "")

@@ -29,14 +29,12 @@ Public Class frmFolderResetAdd
         If Not bool Then Exit Sub
 
         ' The folder must exist before the protected test, which compares the entered text after
-        ' environment variable expansion, as Windows compares folders: in any case, with or
-        ' without a trailing backslash.
-        Dim Ordner = Function(Pfad As String) CStr(ChangeEnvVar(Pfad)).TrimEnd("\"c).ToLower
+        ' environment variable expansion, as Windows compares folders (Ordnervergleich).
         bool = CheckFolder(txtPathSource.Text)
         'Überprüfung, ob Verzeichnis existiert
         If bool Then
             'Schutz für Laufwerke und wichtige Verzeichnisse
-            If (Ordner(txtPathSource.Text) = Ordner("C:\") OrElse Ordner(txtPathSource.Text) = Ordner("C:")) Or Ordner(txtPathSource.Text) = Ordner("%userprofile%") Or Ordner(txtPathSource.Text) = Ordner("%localappdata%") Or Ordner(txtPathSource.Text) = Ordner("%appdata%") Or Ordner(txtPathSource.Text) = Ordner("%allusersprofile%") Or Ordner(txtPathSource.Text) = Ordner("%programdata%") Then
+            If (Ordnervergleich(txtPathSource.Text) = Ordnervergleich("C:\") OrElse Ordnervergleich(txtPathSource.Text) = Ordnervergleich("C:")) Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%userprofile%") Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%localappdata%") Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%appdata%") Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%allusersprofile%") Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%programdata%") Then
                 'Dialog
                 MsgBox("Protected folder " & txtPathSource.Text & " cannot be used as source!" & Msg("MsgBox_Title_Warning"))
                 txtPathSource.Focus()
@@ -51,7 +49,7 @@ Public Class frmFolderResetAdd
         'Überprüfung, ob Verzeichnis existiert
         If bool Then
             'Schutz für Laufwerke und wichtige Verzeichnisse
-            If (Ordner(txtPathTarget.Text) = Ordner("C:\") OrElse Ordner(txtPathTarget.Text) = Ordner("C:")) Or Ordner(txtPathTarget.Text) = Ordner("%userprofile%") Or Ordner(txtPathTarget.Text) = Ordner("%localappdata%") Or Ordner(txtPathTarget.Text) = Ordner("%appdata%") Or Ordner(txtPathTarget.Text) = Ordner("%allusersprofile%") Or Ordner(txtPathTarget.Text) = Ordner("%programdata%") Then
+            If (Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("C:\") OrElse Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("C:")) Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%userprofile%") Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%localappdata%") Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%appdata%") Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%allusersprofile%") Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%programdata%") Then
                 'Dialog
                 MsgBox("Protected folder " & txtPathTarget.Text & " cannot be used as destination!" & Msg("MsgBox_Title_Warning"))
                 txtPathTarget.Focus()

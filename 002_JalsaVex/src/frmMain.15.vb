@@ -190,14 +190,13 @@ Partial Public Class frmMain
                                 Dim ResetDifference As Boolean = sessionSettings.FolderResetInstances.Item(i).OnlyDifferece
 
                                 'Prüfen ob ein Pfad leergelassen wurde oder C:\ oder USERPROFILE drinsteht, was probelatisch wäre. MSGBox und Abbruch mit No
-                                ' Ordner werden wie unter Windows verglichen: in jeder Schreibweise, mit oder ohne \ am Ende.
-                                Dim Ordner = Function(Pfad As String) CStr(ChangeEnvVar(Pfad)).TrimEnd("\"c).ToLower
-                                If Ordner(ResetSource) = Ordner(MnemonicsVar(0)) Or Ordner(ResetSource) = Ordner(MnemonicsVar(1)) Or Ordner(MnemonicsVar(2)) = Ordner(ResetSource) Or Ordner(MnemonicsVar(3)) = Ordner(ResetSource) Or Ordner(MnemonicsVar(4)) = Ordner(ResetSource) Or Ordner(MnemonicsVar(5)) = Ordner(ResetSource) Or Ordner(MnemonicsVar(6)) = Ordner(ResetSource) Then
+                                ' Ordner werden wie unter Windows verglichen (Ordnervergleich).
+                                If Ordnervergleich(ResetSource) = Ordnervergleich(MnemonicsVar(0)) Or Ordnervergleich(ResetSource) = Ordnervergleich(MnemonicsVar(1)) Or Ordnervergleich(MnemonicsVar(2)) = Ordnervergleich(ResetSource) Or Ordnervergleich(MnemonicsVar(3)) = Ordnervergleich(ResetSource) Or Ordnervergleich(MnemonicsVar(4)) = Ordnervergleich(ResetSource) Or Ordnervergleich(MnemonicsVar(5)) = Ordnervergleich(ResetSource) Or Ordnervergleich(MnemonicsVar(6)) = Ordnervergleich(ResetSource) Then
                                     MsgBox(Msg(267) & ResetSource & Msg(268) & Msg(4), MsgBoxStyle.OkOnly)
                                     ' Exit Sub ends the whole batch. Folders already reset in this
                                     ' click stay reset, and any later checked boxes stay checked.
                                     Exit Sub
-                                ElseIf Ordner(ResetTarget) = Ordner(MnemonicsVar(7)) Or Ordner(ResetTarget) = Ordner(MnemonicsFilename(16)) Or Ordner(MnemonicsVar(8)) = Ordner(ResetTarget) Or Ordner(MnemonicsVar(9)) = Ordner(ResetTarget) Or Ordner(MnemonicsVar(10)) = Ordner(ResetTarget) Or Ordner(MnemonicsVar(11)) = Ordner(ResetTarget) Or Ordner(MnemonicsVar(5)) = Ordner(ResetTarget) Then
+                                ElseIf Ordnervergleich(ResetTarget) = Ordnervergleich(MnemonicsVar(7)) Or Ordnervergleich(ResetTarget) = Ordnervergleich(MnemonicsFilename(16)) Or Ordnervergleich(MnemonicsVar(8)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(MnemonicsVar(9)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(MnemonicsVar(10)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(MnemonicsVar(11)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(MnemonicsVar(5)) = Ordnervergleich(ResetTarget) Then
                                     MsgBox(Msg(269) & ResetTarget & Msg(270) & Msg(4), MsgBoxStyle.OkOnly)
                                     Exit Sub
                                 Else
