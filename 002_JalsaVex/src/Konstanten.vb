@@ -35,13 +35,13 @@ Module Konstanten
     ''' </summary>
     Public Const MainRegpath_Common_x64 As String = ""
 
-    ' CAD-Prozess (wie "SLDWORKS" in frmMain.7.vb)
+    ' CAD-Prozess (wie "SLDWORKS" in frmMain.ProfileMenu.vb)
     Public Const SWX As String = "SLDWORKS"
     Public Const SwProgamName As String = "SLDWORKS"
     ''' <summary>Anzeige vor einer Jahreszahl.</summary>
     Public Const strProfile As String = "SOLIDWORKS "
 
-    ' Bohrungsassistent: Schlüssel, Wertname und Werte, die LoadLastSettings (frmMain.5.vb) liest.
+    ' Bohrungsassistent: Schlüssel, Wertname und Werte, die LoadLastSettings liest.
     Public Const strRegPathMainProgFix As String = "Software\CaldarexPLM\CaldarexPDMSettings\frmOption"
     Public Const strRegkeyBHZB As String = "BohrungsassistentDialog"
     Public Const strRegValueAuswahlBehalten As String = "True"
@@ -64,7 +64,7 @@ Module Konstanten
     Public Const Delimiter As String = vbCrLf & vbCrLf
 
     ''' <summary>
-    ''' Registry-Namen aus frmMain.15.vb. 0-14 Composer-Profile (Schlüssel und Wertnamen wie
+    ''' Registry-Namen aus frmMain.FolderReset.vb. 0-14 Composer-Profile (Schlüssel und Wertnamen wie
     ''' Settings.InitRegProfileSettings), 15-19 Maustasten, 20-25 UI-Sprache (wie Beschriftungen),
     ''' 26 Ordner zurücksetzen (wie Settings.InitFolderResetSettings).
     ''' </summary>
@@ -133,8 +133,8 @@ Public NotInheritable Class Reg
 End Class
 
 ''' <summary>
-''' Wertnamen der Menü-Einstellungen (frmMain.13.vb); wo Settings/LoadLastSettings dieselbe
-''' Einstellung lesen, deren Namen. Programmfelder: der Programme-Schlüssel (Settings).
+''' Wertnamen der Menü-Einstellungen (frmMain.ProcessesAndMenus.vb); wo Settings/LoadLastSettings
+''' dieselbe Einstellung lesen, deren Namen. Programmfelder: der Programme-Schlüssel (Settings).
 ''' </summary>
 Public NotInheritable Class LannotoRegPath
     Public Const Autoupdate As String = "AutoUpdate"
@@ -145,8 +145,8 @@ Public NotInheritable Class LannotoRegPath
 End Class
 
 ''' <summary>
-''' Sprachkennungen einer CAD-Version (SWXSettings.Language), wie frmMain.5/6.vb sie setzen und
-''' vergleichen. Eine Klasse mit Texten, kein Enum: ein Enum ergäbe "0"/"1".
+''' Sprachkennungen einer CAD-Version (SWXSettings.Language), wie LoadLastSettings und
+''' frmMain.ImportProfile.vb sie setzen und vergleichen. Eine Klasse mit Texten, kein Enum: ein Enum ergäbe "0"/"1".
 ''' </summary>
 Public NotInheritable Class LanguageEnum
     Public Const german As String = "DE"
@@ -155,7 +155,7 @@ End Class
 
 Namespace Enumerationen
     ''' <summary>
-    ''' Nur über Imports JalsaVex.Enumerationen sichtbar (frmMain.11.vb): Sprachkennung einer
+    ''' Nur über Imports JalsaVex.Enumerationen sichtbar (frmMain.DatabaseSelection.vb): Sprachkennung einer
     ''' CAD-Version (German/English, wie LanguageEnum) und der daraus geschriebene MaxxDB-Wert.
     ''' </summary>
     Public Module Sprachen

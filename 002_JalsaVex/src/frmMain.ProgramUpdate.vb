@@ -316,7 +316,7 @@ Partial Public Class frmMain
 
     Private Sub ExplorerNeuStartenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExplorerNeuStartenToolStripMenuItem.Click
         ' The process is named as its display name names it, without ".exe" (as "SLDWORKS" for
-        ' "SLDWORKS.exe" in frmMain.7.vb).
+        ' "SLDWORKS.exe" in frmMain.ProfileMenu.vb).
         ProzessBeenden("explorer", "explorer.exe")
     End Sub
 End Class

@@ -183,7 +183,7 @@ Partial Public Class frmOptions
             ' although nothing reaches the registry.
             sessionSettings.MainSettings(0).Updatepath = Opt_Allgemein.txtUpdateOfflinePath.Text
             ' With path D:\Upd the file tested is D:\Upd\<assemblyName>.exe, the file the update
-            ' starts (frmMain.13, Programmupdatemsg). An empty path passes.
+            ' starts (frmMain.ProcessesAndMenus, Programmupdatemsg). An empty path passes.
             If Not Opt_Allgemein.txtUpdateOfflinePath.Text = "" AndAlso Not CheckFile(Opt_Allgemein.txtUpdateOfflinePath.Text + "\" + assemblyName + ".exe") = True Then
                 MsgBox(Msg(382) & "." & Msg(416), MsgBoxStyle.Critical, Msg(75))
                 Allgemein_anzeigen()
