@@ -154,13 +154,13 @@ Public Class MainWindowJobsTests
     <Fact>
     Public Sub LanguageMenuValueRelabelsTheWindowAndEachFileHasEveryKey()
         ' What EnglischToolStripMenuItem_Click writes before the restart.
-        Registry.SetValue(RegpathHKCU & MnemonicsRegpath(22), MnemonicsRegpath(23), MnemonicsSprache(1))
+        Registry.SetValue(RegpathHKCU & Registrynamen(22), Registrynamen(23), Sprachdateien(1))
         Dim main = Open()
         Assert.Equal("File", main.DateiToolStripMenuItem.Text)
         Dim keys = Function(f As String) New Resources.ResXResourceSet(Application.StartupPath & f).Cast(Of DictionaryEntry).Select(Function(e) CStr(e.Key)).ToList()
-        Dim german = keys(MnemonicsSprache(0))
-        Assert.Empty(german.Except(keys(MnemonicsSprache(1))))
-        Assert.Empty(german.Except(keys(MnemonicsSprache(2))))
+        Dim german = keys(Sprachdateien(0))
+        Assert.Empty(german.Except(keys(Sprachdateien(1))))
+        Assert.Empty(german.Except(keys(Sprachdateien(2))))
     End Sub
 
     <Theory>

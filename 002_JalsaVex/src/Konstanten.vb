@@ -68,7 +68,7 @@ Module Konstanten
     ''' Settings.InitRegProfileSettings), 15-19 Maustasten, 20-25 UI-Sprache (wie Beschriftungen),
     ''' 26 Ordner zurücksetzen (wie Settings.InitFolderResetSettings).
     ''' </summary>
-    Public ReadOnly MnemonicsRegpath As String() = {
+    Public ReadOnly Registrynamen As String() = {
         "\RegProfile", "\RegProfile", "\RegProfile", "Path", "Name",                ' 0-4
         "\RegProfile", "Name", "\RegProfile", "Version", "\RegProfile",            ' 5-9
         "SWXDelete", "Software\SolidWorks\Composer", "Software\SolidWorks\Composer", ' 10-12
@@ -80,7 +80,7 @@ Module Konstanten
         "\FolderReset"}                                                            ' 26
 
     ''' <summary>Logtexte; nur die benutzten Nummern sind belegt, die übrigen sind Nothing.</summary>
-    Public ReadOnly MnemonicsLog As String() = Tabelle(151, New Dictionary(Of Integer, String) From {
+    Public ReadOnly Logtexte As String() = Tabelle(151, New Dictionary(Of Integer, String) From {
         {4, " - Benutzer-Registry-Schlüssel ist nicht (mehr) vorhanden."},
         {20, vbTab},
         {21, " importiert."},
@@ -92,24 +92,24 @@ Module Konstanten
         {150, "Maustasten-Einstellung konnte nicht geschrieben werden."}})
 
     ''' <summary>Homepage, Ticketsystem, Fernwartungs-Download (auf diesen Rechner gerichtet).</summary>
-    Public ReadOnly MnemonicsWeb As String() = {
+    Public ReadOnly Webadressen As String() = {
         "http://localhost/", "http://localhost/tickets/", "http://localhost/download/"}
 
     ''' <summary>Sprachdateien neben der Exe (Deutsch, Englisch, Chinesisch vereinfacht).</summary>
-    Public ReadOnly MnemonicsSprache As String() = {
+    Public ReadOnly Sprachdateien As String() = {
         "\Language_deu.resx", "\Language_eng.resx", "\Language_chs.resx"}
 
     ''' <summary>
     ''' Ordner, die beim Ordner-Zurücksetzen nicht Quelle (0-6) bzw. Ziel (7-11 und 5) sein dürfen;
     ''' %VAR%-Texte werden mit ChangeEnvVar aufgelöst.
     ''' </summary>
-    Public ReadOnly MnemonicsVar As String() = {
+    Public ReadOnly GesperrteOrdner As String() = {
         "", "C:\", "%USERPROFILE%", "%SystemRoot%", "%ProgramFiles%", "%SystemDrive%\",  ' 0-5
         "%ProgramFiles(x86)%",                                                          ' 6
         "", "%USERPROFILE%", "%SystemRoot%", "%ProgramFiles%", "%ProgramFiles(x86)%"}   ' 7-11
 
     ''' <summary>Nur 16 ist belegt: das Laufwerk C:\ als verbotenes Ziel.</summary>
-    Public ReadOnly MnemonicsFilename As String() = Tabelle(17, New Dictionary(Of Integer, String) From {
+    Public ReadOnly GesperrteZiele As String() = Tabelle(17, New Dictionary(Of Integer, String) From {
         {16, "C:\"}})
 
     Private Function Tabelle(laenge As Integer, eintraege As Dictionary(Of Integer, String)) As String()

@@ -107,16 +107,16 @@ Partial Public Class frmMain
 
     Private Sub CheckMouseSettings()
         WriteLogFile(17)
-        If My.Computer.Registry.CurrentUser.OpenSubKey(MnemonicsRegpath(17), False) Is Nothing Then
+        If My.Computer.Registry.CurrentUser.OpenSubKey(Registrynamen(17), False) Is Nothing Then
             WriteLogFile(18)
         Else
             ' Mouse left: "1", as MausLinksToolStripMenuItem_Click writes it
-            If My.Computer.Registry.GetValue(MnemonicsRegpath(15), MnemonicsRegpath(16), Nothing) = "1" Then
+            If My.Computer.Registry.GetValue(Registrynamen(15), Registrynamen(16), Nothing) = "1" Then
                 MausLinksToolStripMenuItem.Checked = True
                 MausRechtsToolStripMenuItem.Checked = False
                 WriteLogFile(21)
 
-            ElseIf My.Computer.Registry.GetValue(MnemonicsRegpath(15), MnemonicsRegpath(16), Nothing) = "0" Then
+            ElseIf My.Computer.Registry.GetValue(Registrynamen(15), Registrynamen(16), Nothing) = "0" Then
 
                 MausLinksToolStripMenuItem.Checked = False
                 MausRechtsToolStripMenuItem.Checked = True

@@ -13,11 +13,11 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub VersRegProfilComposer(Version As String, Profilfeld As Object)
         If sessionSettings.MainSettings(0).Regprofile = 1 Then
-            Dim ComposerProfile As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(0))
+            Dim ComposerProfile As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & Registrynamen(0))
             Dim ZähltProfile As Integer = 0
-            If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(2), False) IsNot Nothing Then
+            If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & Registrynamen(2), False) IsNot Nothing Then
                 For Each Item As String In ComposerProfile.GetValueNames
-                    If Item.Contains(MnemonicsRegpath(4)) Then
+                    If Item.Contains(Registrynamen(4)) Then
                         ZähltProfile = ZähltProfile + 1
                         Continue For
                     End If
@@ -27,31 +27,31 @@ Partial Public Class frmMain
                 ' whose text and version both match is used.
                 For i As Integer = 0 To ZähltProfile - 1
                     'Profilbezeichnungen vergleichen
-                    If My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(5), MnemonicsRegpath(6) & (i + 1), Nothing) = Profilfeld.text _
-                        And My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(7), MnemonicsRegpath(8) & (i + 1), Nothing) = Version Then
-                        WriteLogFile(MnemonicsLog(109))
+                    If My.Computer.Registry.GetValue(RegpathHKLM & Registrynamen(5), Registrynamen(6) & (i + 1), Nothing) = Profilfeld.text _
+                        And My.Computer.Registry.GetValue(RegpathHKLM & Registrynamen(7), Registrynamen(8) & (i + 1), Nothing) = Version Then
+                        WriteLogFile(Logtexte(109))
                         ' When this value is False, the user key is removed before the import
                         ' below runs.
-                        If My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(9), MnemonicsRegpath(10) & (i + 1), Nothing) = False Then
-                            WriteLogFile(Msg(260) & Version & MnemonicsLog(111))
+                        If My.Computer.Registry.GetValue(RegpathHKLM & Registrynamen(9), Registrynamen(10) & (i + 1), Nothing) = False Then
+                            WriteLogFile(Msg(260) & Version & Logtexte(111))
                             'UserRegistry-Key löschen
-                            If My.Computer.Registry.CurrentUser.OpenSubKey(MnemonicsRegpath(11), False) Is Nothing Then
-                                WriteLogFile(Msg(261) & Version & MnemonicsLog(4))
+                            If My.Computer.Registry.CurrentUser.OpenSubKey(Registrynamen(11), False) Is Nothing Then
+                                WriteLogFile(Msg(261) & Version & Logtexte(4))
                             Else
-                                My.Computer.Registry.CurrentUser.DeleteSubKeyTree(MnemonicsRegpath(12))
-                                WriteLogFile(MnemonicsLog(4))
+                                My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Registrynamen(12))
+                                WriteLogFile(Logtexte(4))
                             End If
                         Else
-                            WriteLogFile(MnemonicsLog(109))
+                            WriteLogFile(Logtexte(109))
                         End If
                         ' Any failure while reading the path, expanding it or importing is caught
                         ' and logged, and the loop still ends after this profile.
                         Try
-                            Dim BinPath As String = ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(1), MnemonicsRegpath(3) & (i + 1), Nothing))
+                            Dim BinPath As String = ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & Registrynamen(1), Registrynamen(3) & (i + 1), Nothing))
                             RegistryImport(BinPath)
-                            WriteLogFile(Msg(262) & My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(7), MnemonicsRegpath(14) & (i + 1), Nothing) & Chr(34) & MnemonicsLog(20) & Chr(34) & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(9), MnemonicsRegpath(13) & (i + 1), Nothing)) & Chr(34) & MnemonicsLog(21))
+                            WriteLogFile(Msg(262) & My.Computer.Registry.GetValue(RegpathHKLM & Registrynamen(7), Registrynamen(14) & (i + 1), Nothing) & Chr(34) & Logtexte(20) & Chr(34) & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & Registrynamen(9), Registrynamen(13) & (i + 1), Nothing)) & Chr(34) & Logtexte(21))
                         Catch ex As Exception
-                            WriteLogFile(Msg(263) & My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(9), MnemonicsRegpath(14) & (i + 1), Nothing) & Chr(34) & MnemonicsLog(20) & Chr(34) & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & MnemonicsRegpath(5), MnemonicsRegpath(13) & (i + 1), Nothing)) & Chr(34) & MnemonicsLog(22))
+                            WriteLogFile(Msg(263) & My.Computer.Registry.GetValue(RegpathHKLM & Registrynamen(9), Registrynamen(14) & (i + 1), Nothing) & Chr(34) & Logtexte(20) & Chr(34) & ChangeEnvVar(My.Computer.Registry.GetValue(RegpathHKLM & Registrynamen(5), Registrynamen(13) & (i + 1), Nothing)) & Chr(34) & Logtexte(22))
                         End Try
                         Exit For
                     End If
@@ -63,50 +63,50 @@ Partial Public Class frmMain
     Private Sub MausLinksToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MausLinksToolStripMenuItem.Click
         ' If the value is already "1", nothing happens: no dialog appears and the menu checks are
         ' not updated.
-        If My.Computer.Registry.GetValue(MnemonicsRegpath(15), MnemonicsRegpath(16), Nothing) = "1" Then
+        If My.Computer.Registry.GetValue(Registrynamen(15), Registrynamen(16), Nothing) = "1" Then
             'DIALOG ERSCHEINT NICHT - ist vermutlich schon gelöscht
         Else
             Try
-                My.Computer.Registry.SetValue(MnemonicsRegpath(15), MnemonicsRegpath(16), "1")
-                WriteLogFile(MnemonicsLog(146))
+                My.Computer.Registry.SetValue(Registrynamen(15), Registrynamen(16), "1")
+                WriteLogFile(Logtexte(146))
                 MausLinksToolStripMenuItem.Checked = True
                 MausRechtsToolStripMenuItem.Checked = False
                 MsgBox(Msg(264), MsgBoxStyle.Information)
             Catch
-                WriteLogFile(MnemonicsLog(150))
+                WriteLogFile(Logtexte(150))
             End Try
         End If
     End Sub
 
     Private Sub MausRechtsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MausRechtsToolStripMenuItem.Click
         ' This acts only when the value is currently "1"; otherwise the click does nothing.
-        If My.Computer.Registry.GetValue(MnemonicsRegpath(18), MnemonicsRegpath(16), Nothing) = "1" Then
+        If My.Computer.Registry.GetValue(Registrynamen(18), Registrynamen(16), Nothing) = "1" Then
             Try
-                My.Computer.Registry.SetValue(MnemonicsRegpath(18), MnemonicsRegpath(16), "0")
-                WriteLogFile(MnemonicsLog(147))
+                My.Computer.Registry.SetValue(Registrynamen(18), Registrynamen(16), "0")
+                WriteLogFile(Logtexte(147))
                 MausLinksToolStripMenuItem.Checked = False
                 MausRechtsToolStripMenuItem.Checked = True
                 MsgBox(Msg(265), MsgBoxStyle.Information)
             Catch
-                WriteLogFile(MnemonicsLog(150))
+                WriteLogFile(Logtexte(150))
             End Try
         End If
     End Sub
 
     Private Sub TorlalioHomepageToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TorlalioHomepageToolStripMenuItem.Click
-        Process.Start(MnemonicsWeb(0))
+        Process.Start(Webadressen(0))
     End Sub
 
     Private Sub MyTorlalioTicketsystemToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MyTorlalioTicketsystemToolStripMenuItem.Click
-        Process.Start(MnemonicsWeb(1)) 'Ticketsystem
+        Process.Start(Webadressen(1)) 'Ticketsystem
     End Sub
 
     Private Sub DownloadTeamviewerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DownloadTeamviewerToolStripMenuItem.Click
-        Process.Start(MnemonicsWeb(2)) 'Teamviewer Download
+        Process.Start(Webadressen(2)) 'Teamviewer Download
     End Sub
 
     Private Sub DeutschToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeutschToolStripMenuItem.Click
-        My.Computer.Registry.SetValue(RegpathHKCU & MnemonicsRegpath(20), MnemonicsRegpath(21), MnemonicsSprache(0))
+        My.Computer.Registry.SetValue(RegpathHKCU & Registrynamen(20), Registrynamen(21), Sprachdateien(0))
         EnglischToolStripMenuItem.Checked = False
         DeutschToolStripMenuItem.Checked = True
         ChinesischvereinfachtToolStripMenuItem.Checked = False
@@ -117,7 +117,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub EnglischToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EnglischToolStripMenuItem.Click
-        My.Computer.Registry.SetValue(RegpathHKCU & MnemonicsRegpath(22), MnemonicsRegpath(23), MnemonicsSprache(1))
+        My.Computer.Registry.SetValue(RegpathHKCU & Registrynamen(22), Registrynamen(23), Sprachdateien(1))
         EnglischToolStripMenuItem.Checked = True
         DeutschToolStripMenuItem.Checked = False
         ChinesischvereinfachtToolStripMenuItem.Checked = False
@@ -126,7 +126,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ChinesischvereinfachtToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ChinesischvereinfachtToolStripMenuItem.Click
-        My.Computer.Registry.SetValue(RegpathHKCU & MnemonicsRegpath(24), MnemonicsRegpath(25), MnemonicsSprache(2))
+        My.Computer.Registry.SetValue(RegpathHKCU & Registrynamen(24), Registrynamen(25), Sprachdateien(2))
         EnglischToolStripMenuItem.Checked = False
         DeutschToolStripMenuItem.Checked = False
         ChinesischvereinfachtToolStripMenuItem.Checked = True
@@ -166,7 +166,7 @@ Partial Public Class frmMain
     Private Sub Ordnerbutton_click(sender As Object, e As EventArgs)
 
         'Prüfen ob wenigstensd irgend ein Ordner mit hakchen versehen ist, wenn ja Dialog btw. nix anzeigen
-        Dim sci As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(26))
+        Dim sci As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & Registrynamen(26))
         Dim Itemcount As Integer = 0
         ' Itemcount works only as a flag. It becomes 1 if any box is checked, so the question
         ' below is asked once for all folders.
@@ -191,12 +191,12 @@ Partial Public Class frmMain
 
                                 'Prüfen ob ein Pfad leergelassen wurde oder C:\ oder USERPROFILE drinsteht, was probelatisch wäre. MSGBox und Abbruch mit No
                                 ' Ordner werden wie unter Windows verglichen (Ordnervergleich).
-                                If Ordnervergleich(ResetSource) = Ordnervergleich(MnemonicsVar(0)) Or Ordnervergleich(ResetSource) = Ordnervergleich(MnemonicsVar(1)) Or Ordnervergleich(MnemonicsVar(2)) = Ordnervergleich(ResetSource) Or Ordnervergleich(MnemonicsVar(3)) = Ordnervergleich(ResetSource) Or Ordnervergleich(MnemonicsVar(4)) = Ordnervergleich(ResetSource) Or Ordnervergleich(MnemonicsVar(5)) = Ordnervergleich(ResetSource) Or Ordnervergleich(MnemonicsVar(6)) = Ordnervergleich(ResetSource) Then
+                                If Ordnervergleich(ResetSource) = Ordnervergleich(GesperrteOrdner(0)) Or Ordnervergleich(ResetSource) = Ordnervergleich(GesperrteOrdner(1)) Or Ordnervergleich(GesperrteOrdner(2)) = Ordnervergleich(ResetSource) Or Ordnervergleich(GesperrteOrdner(3)) = Ordnervergleich(ResetSource) Or Ordnervergleich(GesperrteOrdner(4)) = Ordnervergleich(ResetSource) Or Ordnervergleich(GesperrteOrdner(5)) = Ordnervergleich(ResetSource) Or Ordnervergleich(GesperrteOrdner(6)) = Ordnervergleich(ResetSource) Then
                                     MsgBox(Msg(267) & ResetSource & Msg(268) & Msg(4), MsgBoxStyle.OkOnly)
                                     ' Exit Sub ends the whole batch. Folders already reset in this
                                     ' click stay reset, and any later checked boxes stay checked.
                                     Exit Sub
-                                ElseIf Ordnervergleich(ResetTarget) = Ordnervergleich(MnemonicsVar(7)) Or Ordnervergleich(ResetTarget) = Ordnervergleich(MnemonicsFilename(16)) Or Ordnervergleich(MnemonicsVar(8)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(MnemonicsVar(9)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(MnemonicsVar(10)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(MnemonicsVar(11)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(MnemonicsVar(5)) = Ordnervergleich(ResetTarget) Then
+                                ElseIf Ordnervergleich(ResetTarget) = Ordnervergleich(GesperrteOrdner(7)) Or Ordnervergleich(ResetTarget) = Ordnervergleich(GesperrteZiele(16)) Or Ordnervergleich(GesperrteOrdner(8)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(GesperrteOrdner(9)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(GesperrteOrdner(10)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(GesperrteOrdner(11)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(GesperrteOrdner(5)) = Ordnervergleich(ResetTarget) Then
                                     MsgBox(Msg(269) & ResetTarget & Msg(270) & Msg(4), MsgBoxStyle.OkOnly)
                                     Exit Sub
                                 Else

@@ -166,11 +166,11 @@ Partial Public Class frmMain
 
 
         'Ordner Zurücksetzen überprüfung der Regedit
-        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(26), False) Is Nothing Then
+        If My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & Registrynamen(26), False) Is Nothing Then
             tcrMain.TabPages.Remove(TP_ORDNERZURUECKSETZEN)
             FLP_Ordner.Visible = False
         Else
-            Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & MnemonicsRegpath(26))
+            Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & Registrynamen(26))
             ZUSATZI = 0
 
             'Abfrage ob Systemkey vorhanden sind. Wenn zu viele existieren können diese den Programmstart verlangsamen
