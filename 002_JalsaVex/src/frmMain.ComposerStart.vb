@@ -68,19 +68,19 @@ Partial Public Class frmMain
         Dim registryKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks", False)
 
         If Not registryKey Is Nothing Then
-            Dim registryValueNames() As String = registryKey.GetSubKeyNames()
+            Dim registrySubkeyNames() As String = registryKey.GetSubKeyNames()
 
-            For Each registryValueName As String In registryValueNames
+            For Each registrySubkeyName As String In registrySubkeyNames
                 ' Only subkeys that hold a WindowsPos value under General\<name>\GeneralSetting1
                 ' are exported, each into its own file. UsrSubkey keeps only the last matching
                 ' file, so the import below restores only that one.
-                If Not My.Computer.Registry.GetValue(registryKey.ToString + "\General\" + registryValueName + "\GeneralSetting1", "WindowsPos", Nothing) Is Nothing Then
+                If Not My.Computer.Registry.GetValue(registryKey.ToString + "\General\" + registrySubkeyName + "\GeneralSetting1", "WindowsPos", Nothing) Is Nothing Then
                     ' Example: ComposerVersion "2020" and subkey "A" give
                     ' windowsTemp\CaldarexUserSettingBackup_2020_A.reg.
-                    UsrSubkey = windowsTemp + "\CaldarexUserSettingBackup_" + ComposerVersion + "_" + registryValueName + ".reg"
+                    UsrSubkey = windowsTemp + "\CaldarexUserSettingBackup_" + ComposerVersion + "_" + registrySubkeyName + ".reg"
 
                     'Schreiben
-                    RegistryExport(registryKey.ToString + "\General\" + registryValueName + "\GeneralSetting1", UsrSubkey)
+                    RegistryExport(registryKey.ToString + "\General\" + registrySubkeyName + "\GeneralSetting1", UsrSubkey)
                     WriteLogFile("Registry Export Path " + UsrSubkey + " complete")
                 End If
             Next

@@ -62,7 +62,7 @@ Partial Public Class frmMain
     ''' Returns Nothing when either the key or the value is missing. The first read uses False as
     ''' its default only to tell a missing value from a present one.
     ''' </summary>
-    Private Function GetReyKey(regkey As String, value As String) As Object
+    Private Function GetRegKey(regkey As String, value As String) As Object
         Dim key As String = Nothing
 
         If My.Computer.Registry.GetValue(regkey, value, False) IsNot Nothing Then

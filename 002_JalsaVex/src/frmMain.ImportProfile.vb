@@ -75,8 +75,8 @@ Partial Public Class frmMain
     ''' Keys that are absent are skipped, because DeleteSubKeyTree throws when a key does not exist.
     ''' </summary>
     Private Sub RegProfilClean(Version As String)
-        Dim Testen As Microsoft.Win32.RegistryKey
-        Testen = My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\" + Version, True)
+        Dim Versionsschluessel As Microsoft.Win32.RegistryKey
+        Versionsschluessel = My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\" + Version, True)
 
         ' SchluesselList is shared, so it is emptied before this method's keys are added.
         SchluesselList.Clear()
@@ -90,34 +90,34 @@ Partial Public Class frmMain
                 My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Schluessel)
             End If
         Next
-        Testen?.Close()
+        Versionsschluessel?.Close()
     End Sub
 
     Private Sub SaveTemplates()
         ' The registry ignores case, so "Solidworks" matches "SolidWorks". With Jahr "2022" this
         ' gives Software\SolidWorks\Solidworks 2022\User Templates.
-        Dim Test_1 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(0).Jahr + "\User Templates"
-        Dim Test_2 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(1).Jahr + "\User Templates"
-        Dim Test_3 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(2).Jahr + "\User Templates"
-        Dim Test_4 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(3).Jahr + "\User Templates"
+        Dim UserTemplates_1 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(0).Jahr + "\User Templates"
+        Dim UserTemplates_2 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(1).Jahr + "\User Templates"
+        Dim UserTemplates_3 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(2).Jahr + "\User Templates"
+        Dim UserTemplates_4 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(3).Jahr + "\User Templates"
 
-        Dim Test_1a As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(0).Jahr + "\Weldment Profiles"
-        Dim Test_2a As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(1).Jahr + "\Weldment Profiles"
-        Dim Test_3a As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(2).Jahr + "\Weldment Profiles"
-        Dim Test_4a As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(3).Jahr + "\Weldment Profiles"
+        Dim WeldmentProfiles_1 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(0).Jahr + "\Weldment Profiles"
+        Dim WeldmentProfiles_2 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(1).Jahr + "\Weldment Profiles"
+        Dim WeldmentProfiles_3 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(2).Jahr + "\Weldment Profiles"
+        Dim WeldmentProfiles_4 As String = "HKEY_CURRENT_USER\Software\SolidWorks\Solidworks " + sessionSettings.swxInstances(3).Jahr + "\Weldment Profiles"
 
 
         ' The file names come from Jahr, for example windowsTemp + "\User_Templates_2022.reg".
         ' ImportTemplates rebuilds the same names, so both methods must keep the same pattern.
-        Funktionen.RegistryExport(Test_1, windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(0).Jahr + ".reg")
-        Funktionen.RegistryExport(Test_2, windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(1).Jahr + ".reg")
-        Funktionen.RegistryExport(Test_3, windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(2).Jahr + ".reg")
-        Funktionen.RegistryExport(Test_4, windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(3).Jahr + ".reg")
+        Funktionen.RegistryExport(UserTemplates_1, windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(0).Jahr + ".reg")
+        Funktionen.RegistryExport(UserTemplates_2, windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(1).Jahr + ".reg")
+        Funktionen.RegistryExport(UserTemplates_3, windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(2).Jahr + ".reg")
+        Funktionen.RegistryExport(UserTemplates_4, windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(3).Jahr + ".reg")
 
-        Funktionen.RegistryExport(Test_1a, windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(0).Jahr + ".reg")
-        Funktionen.RegistryExport(Test_2a, windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(1).Jahr + ".reg")
-        Funktionen.RegistryExport(Test_3a, windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(2).Jahr + ".reg")
-        Funktionen.RegistryExport(Test_4a, windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(3).Jahr + ".reg")
+        Funktionen.RegistryExport(WeldmentProfiles_1, windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(0).Jahr + ".reg")
+        Funktionen.RegistryExport(WeldmentProfiles_2, windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(1).Jahr + ".reg")
+        Funktionen.RegistryExport(WeldmentProfiles_3, windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(2).Jahr + ".reg")
+        Funktionen.RegistryExport(WeldmentProfiles_4, windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(3).Jahr + ".reg")
     End Sub
 
     ''' <summary>
@@ -125,76 +125,76 @@ Partial Public Class frmMain
     ''' exported files.
     ''' </summary>
     Private Sub ImportTemplates()
-        Dim Test_1 As String = windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(0).Jahr + ".reg"
-        Dim Test_2 As String = windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(1).Jahr + ".reg"
-        Dim Test_3 As String = windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(2).Jahr + ".reg"
-        Dim Test_4 As String = windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(3).Jahr + ".reg"
+        Dim UserTemplates_1 As String = windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(0).Jahr + ".reg"
+        Dim UserTemplates_2 As String = windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(1).Jahr + ".reg"
+        Dim UserTemplates_3 As String = windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(2).Jahr + ".reg"
+        Dim UserTemplates_4 As String = windowsTemp + "\User_Templates_" + sessionSettings.swxInstances(3).Jahr + ".reg"
 
-        Dim Test_1a As String = windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(0).Jahr + ".reg"
-        Dim Test_2a As String = windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(1).Jahr + ".reg"
-        Dim Test_3a As String = windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(2).Jahr + ".reg"
-        Dim Test_4a As String = windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(3).Jahr + ".reg"
+        Dim WeldmentProfiles_1 As String = windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(0).Jahr + ".reg"
+        Dim WeldmentProfiles_2 As String = windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(1).Jahr + ".reg"
+        Dim WeldmentProfiles_3 As String = windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(2).Jahr + ".reg"
+        Dim WeldmentProfiles_4 As String = windowsTemp + "\Weldment_Profile_" + sessionSettings.swxInstances(3).Jahr + ".reg"
 
 
         ' VirtualStore holds the per-user redirected copies of machine-level keys. These are
         ' cleared before the saved values are imported.
-        Dim Carr_1 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(0).Jahr + "\User Templates"
-        Dim Carr_2 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(1).Jahr + "\User Templates"
-        Dim Carr_3 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(2).Jahr + "\User Templates"
-        Dim Carr_4 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(3).Jahr + "\User Templates"
-        Dim Carr_5 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(0).Jahr + "\Weldment Profiles"
-        Dim Carr_6 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(1).Jahr + "\Weldment Profiles"
-        Dim Carr_7 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(2).Jahr + "\Weldment Profiles"
-        Dim Carr_8 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(3).Jahr + "\Weldment Profiles"
+        Dim VirtualStoreUserTemplates_1 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(0).Jahr + "\User Templates"
+        Dim VirtualStoreUserTemplates_2 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(1).Jahr + "\User Templates"
+        Dim VirtualStoreUserTemplates_3 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(2).Jahr + "\User Templates"
+        Dim VirtualStoreUserTemplates_4 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(3).Jahr + "\User Templates"
+        Dim VirtualStoreWeldmentProfiles_1 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(0).Jahr + "\Weldment Profiles"
+        Dim VirtualStoreWeldmentProfiles_2 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(1).Jahr + "\Weldment Profiles"
+        Dim VirtualStoreWeldmentProfiles_3 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(2).Jahr + "\Weldment Profiles"
+        Dim VirtualStoreWeldmentProfiles_4 As String = "Software\Classes\VirtualStore\MACHINE\SOFTWARE\SOLIDWORKS\SolidWorks " + sessionSettings.swxInstances(3).Jahr + "\Weldment Profiles"
 
-        If RegistryCheckKeyCU(Carr_1) Then
-            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_1)
+        If RegistryCheckKeyCU(VirtualStoreUserTemplates_1) Then
+            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(VirtualStoreUserTemplates_1)
         End If
-        If RegistryCheckKeyCU(Carr_2) Then
-            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_2)
+        If RegistryCheckKeyCU(VirtualStoreUserTemplates_2) Then
+            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(VirtualStoreUserTemplates_2)
         End If
-        If RegistryCheckKeyCU(Carr_3) Then
-            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_3)
+        If RegistryCheckKeyCU(VirtualStoreUserTemplates_3) Then
+            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(VirtualStoreUserTemplates_3)
         End If
-        If RegistryCheckKeyCU(Carr_4) Then
-            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_4)
+        If RegistryCheckKeyCU(VirtualStoreUserTemplates_4) Then
+            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(VirtualStoreUserTemplates_4)
         End If
 
-        If RegistryCheckKeyCU(Carr_5) Then
-            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_5)
+        If RegistryCheckKeyCU(VirtualStoreWeldmentProfiles_1) Then
+            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(VirtualStoreWeldmentProfiles_1)
         End If
-        If RegistryCheckKeyCU(Carr_6) Then
-            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_6)
+        If RegistryCheckKeyCU(VirtualStoreWeldmentProfiles_2) Then
+            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(VirtualStoreWeldmentProfiles_2)
         End If
-        If RegistryCheckKeyCU(Carr_7) Then
-            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_7)
+        If RegistryCheckKeyCU(VirtualStoreWeldmentProfiles_3) Then
+            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(VirtualStoreWeldmentProfiles_3)
         End If
-        If RegistryCheckKeyCU(Carr_8) Then
-            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(Carr_8)
+        If RegistryCheckKeyCU(VirtualStoreWeldmentProfiles_4) Then
+            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(VirtualStoreWeldmentProfiles_4)
         End If
 
         ' These imports must run after the VirtualStore deletions above, or the new values would
         ' be removed again.
-        RegistryImport(Test_1)
-        RegistryImport(Test_2)
-        RegistryImport(Test_3)
-        RegistryImport(Test_4)
+        RegistryImport(UserTemplates_1)
+        RegistryImport(UserTemplates_2)
+        RegistryImport(UserTemplates_3)
+        RegistryImport(UserTemplates_4)
 
-        RegistryImport(Test_1a)
-        RegistryImport(Test_2a)
-        RegistryImport(Test_3a)
-        RegistryImport(Test_4a)
+        RegistryImport(WeldmentProfiles_1)
+        RegistryImport(WeldmentProfiles_2)
+        RegistryImport(WeldmentProfiles_3)
+        RegistryImport(WeldmentProfiles_4)
 
         ' Deleting the exports means a later run without SaveTemplates cannot import stale paths.
-        DeleteFile(Test_1)
-        DeleteFile(Test_2)
-        DeleteFile(Test_3)
-        DeleteFile(Test_4)
+        DeleteFile(UserTemplates_1)
+        DeleteFile(UserTemplates_2)
+        DeleteFile(UserTemplates_3)
+        DeleteFile(UserTemplates_4)
 
-        DeleteFile(Test_1a)
-        DeleteFile(Test_2a)
-        DeleteFile(Test_3a)
-        DeleteFile(Test_4a)
+        DeleteFile(WeldmentProfiles_1)
+        DeleteFile(WeldmentProfiles_2)
+        DeleteFile(WeldmentProfiles_3)
+        DeleteFile(WeldmentProfiles_4)
     End Sub
 
 #Region "btnClick"

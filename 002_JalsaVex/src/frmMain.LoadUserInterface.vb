@@ -152,7 +152,7 @@ Partial Public Class frmMain
         grpDatabases.Height = rbtOhneDB.Location.Y + rbtOhneDB.Size.Height + 10
 
         'Hier noch mal die Zusatzanwendungen (AddIns) prüfen:
-        Dim ZUSATZI As Integer = 0
+        Dim Anzahl As Integer = 0
         ' The state the Zusatzanwendungen menu and SaveSettings write. A missing key or value does
         ' not equal "True", so the add-in panel stays hidden.
         If My.Computer.Registry.GetValue(RegpathHKCU & strRegPathMainProgFix, LannotoRegPath.Zusatzprogrammstarten, Nothing) = "True" Then
@@ -170,18 +170,18 @@ Partial Public Class frmMain
             tcrMain.TabPages.Remove(TP_ORDNERZURUECKSETZEN)
             FLP_Ordner.Visible = False
         Else
-            Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & Registrynamen(26))
-            ZUSATZI = 0
+            Dim FolderResetKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & Registrynamen(26))
+            Anzahl = 0
 
             'Abfrage ob Systemkey vorhanden sind. Wenn zu viele existieren können diese den Programmstart verlangsamen
-            For Each dataName As String In LocalMachine_RunKey.GetValueNames
+            For Each dataName As String In FolderResetKey.GetValueNames
                 ' Only zero versus non-zero matters here, so the exact count has no effect. Entries
                 ' are counted as Settings.InitFolderResetSettings counts them.
                 If dataName.Contains("Destination") = True Then
-                    ZUSATZI = ZUSATZI + 1
+                    Anzahl = Anzahl + 1
                 End If
             Next
-            If ZUSATZI = 0 Then
+            If Anzahl = 0 Then
                 tcrMain.TabPages.Remove(TP_ORDNERZURUECKSETZEN)
                 FLP_Ordner.Visible = False
             Else
@@ -199,17 +199,17 @@ Partial Public Class frmMain
                 tcrMain.TabPages.Remove(TP_DATENBANKENZURUECKSETZEN)
                 FLP_DatenbankenZuruecksetzen.Visible = False
             Else
-                Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\DatabaseReset")
-                ZUSATZI = 0
+                Dim DatabaseResetKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\DatabaseReset")
+                Anzahl = 0
 
                 'Abfrage ob Systemkey vorhanden sind. Wenn zu viele existieren können diese den Programmstart verlangsamen
-                For Each dataName As String In LocalMachine_RunKey.GetValueNames
+                For Each dataName As String In DatabaseResetKey.GetValueNames
                     ' At least one entry (a "Name" value, as Settings counts them) keeps the tab.
                     If (dataName.Contains("Name")) Then
-                        ZUSATZI = ZUSATZI + 1
+                        Anzahl = Anzahl + 1
                     End If
                 Next
-                If ZUSATZI = 0 OrElse sessionSettings.MainSettings(0).Admin = 0 Then
+                If Anzahl = 0 OrElse sessionSettings.MainSettings(0).Admin = 0 Then
                     tcrMain.TabPages.Remove(TP_DATENBANKENZURUECKSETZEN)
                     FLP_DatenbankenZuruecksetzen.Visible = False
                 Else
@@ -229,17 +229,17 @@ Partial Public Class frmMain
             tcrMain.TabPages.Remove(TP_PROGRAMME)
             FLP_Programme.Visible = False
         Else
-            Dim LocalMachine_RunKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & LannotoRegPath.Programmfelder)
-            ZUSATZI = 0
+            Dim ProgramsKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & LannotoRegPath.Programmfelder)
+            Anzahl = 0
 
             'Abfrage ob Systemkey vorhanden sind. Wenn zu viele existieren können diese den Programmstart verlangsamen
-            For Each dataName As String In LocalMachine_RunKey.GetValueNames
+            For Each dataName As String In ProgramsKey.GetValueNames
                 ' At least one program (a "Name" value, as Settings counts them) keeps the tab.
                 If (dataName.Contains("Name")) Then
-                    ZUSATZI = ZUSATZI + 1
+                    Anzahl = Anzahl + 1
                 End If
             Next
-            If ZUSATZI = 0 Then
+            If Anzahl = 0 Then
                 tcrMain.TabPages.Remove(TP_PROGRAMME)
                 FLP_Programme.Visible = False
             Else
@@ -250,43 +250,43 @@ Partial Public Class frmMain
         End If
 
         'Wieviele Composer Versionen sind vorhanden
-        ZUSATZI = 0
+        Anzahl = 0
         'Jahresliste
         For Each dataName As String In Jahresliste
             ' Each entry of Jahresliste counts once when its setup value is present and not empty.
             If Not (My.Computer.Registry.GetValue(RegpathHKLM & "\SOFTWARE\Wow6432Node\coolOrange\Wow6432Node\" & dataName, "COPDM" & dataName & "Setup", Nothing) = "") Then
-                ZUSATZI = ZUSATZI + 1
+                Anzahl = Anzahl + 1
             End If
         Next
         ' With no Composer setup found, the page is hidden but stays in the tab list.
-        If ZUSATZI = 0 Then
+        If Anzahl = 0 Then
             TP_COMPOSER.Visible = False
-        ElseIf ZUSATZI = 1 Then
+        ElseIf Anzahl = 1 Then
             FLP_Composer.Width = grpComposerVers1.Width + 10
             ' One version needs a 10 px margin, several need 25, e.g. two 100 px groups give 225.
-            FLP_Composer.Height = (grpComposerVers1.Height * ZUSATZI) + 10
+            FLP_Composer.Height = (grpComposerVers1.Height * Anzahl) + 10
             TP_COMPOSER.Visible = True
             FLP_Composer.Location = New Point(3, 3)
         Else
             FLP_Composer.Width = grpComposerVers1.Width + 10
-            FLP_Composer.Height = (grpComposerVers1.Height * ZUSATZI) + 25
+            FLP_Composer.Height = (grpComposerVers1.Height * Anzahl) + 25
             TP_COMPOSER.Visible = True
             FLP_Composer.Location = New Point(3, 3)
         End If
 
         'Wieviele SolidWorksversionen installiert
-        ZUSATZI = 0
+        Anzahl = 0
         ' Counts active slots for the panel height below. A slot is active only when Active equals
         ' 1.
-        If sessionSettings.swxInstances(0).Active = 1 Then ZUSATZI += 1
-        If sessionSettings.swxInstances(1).Active = 1 Then ZUSATZI += 1
-        If sessionSettings.swxInstances(2).Active = 1 Then ZUSATZI += 1
-        If sessionSettings.swxInstances(3).Active = 1 Then ZUSATZI += 1
+        If sessionSettings.swxInstances(0).Active = 1 Then Anzahl += 1
+        If sessionSettings.swxInstances(1).Active = 1 Then Anzahl += 1
+        If sessionSettings.swxInstances(2).Active = 1 Then Anzahl += 1
+        If sessionSettings.swxInstances(3).Active = 1 Then Anzahl += 1
         FLP_SOLIDWORKS.Location = New Point(3, 3)
         FLP_SOLIDWORKS.Width = grpSolidworksVers1.Width + 10
         ' Panel height grows with the number of active versions, e.g. three active and a 100 px
         ' group give 3 * 100 + 30 = 330.
-        FLP_SOLIDWORKS.Height = (grpSolidworksVers1.Height * ZUSATZI) + 30
+        FLP_SOLIDWORKS.Height = (grpSolidworksVers1.Height * Anzahl) + 30
 
         ' The database panel sits right of the version panel at the same top, so the version
         ' panel's width must be set first.

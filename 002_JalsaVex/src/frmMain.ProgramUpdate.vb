@@ -156,7 +156,7 @@ Partial Public Class frmMain
         End If
     End Sub
     Public Function DownloadUpdate()
-        Dim willkommen As String
+        Dim sTempPath As String
         Dim sSourcePath As String
         Dim fSaveFile As New SaveFileDialog
 
@@ -167,7 +167,7 @@ Partial Public Class frmMain
         fSaveFile.FileName = assemblyName & ""
 
         If fSaveFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            willkommen = windowsTemp & assemblyName & ""
+            sTempPath = windowsTemp & assemblyName & ""
             sSourcePath = fSaveFile.FileName
 
 

@@ -30,8 +30,8 @@ Partial Public Class frmMain
             ' save them. Anz counts every value name containing "Name", and the loop below probes
             ' indices 1 to Anz. For example, Name1 and Name2 give Anz = 2.
             If My.Computer.Registry.LocalMachine.OpenSubKey(OpenKeyRead & "\RegProfile", False) IsNot Nothing Then
-                For Each subkeyName As String In regSOLIDWORKSKey.GetValueNames()
-                    If subkeyName.Contains("Name") Then
+                For Each valueName As String In regSOLIDWORKSKey.GetValueNames()
+                    If valueName.Contains("Name") Then
                         Anz = Anz + 1
                     End If
                 Next
@@ -94,8 +94,8 @@ Partial Public Class frmMain
                 ' SelectedIndex and Text are read late-bound, so Profilfeld must be a combo box;
                 ' index 0 is its "no profile" entry (LoadSWXRegProfilesSettings).
                 If (Profilfeld.SelectedIndex > 0) Then
-                    For Each subkeyName As String In regSOLIDWORKSKey.GetValueNames()
-                        If subkeyName.Contains("Name") Then
+                    For Each valueName As String In regSOLIDWORKSKey.GetValueNames()
+                        If valueName.Contains("Name") Then
                             Anz = Anz + 1
                         End If
                     Next

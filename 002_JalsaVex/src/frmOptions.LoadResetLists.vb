@@ -9,18 +9,18 @@ Partial Class frmOptions
 
         ' One font object is shared by the column headers, cells and row headers so that all three
         ' match.
-        Dim ignorecase As New Font(Opt_DatenbankenZuruecksetzen.dgvResetDatabases.ColumnHeadersDefaultCellStyle.Font.Size, CType(8, Single))
-        Opt_DatenbankenZuruecksetzen.dgvResetDatabases.ColumnHeadersDefaultCellStyle.Font = ignorecase
-        Opt_DatenbankenZuruecksetzen.dgvResetDatabases.DefaultCellStyle.Font = ignorecase
-        Opt_DatenbankenZuruecksetzen.dgvResetDatabases.RowHeadersDefaultCellStyle.Font = ignorecase
+        Dim cellFont As New Font(Opt_DatenbankenZuruecksetzen.dgvResetDatabases.ColumnHeadersDefaultCellStyle.Font.Size, CType(8, Single))
+        Opt_DatenbankenZuruecksetzen.dgvResetDatabases.ColumnHeadersDefaultCellStyle.Font = cellFont
+        Opt_DatenbankenZuruecksetzen.dgvResetDatabases.DefaultCellStyle.Font = cellFont
+        Opt_DatenbankenZuruecksetzen.dgvResetDatabases.RowHeadersDefaultCellStyle.Font = cellFont
         Opt_DatenbankenZuruecksetzen.dgvResetDatabases.AllowUserToResizeColumns = False
 
         'Datagrid header aufbauen
         Opt_DatenbankenZuruecksetzen.dgvResetDatabases.ColumnCount = 8
         Opt_DatenbankenZuruecksetzen.dgvResetDatabases.TopLeftHeaderCell.Value = ("Überschrift")
         Opt_DatenbankenZuruecksetzen.dgvResetDatabases.TopLeftHeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-        Dim sixteen As New Font(Opt_DatenbankenZuruecksetzen.dgvResetDatabases.ColumnHeadersDefaultCellStyle.Font.Size, CType(20, Single))
-        Opt_DatenbankenZuruecksetzen.dgvResetDatabases.TopLeftHeaderCell.Style.Font = sixteen
+        Dim headerFont As New Font(Opt_DatenbankenZuruecksetzen.dgvResetDatabases.ColumnHeadersDefaultCellStyle.Font.Size, CType(20, Single))
+        Opt_DatenbankenZuruecksetzen.dgvResetDatabases.TopLeftHeaderCell.Style.Font = headerFont
         Opt_DatenbankenZuruecksetzen.dgvResetDatabases.Columns(0).Name = Beschriftungen.Msg(2605)
         Opt_DatenbankenZuruecksetzen.dgvResetDatabases.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
         Opt_DatenbankenZuruecksetzen.dgvResetDatabases.Columns(0).ReadOnly = True
@@ -110,18 +110,18 @@ Partial Class frmOptions
     ''' </summary>
     Public Sub LoadOrdnerZuruecksetzen()
 
-        Dim ignorecase As New Font(Opt_OrdnerZuruecksetzen.dgvResetFolder.ColumnHeadersDefaultCellStyle.Font.Size, CType(8, Single))
-        Opt_OrdnerZuruecksetzen.dgvResetFolder.ColumnHeadersDefaultCellStyle.Font = ignorecase
-        Opt_OrdnerZuruecksetzen.dgvResetFolder.DefaultCellStyle.Font = ignorecase
-        Opt_OrdnerZuruecksetzen.dgvResetFolder.RowHeadersDefaultCellStyle.Font = ignorecase
+        Dim cellFont As New Font(Opt_OrdnerZuruecksetzen.dgvResetFolder.ColumnHeadersDefaultCellStyle.Font.Size, CType(8, Single))
+        Opt_OrdnerZuruecksetzen.dgvResetFolder.ColumnHeadersDefaultCellStyle.Font = cellFont
+        Opt_OrdnerZuruecksetzen.dgvResetFolder.DefaultCellStyle.Font = cellFont
+        Opt_OrdnerZuruecksetzen.dgvResetFolder.RowHeadersDefaultCellStyle.Font = cellFont
         Opt_OrdnerZuruecksetzen.dgvResetFolder.AllowUserToResizeColumns = False
 
         'Datagrid header aufbauen
         Opt_OrdnerZuruecksetzen.dgvResetFolder.ColumnCount = 3
         Opt_OrdnerZuruecksetzen.dgvResetFolder.TopLeftHeaderCell.Value = ("Überschrift")
         Opt_OrdnerZuruecksetzen.dgvResetFolder.TopLeftHeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-        Dim sixteen As New Font(Opt_OrdnerZuruecksetzen.dgvResetFolder.ColumnHeadersDefaultCellStyle.Font.Size, CType(20, Single))
-        Opt_OrdnerZuruecksetzen.dgvResetFolder.TopLeftHeaderCell.Style.Font = sixteen
+        Dim headerFont As New Font(Opt_OrdnerZuruecksetzen.dgvResetFolder.ColumnHeadersDefaultCellStyle.Font.Size, CType(20, Single))
+        Opt_OrdnerZuruecksetzen.dgvResetFolder.TopLeftHeaderCell.Style.Font = headerFont
 
         Opt_OrdnerZuruecksetzen.dgvResetFolder.Columns(0).Name = Beschriftungen.Msg(100074)
         Opt_OrdnerZuruecksetzen.dgvResetFolder.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
