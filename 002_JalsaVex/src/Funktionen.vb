@@ -26,8 +26,7 @@ Module Funktionen
             Else
                 .SelectedPath = ChangeEnvVar(field.text)
             End If
-            Dim result As DialogResult = FolderBrowserDialog1.ShowDialog()
-            If (result = DialogResult.OK) Then
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
                 ' The field changes only when the user confirms with OK.
                 field.Text = .SelectedPath
             End If
@@ -280,8 +279,7 @@ Module Funktionen
     End Function
 
     Function CreateFolder(ByVal foldername As String)
-        Dim FSO As Object
-        FSO = CreateObject("Scripting.FileSystemObject")
+        CreateObject("Scripting.FileSystemObject")
         If (IO.Directory.Exists(ChangeEnvVar(foldername))) Then
             frmMain.WriteLogFile("Path " & ChangeEnvVar(foldername) & ControlChars.Quote & " " & Beschriftungen.Msg("KW_gefunden_KRAX"))
             Return True
@@ -398,8 +396,7 @@ Module Funktionen
     Public Function CreateAddinCheckbox(ByVal Name As String, ByVal Jahr As String)
         Dim AppReg = My.Computer.Registry.LocalMachine.OpenSubKey(Regpathapp & Jahr & "\AddInsStartup")
         If Not AppReg Is Nothing Then
-            Dim tmpArray As String() = AppReg.GetSubKeyNames
-            For Each tmpRegvalue As String In tmpArray
+            For Each tmpRegvalue As String In AppReg.GetSubKeyNames
                 Dim tmpAddinName As String = My.Computer.Registry.GetValue(Hklm & Regpathapp & Jahr & "\AddInsStartup\" & tmpRegvalue, "Title", Nothing)
                 ' Only the first subkey whose Title equals Name produces a checkbox. If none
                 ' matches, the function returns Nothing.
@@ -446,8 +443,7 @@ Module Funktionen
         If My.Computer.Registry.GetValue(RegpathHKLM & Regpath, "CLSID" & Jahr, False) Then
             Dim Reg = My.Computer.Registry.LocalMachine.OpenSubKey(VersionsregpathhkLM & Regpath & Jahr & "\")
             If Not Reg Is Nothing Then
-                Dim tmpArray As String() = Reg.GetSubKeyNames
-                For Each tmpRegvalue As String In tmpArray
+                For Each tmpRegvalue As String In Reg.GetSubKeyNames
                     If My.Computer.Registry.GetValue(Hklm & VersionsregpathhkLM & Regpath & Jahr & "\" & tmpRegvalue, "Description", Nothing) = Name Then
                         value = tmpRegvalue
                         ' The first subkey whose Description matches wins.
@@ -464,8 +460,7 @@ Module Funktionen
         If My.Computer.Registry.GetValue(RegpathHKLM & Regpathapp, "CLSID" & Jahr, False) Then
             Dim Reg = My.Computer.Registry.LocalMachine.OpenSubKey(VersionsregpathhkLM & Regpathapp & Jahr & "\")
             If Not Reg Is Nothing Then
-                Dim tmpArray As String() = Reg.GetSubKeyNames
-                For Each tmpRegvalue As String In tmpArray
+                For Each tmpRegvalue As String In Reg.GetSubKeyNames
                     If My.Computer.Registry.GetValue(Hklm & VersionsregpathhkLM & Regpathapp & Jahr & "\" & tmpRegvalue, "Description", Nothing) = Name Then
                         value = tmpRegvalue
                         Exit For

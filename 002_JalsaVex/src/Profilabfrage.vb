@@ -166,23 +166,21 @@ Public Class Profilabfrage
                 frmMain.WriteLogFile("ExportRegistry: " & Regfile & " existiert nicht.")
             End If
 
-            Dim Tempdatei As String
-
             If cboVersion.Text = Msg("4288") Then
 
                 ' Index 3 is read here, so swxInstances must hold at least four entries. A version
                 ' without a registry key is skipped inside ExportRegistry and adds nothing to
                 ' Regfile.
-                Tempdatei = ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(0).Version, windowsTemp & "\" & sessionSettings.swxInstances(0).Jahr & "_1.reg", Regfile)
+                ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(0).Version, windowsTemp & "\" & sessionSettings.swxInstances(0).Jahr & "_1.reg", Regfile)
                 frmMain.WriteLogFile(Message)
 
-                Tempdatei = ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(1).Version, windowsTemp & "\" & sessionSettings.swxInstances(1).Jahr & "_1.reg", Regfile)
+                ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(1).Version, windowsTemp & "\" & sessionSettings.swxInstances(1).Jahr & "_1.reg", Regfile)
                 frmMain.WriteLogFile(Message)
 
-                Tempdatei = ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(2).Version, windowsTemp & "\" & sessionSettings.swxInstances(2).Jahr & "_1.reg", Regfile)
+                ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(2).Version, windowsTemp & "\" & sessionSettings.swxInstances(2).Jahr & "_1.reg", Regfile)
                 frmMain.WriteLogFile(Message)
 
-                Tempdatei = ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(3).Version, windowsTemp & "\" & sessionSettings.swxInstances(3).Jahr & "_1.reg", Regfile)
+                ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(3).Version, windowsTemp & "\" & sessionSettings.swxInstances(3).Jahr & "_1.reg", Regfile)
                 frmMain.WriteLogFile(Message)
 
                 ' Runs once, after all appends, so the headers of every export can be merged into
@@ -190,22 +188,22 @@ Public Class Profilabfrage
                 TextFileAendern(Regfile)
                 MsgBox(Msg("4294")) ' Profile exportiert
             ElseIf cboVersion.Text = sessionSettings.swxInstances(0).Version Then
-                Tempdatei = ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(0).Version, windowsTemp & "\" & sessionSettings.swxInstances(0).Jahr & "_1.reg", Regfile)
+                ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(0).Version, windowsTemp & "\" & sessionSettings.swxInstances(0).Jahr & "_1.reg", Regfile)
                 frmMain.WriteLogFile(Message)
                 TextFileAendern(Regfile)
                 MsgBox(Msg("4293"))
             ElseIf cboVersion.Text = sessionSettings.swxInstances(1).Version Then
-                Tempdatei = ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(1).Version, windowsTemp & "\" & sessionSettings.swxInstances(1).Jahr & "_1.reg", Regfile)
+                ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(1).Version, windowsTemp & "\" & sessionSettings.swxInstances(1).Jahr & "_1.reg", Regfile)
                 frmMain.WriteLogFile(Message)
                 TextFileAendern(Regfile)
                 MsgBox(Msg("4293"))
             ElseIf cboVersion.Text = sessionSettings.swxInstances(2).Version Then
-                Tempdatei = ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(2).Version, windowsTemp & "\" & sessionSettings.swxInstances(2).Jahr & "_1.reg", Regfile)
+                ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(2).Version, windowsTemp & "\" & sessionSettings.swxInstances(2).Jahr & "_1.reg", Regfile)
                 frmMain.WriteLogFile(Message)
                 TextFileAendern(Regfile)
                 MsgBox(Msg("4293"))
             ElseIf cboVersion.Text = sessionSettings.swxInstances(3).Version Then
-                Tempdatei = ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(3).Version, windowsTemp & "\" & sessionSettings.swxInstances(3).Jahr & "_1.reg", Regfile)
+                ExportRegistry("Software\SolidWorks\" & sessionSettings.swxInstances(3).Version, windowsTemp & "\" & sessionSettings.swxInstances(3).Jahr & "_1.reg", Regfile)
                 frmMain.WriteLogFile(Message)
                 TextFileAendern(Regfile)
                 MsgBox(Msg("4293"))

@@ -143,7 +143,6 @@ Public Class Zusatzprogramme
                 ' Right-click also moves the current cell to this row, because the delete item
                 ' removes CurrentRow.
                 dgvZusatzprogramme.Rows(e.RowIndex).Selected = True
-                Dim RowIndex As Integer = e.RowIndex
                 dgvZusatzprogramme.CurrentCell = dgvZusatzprogramme.Rows(e.RowIndex).Cells(1)
                 ContextMenuStrip1.Show(dgvZusatzprogramme, e.Location)
                 ContextMenuStrip1.Show(Cursor.Position)

@@ -153,7 +153,6 @@ Public Class ctlDatabasesReset
         If e.RowIndex >= 0 AndAlso e.Button = Windows.Forms.MouseButtons.Right Then
             Me.dgvResetDatabases.Rows(e.RowIndex).Selected = True
 
-            Dim wf As Integer = e.RowIndex
             Me.dgvResetDatabases.CurrentCell = Me.dgvResetDatabases.Rows(e.RowIndex).Cells(1)
 
             Me.ContextMenuStrip1.Show(dgvResetDatabases, e.Location)

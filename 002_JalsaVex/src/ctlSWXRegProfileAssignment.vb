@@ -90,7 +90,7 @@ Public Class ctlSWXRegProfileAssignment
                 ' The row is overwritten with rowdata unless Funktion was set to Msg("109") while
                 ' the dialog was open.
                 If Funktion <> Msg("109") Then
-                    dgvProfilzuordnung.Rows(e.RowIndex).SetValues(CType(rowdata, Object()))
+                    dgvProfilzuordnung.Rows(e.RowIndex).SetValues(rowdata)
                 End If
             End If
         End If
@@ -144,12 +144,9 @@ Public Class ctlSWXRegProfileAssignment
     End Sub
 
     Private Sub DGV_MaxxDBParameter_MouseUp(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgvProfilzuordnung.CellMouseUp
-        Dim pagerow As Integer
-
         If e.RowIndex >= 0 Then
             If e.Button = MouseButtons.Right Then
                 dgvProfilzuordnung.Rows(e.RowIndex).Selected = True
-                pagerow = e.RowIndex
                 ' Setting the current cell makes the delete item remove the row that was
                 ' right-clicked.
                 dgvProfilzuordnung.CurrentCell = dgvProfilzuordnung.Rows(e.RowIndex).Cells(1)

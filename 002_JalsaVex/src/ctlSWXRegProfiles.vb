@@ -111,16 +111,13 @@ Public Class ctlSWXRegProfiles
     End Sub
 
     Private Sub dgvRegprofile_MouseUp(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgvRegprofile.CellMouseUp
-        Dim row As Integer
-
         If e.RowIndex >= 0 Then
             If e.Button = MouseButtons.Right Then
 
                 ' Making column 1 of the clicked row current lets the delete item act on that row
                 ' through CurrentRow.
                 dgvRegprofile.Rows(e.RowIndex).Selected = True
-                row = e.RowIndex
-                dgvRegprofile.CurrentCell = dgvRegprofile.Rows(row).Cells(1)
+                dgvRegprofile.CurrentCell = dgvRegprofile.Rows(e.RowIndex).Cells(1)
                 ContextMenuStrip1.Show(dgvRegprofile, e.Location)
                 ContextMenuStrip1.Show(Cursor.Position)
 

@@ -20,8 +20,7 @@ Public Class frmDatabasesResetAdd
             ' instance becomes the data copy template: folder X with name DB1 gives X and X\DB1.
             ' An empty name is contained in every path, so nothing is appended.
             If Not txtSQLServerDataSourcePath.Text.ToLower.Contains(cboName.Text.ToLower) Then
-                Dim Pfad As String = txtSQLServerDataSourcePath.Text
-                txtDataSourcePath.Text = Pfad & "\" & cboName.Text
+                txtDataSourcePath.Text = txtSQLServerDataSourcePath.Text & "\" & cboName.Text
             End If
         End If
 
@@ -45,7 +44,7 @@ Public Class frmDatabasesResetAdd
             cboName.DropDownStyle = ComboBoxStyle.DropDownList
             ' Profile names are the subkey names under the current user key for this machine name.
             ' If the key is missing, the list stays empty. Errors keep whatever was added so far.
-            Dim rkey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Calvonix\" & My.Computer.Name.ToString & "\Ruecksicherungsdatei")
+            Dim rkey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Calvonix\" & My.Computer.Name & "\Ruecksicherungsdatei")
             Try
                 If Not rkey Is Nothing Then
                     For Each subKeyName As String In rkey.GetSubKeyNames
@@ -167,8 +166,7 @@ Public Class frmDatabasesResetAdd
                         If Not {"L_DATABASENAME", "master", "tempdb", "MSDB"}.Contains(IO.Path.GetFileNameWithoutExtension(aFile.Name)) Then
                             ' The extension is stripped from the file name, so "Sales.mdf" becomes
                             ' "Sales".
-                            Dim Name As String = aFile.Name.Replace(aFile.Extension, "")
-                            cboName.Items.Add(Name)
+                            cboName.Items.Add(aFile.Name.Replace(aFile.Extension, ""))
                         End If
                     Next
                 Catch Ex As Exception

@@ -58,7 +58,6 @@ Partial Public Class frmMain
 
         Dim MainRK As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & LannotoRegPath.Programmfelder)
 
-        Dim icon1 As System.Drawing.Icon
         Dim valuecount = 0
 
         FLP_Programme.Controls.Clear()
@@ -83,16 +82,16 @@ Partial Public Class frmMain
                     strpath = CType(ChangeEnvVar(CType(My.Computer.Registry.GetValue(RegpathHKLM & LannotoRegPath.Programmfelder, "Path" & i + 1, Nothing), String)), String)
 
                     Try
-                        sysiconImg = icon1.ExtractAssociatedIcon(strpath)
+                        sysiconImg = System.Drawing.Icon.ExtractAssociatedIcon(strpath)
                     Catch ex As Exception
                         If strpath.ToLower.Contains("angular") Then
                             Try
-                                sysiconImg = icon1.ExtractAssociatedIcon("C:\Windows\system32\cmd.exe")
+                                sysiconImg = System.Drawing.Icon.ExtractAssociatedIcon("C:\Windows\system32\cmd.exe")
                             Catch exx As Exception
                             End Try
                         Else
                             Try
-                                sysiconImg = icon1.ExtractAssociatedIcon("C:\Windows\system32\msiexec.exe")
+                                sysiconImg = System.Drawing.Icon.ExtractAssociatedIcon("C:\Windows\system32\msiexec.exe")
                             Catch exx As Exception
                             End Try
                         End If
@@ -117,7 +116,7 @@ Partial Public Class frmMain
                         .AutoSize = False
                         .Size = New Size(48, 48)
                         .BackColor = Color.Transparent
-                        .BackgroundImage = CType(sysiconImg.ToBitmap, Image)
+                        .BackgroundImage = sysiconImg.ToBitmap
                         .BackgroundImageLayout = ImageLayout.Stretch
                         .Name = "btn_prog_" & i + 1
                         .Tag = i + 1

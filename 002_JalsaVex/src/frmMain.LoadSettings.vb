@@ -17,13 +17,10 @@ Partial Public Class frmMain
     Private Sub LoadSWXRegProfilesSettings()
         Dim regKey As RegistryKey
         Dim regKeyProfile As RegistryKey
-        Dim swxRegValueNames As String()
         regKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\RegProfile")
 
         ProfileAnzahl = 0
-        Dim regKeyProfilPath As String
-        regKeyProfilPath = MainRegpath & "\RegProfile"
-        regKeyProfile = My.Computer.Registry.LocalMachine.OpenSubKey(regKeyProfilPath, False)
+        regKeyProfile = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\RegProfile", False)
         If regKeyProfile Is Nothing Then
             'keine lizensierten Benutzer!?
         Else
@@ -49,8 +46,7 @@ Partial Public Class frmMain
 
             ' The number of profile slots comes from the value names that contain "Name", as
             ' Settings counts them. For example, three such names means slots 1 to 3 are read.
-            swxRegValueNames = regKey.GetValueNames
-            For Each swxRegValueName As String In swxRegValueNames
+            For Each swxRegValueName As String In regKey.GetValueNames
                 If swxRegValueName.Contains("Name") Then
                     ProfileAnzahl += 1
                 End If
@@ -162,18 +158,18 @@ Partial Public Class frmMain
                 WriteLogFile("+++++++++++++++++++++++++" & sessionSettings.ServiceInstances(i).Displayname & "++++++++++++++++++++++++")
                 ' The parent item is named by the display name. Each child is named by the display
                 ' name plus its message text, which keeps child names distinct across services.
-                Dim SuperFancyMenuItem As New ToolStripMenuItem(sessionSettings.ServiceInstances(i).Displayname, Nothing, Nothing, sessionSettings.ServiceInstances(i).Displayname)
+                Dim ServiceMenuItem As New ToolStripMenuItem(sessionSettings.ServiceInstances(i).Displayname, Nothing, Nothing, sessionSettings.ServiceInstances(i).Displayname)
                 Dim ServicestartMenuItem As New ToolStripMenuItem(Msg("210").ToString(), Nothing, Nothing, (sessionSettings.ServiceInstances(i).Displayname & " " & Msg("210").ToString()))
                 Dim ServicestopMenuItem As New ToolStripMenuItem(Msg("211").ToString(), Nothing, Nothing, (sessionSettings.ServiceInstances(i).Displayname & " " & Msg("211").ToString()))
                 Dim ServicerestartMenuItem As New ToolStripMenuItem(Msg("212").ToString(), Nothing, Nothing, (sessionSettings.ServiceInstances(i).Displayname & " " & Msg("212").ToString()))
                 ' The entries of an earlier call were cleared above, so a second call gives one set.
-                DiensteStripMenuItem.DropDownItems.Add(SuperFancyMenuItem)
-                SuperFancyMenuItem.DropDownItems.Add(ServicestartMenuItem)
-                SuperFancyMenuItem.DropDownItems.Add(ServicestopMenuItem)
-                SuperFancyMenuItem.DropDownItems.Add(ServicerestartMenuItem)
+                DiensteStripMenuItem.DropDownItems.Add(ServiceMenuItem)
+                ServiceMenuItem.DropDownItems.Add(ServicestartMenuItem)
+                ServiceMenuItem.DropDownItems.Add(ServicestopMenuItem)
+                ServiceMenuItem.DropDownItems.Add(ServicerestartMenuItem)
                 ' Only the three start, stop and restart children get the click handler. The
                 ' parent item does not.
-                For Each mnu As ToolStripMenuItem In SuperFancyMenuItem.DropDownItems
+                For Each mnu As ToolStripMenuItem In ServiceMenuItem.DropDownItems
                     AddHandler mnu.Click, AddressOf Me.servicemenue_click
                 Next
             Next

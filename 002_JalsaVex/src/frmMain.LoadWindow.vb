@@ -180,8 +180,7 @@ Partial Public Class frmMain
     ''' callers store it in String variables.
     ''' </summary>
     Private Function SplitArg(Argument As String)
-        Dim splitted = Argument.Split({":"c})
-        Return splitted(1)
+        Return Argument.Split({":"c})(1)
     End Function
 
     ''' <summary>

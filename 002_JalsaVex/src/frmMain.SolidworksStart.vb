@@ -70,7 +70,7 @@ Partial Public Class frmMain
             If Not (regHKCUZuletztGeöffnete Is Nothing) Then
                 For Each valueName As String In regHKCUZuletztGeöffnete.GetValueNames()
                     Dim valueRow(1) As String
-                    valueRow(0) = valueName.ToString
+                    valueRow(0) = valueName
                     ' The value is stored as a string, so its original registry kind is not kept;
                     ' the restore loops write it back with the kind SetValue infers.
                     valueRow(1) = regHKCUZuletztGeöffnete.GetValue(valueName)
@@ -82,7 +82,7 @@ Partial Public Class frmMain
             If Not (regHKCUMessung Is Nothing) Then
                 For Each valueName As String In regHKCUMessung.GetValueNames()
                     Dim valueRow(1) As String
-                    valueRow(0) = valueName.ToString
+                    valueRow(0) = valueName
                     valueRow(1) = regHKCUMessung.GetValue(valueName)
                     arraylistHKCUMessung.Add(valueRow)
                 Next
@@ -91,20 +91,20 @@ Partial Public Class frmMain
         End If
 
         'Materialfavoriten Beibehalten
-        Dim regHKCUMaterialPDF As RegistryKey =
+        Dim regHKCUMaterialfavoriten As RegistryKey =
             My.Computer.Registry.CurrentUser.OpenSubKey("Software\SolidWorks\" & SOLIDWORKSVersion & "\FavoritesList", False)
-        Dim arraylistHKCUMaterialPDF As New List(Of Array)
+        Dim arraylistHKCUMaterialfavoriten As New List(Of Array)
 
         ' Material favourites are kept only when the menu item is checked; otherwise the list
         ' stays empty and nothing is restored.
         If MaterialfavoritenBeibehaltenToolStripMenuItem.Checked Then
             'Materail
-            If Not (regHKCUMaterialPDF Is Nothing) Then
-                For Each valueName As String In regHKCUMaterialPDF.GetValueNames()
+            If Not (regHKCUMaterialfavoriten Is Nothing) Then
+                For Each valueName As String In regHKCUMaterialfavoriten.GetValueNames()
                     Dim valueRow(1) As String
-                    valueRow(0) = valueName.ToString
-                    valueRow(1) = regHKCUMaterialPDF.GetValue(valueName)
-                    arraylistHKCUMaterialPDF.Add(valueRow)
+                    valueRow(0) = valueName
+                    valueRow(1) = regHKCUMaterialfavoriten.GetValue(valueName)
+                    arraylistHKCUMaterialfavoriten.Add(valueRow)
                 Next
             End If
         End If
@@ -127,17 +127,17 @@ Partial Public Class frmMain
             WindowsPos = CStr(My.Computer.Registry.GetValue(String.Format("HKEY_CURRENT_USER\Software\SolidWorks\SharedSettings\{0}", SOLIDWORKSVersion), "Profile 0", Nothing))
         End If
 
-        'Cad-umost
-        Dim regHKCUCADUMost As RegistryKey =
-            My.Computer.Registry.CurrentUser.OpenSubKey(String.Format("Software\3Dconnexion", SOLIDWORKSVersion), False)
-        Dim arraylistHKCUCADUMost As New List(Of Array)
+        '3Dconnexion
+        Dim regHKCU3Dconnexion As RegistryKey =
+            My.Computer.Registry.CurrentUser.OpenSubKey("Software\3Dconnexion", False)
+        Dim arraylistHKCU3Dconnexion As New List(Of Array)
         ' 3D mouse values are always kept; no menu item controls them.
-        If Not (regHKCUCADUMost Is Nothing) Then
-            For Each valueName As String In regHKCUCADUMost.GetValueNames()
+        If Not (regHKCU3Dconnexion Is Nothing) Then
+            For Each valueName As String In regHKCU3Dconnexion.GetValueNames()
                 Dim valueRow(1) As String
-                valueRow(0) = valueName.ToString
-                valueRow(1) = regHKCUCADUMost.GetValue(valueName)
-                arraylistHKCUCADUMost.Add(valueRow)
+                valueRow(0) = valueName
+                valueRow(1) = regHKCU3Dconnexion.GetValue(valueName)
+                arraylistHKCU3Dconnexion.Add(valueRow)
             Next
         End If
 
@@ -147,7 +147,7 @@ Partial Public Class frmMain
         If Not (reg3DX Is Nothing) Then
             For Each valueName As String In reg3DX.GetValueNames()
                 Dim valueRow(1) As String
-                valueRow(0) = valueName.ToString
+                valueRow(0) = valueName
                 valueRow(1) = reg3DX.GetValue(valueName)
                 arraylist3DX.Add(valueRow)
             Next
@@ -199,8 +199,8 @@ Partial Public Class frmMain
         End Try
 
         ' Restoring runs after the import, so the kept user values override the imported ones.
-        For i As Integer = 0 To (arraylistHKCUCADUMost.Count - 1)
-            My.Computer.Registry.SetValue(String.Format("HKEY_CURRENT_USER\Software\3Dconnexion", SOLIDWORKSVersion), arraylistHKCUCADUMost(i).GetValue(0), arraylistHKCUCADUMost(i).GetValue(1))
+        For i As Integer = 0 To (arraylistHKCU3Dconnexion.Count - 1)
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\3Dconnexion", arraylistHKCU3Dconnexion(i).GetValue(0), arraylistHKCU3Dconnexion(i).GetValue(1))
         Next
 
         'Zuletzt geöffnete
@@ -214,19 +214,19 @@ Partial Public Class frmMain
         Next
 
         'Materialfavoriten
-        For i As Integer = 0 To (arraylistHKCUMaterialPDF.Count - 1)
+        For i As Integer = 0 To (arraylistHKCUMaterialfavoriten.Count - 1)
             ' These two names are written as DWord explicitly, because the captured value is a
             ' string. All other names get the kind SetValue infers.
-            If arraylistHKCUMaterialPDF(i).GetValue(0) = "SOLIDWORKS.FlyoutGroupsPart" Or
-               arraylistHKCUMaterialPDF(i).GetValue(0) = "SOLIDWORKS.FlyoutGroupsSheetMetal" Then
+            If arraylistHKCUMaterialfavoriten(i).GetValue(0) = "SOLIDWORKS.FlyoutGroupsPart" Or
+               arraylistHKCUMaterialfavoriten(i).GetValue(0) = "SOLIDWORKS.FlyoutGroupsSheetMetal" Then
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & "\FavoritesList",
-                                              arraylistHKCUMaterialPDF(i).GetValue(0),
-                                              arraylistHKCUMaterialPDF(i).GetValue(1),
+                                              arraylistHKCUMaterialfavoriten(i).GetValue(0),
+                                              arraylistHKCUMaterialfavoriten(i).GetValue(1),
                                               Microsoft.Win32.RegistryValueKind.DWord)
             Else
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\SolidWorks\" & SOLIDWORKSVersion & "\FavoritesList",
-                                              arraylistHKCUMaterialPDF(i).GetValue(0),
-                                              arraylistHKCUMaterialPDF(i).GetValue(1))
+                                              arraylistHKCUMaterialfavoriten(i).GetValue(0),
+                                              arraylistHKCUMaterialfavoriten(i).GetValue(1))
             End If
 
         Next

@@ -174,14 +174,11 @@ Partial Public Class frmOptions
         Globale_Funktionen_Variablen.Opt_Addins = New ctlAddinsManage
         Beschriftungen.SetLanguageDescription()
         UpdateVersiontext()
-        Dim checkpath As String
-        Dim regmachinecheck As RegistryKey = My.Computer.Registry.LocalMachine
-        checkpath = Globale_Funktionen_Variablen.MainRegpath & "\Booster"
         ' The HKLM subkey MainRegpath\Booster, which SaveOptions writes, decides the mode. Before
         ' the first save it is absent: the registry-file options are forced off and disabled and
         ' only part of the pages is loaded. Once saved, LoadOptions fills everything.
-        Dim isEnabled As RegistryKey = regmachinecheck.OpenSubKey(checkpath, False)
-        If isEnabled Is Nothing Then
+        Dim BoosterKey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(Globale_Funktionen_Variablen.MainRegpath & "\Booster", False)
+        If BoosterKey Is Nothing Then
             Globale_Funktionen_Variablen.Opt_SWX_Ver1.chkPathRegfile.Checked = False
             Globale_Funktionen_Variablen.Opt_SWX_Ver2.chkPathRegfile.Checked = False
             Globale_Funktionen_Variablen.Opt_SWX_Ver3.chkPathRegfile.Checked = False
@@ -250,8 +247,8 @@ Partial Public Class frmOptions
         ' box appears.
         Me.DialogResult = Windows.Forms.DialogResult.OK
         ' Opened writable; Nothing here means MainRegpath does not exist under HKLM.
-        Dim isEnabled As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(Globale_Funktionen_Variablen.MainRegpath, True)
-        If isEnabled Is Nothing Then
+        Dim MainKey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(Globale_Funktionen_Variablen.MainRegpath, True)
+        If MainKey Is Nothing Then
             Try
                 ' Without the HKLM key, settings go under HKCU instead. CreateSubKey also opens
                 ' the key if it already exists.

@@ -486,11 +486,11 @@ Public Class frmProgress
                 ' This enumerates the source tree. Each source folder strikes its target
                 ' counterpart from the list, so only target folders with no source equivalent are
                 ' deleted, contents included.
-                Dim dirZiel As New DirectoryInfo(Quellpfad)
+                Dim dirQuelle As New DirectoryInfo(Quellpfad)
 
                 'OrdnerListe (Reverse) hinzufügen
                 DatenListZiel.AddRange(OrdnerListeErstellen(Zielpfad))
-                For Each sUnterVerzeichnis As DirectoryInfo In dirZiel.GetDirectories("*", IO.SearchOption.AllDirectories)
+                For Each sUnterVerzeichnis As DirectoryInfo In dirQuelle.GetDirectories("*", IO.SearchOption.AllDirectories)
                     Dim sUnterVerzeichnisRelativ As String = sUnterVerzeichnis.FullName.Replace(Quellpfad, "")
                     'Datei aus Löschliste streichen, sobald im Zielpfad angelegt
                     DatenListZiel.Remove(Zielpfad + sUnterVerzeichnisRelativ)
@@ -514,9 +514,9 @@ Public Class frmProgress
     ''' </summary>
     Function RemoveWriteProtection(ByVal sFile As String) As Boolean
         'Schreibschutz entfernen
-        Dim blnGeloescht As Boolean = True
+        Dim blnOhneSchreibschutz As Boolean = True
         If Not IO.File.Exists(sFile) Then
-            blnGeloescht = False
+            blnOhneSchreibschutz = False
         Else
             Dim fileInfo As New System.IO.FileInfo(sFile)
             Try
@@ -526,11 +526,11 @@ Public Class frmProgress
                     fileInfo.Attributes = fileInfo.Attributes Xor IO.FileAttributes.ReadOnly
                 End If
             Catch ex As Exception
-                blnGeloescht = False
+                blnOhneSchreibschutz = False
             End Try
             fileInfo = Nothing
         End If
-        Return blnGeloescht
+        Return blnOhneSchreibschutz
     End Function
 
     ''' <summary>
@@ -643,10 +643,10 @@ Public Class frmProgress
                         ' The service name must contain "$", and the part after it names the
                         ' instance: "MSSQL$ARCH" gives My.Computer.Name + "\ARCH". Without "$",
                         ' index 1 throws.
-                        Dim Storagesname As String = SQLServerInstanzDienst.ToString.Split("$"c)(1)
+                        Dim Instanzname As String = SQLServerInstanzDienst.Split("$"c)(1)
                         Dim DBName As String = IO.Path.GetFileNameWithoutExtension(SQLDatei.ToString)
                         ' "]" is doubled so the name stays inside the bracketed identifier.
-                        SQLAbfrage("ALTER DATABASE [" + DBName.Replace("]", "]]") + "] SET OFFLINE WITH ROLLBACK IMMEDIATE", My.Computer.Name + "\" + Storagesname)
+                        SQLAbfrage("ALTER DATABASE [" + DBName.Replace("]", "]]") + "] SET OFFLINE WITH ROLLBACK IMMEDIATE", My.Computer.Name + "\" + Instanzname)
                     End If
                 End If
             Next
