@@ -93,7 +93,7 @@ Module Funktionen
             ' message.
             If Auswahl.Contains("SOLIDWORKS") AndAlso Not Auswahl.Contains("DriveWorks") Then
                 ' Content is lowercased above, so the marker is lowercased too. For example,
-                ' Auswahl "SOLIDWORKS2020" requires "ixviosolidworks2020" in the file.
+                ' Auswahl "SOLIDWORKS2020" requires "caldarexsolidworks2020" in the file.
                 If value.Contains(("caldarex" & Auswahl).ToLower) Then
                     field.Text = dlg.FileName
                     On Error GoTo 0

@@ -443,11 +443,11 @@ Public Class Settings
     ''' data is used as its ClassID.
     ''' </summary>
     Private Sub BenutzerAddIns()
-        Dim Macf As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\UserAddIns", False)
-        If Not Macf Is Nothing Then
-            For Each valuename As String In Macf.GetValueNames()
+        Dim UserAddInsKey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\UserAddIns", False)
+        If Not UserAddInsKey Is Nothing Then
+            For Each valuename As String In UserAddInsKey.GetValueNames()
                 AddInInstJahr(valuename)
-                AddInInst(valuename, Macf.GetValue(valuename, Nothing))
+                AddInInst(valuename, UserAddInsKey.GetValue(valuename, Nothing))
             Next
         End If
     End Sub
@@ -491,43 +491,42 @@ Public Class Settings
     End Sub
     ''' <summary>
     ''' A ClassID of Nothing or "" adds no entry. VB compares a Nothing String as "", so both tests
-    ''' are the same. Fields come from differently named locals: Installed from whether the CLSID
-    ''' key exists (Activite), Active from the local Installed, and Manage from the AddInsManage
-    ''' flag.
+    ''' are the same. Installed tells whether the CLSID key exists, Active whether its default
+    ''' value is empty (or the key missing), and Manage comes from the AddInsManage flag.
     ''' </summary>
     Private Sub AddInInst(ByVal Name As String, ByVal ClassID As String)
 
         If ClassID <> "" OrElse ClassID <> Nothing Then
 
             Dim Regkey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\CLSID\" & ClassID, False)
+            Dim Active As Boolean = False
+            Dim Manage As Boolean = True
             Dim Installed As Boolean = False
-            Dim Active As Boolean = True
-            Dim Activite As Boolean = False
             Dim Title As String = Nothing
 
             If Not Regkey Is Nothing Then
-                Activite = True
+                Installed = True
                 ' The key's default value becomes the Title. It stays Nothing when the CLSID key
                 ' is missing.
                 Title = Regkey.GetValue(Nothing, Nothing)
             End If
 
             If My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Classes\CLSID\" & ClassID, "", "") = "" Then
-                Installed = True
+                Active = True
             End If
             Regkey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\AddInsManage", False)
             If Not Regkey Is Nothing Then
                 ' The flag is looked up by Title. A missing value counts as managed (True).
-                Active = Regkey.GetValue(Title, True)
+                Manage = Regkey.GetValue(Title, True)
             End If
 
             Dim addinsetting As New AddInsSettings With {.Name = Name,
                                                          .ClassID = ClassID,
                                                          .Title = Title,
                                                          .Typ = "Add-In",
-                                                         .Installed = Activite,
-                                                         .Active = Installed,
-                                                         .Manage = Active}
+                                                         .Installed = Installed,
+                                                         .Active = Active,
+                                                         .Manage = Manage}
             AddInInstances.Add(addinsetting)
         End If
     End Sub
@@ -539,9 +538,9 @@ Public Class Settings
         Dim Regkey As RegistryKey
 
         For j As Integer = 0 To swxInstances.Count - 1
+            Dim Active As Boolean = False
             Dim Installed As Boolean = False
-            Dim Activite As Boolean = False
-            Dim Active As Boolean = True
+            Dim Manage As Boolean = True
             Dim Title As String = Nothing
             Dim SWXTitle As String = Nothing
             Dim ActTitle As String = Nothing
@@ -550,25 +549,24 @@ Public Class Settings
                 Title = CheckClassID(Name, swxInstances(j).Jahr)
                 If Not Title Is Nothing Then
                     If My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Classes\CLSID\" & Title, "", "") = "" Then
-                        Installed = True
+                        Active = True
                     End If
                     ' When the startup title lacks the year, " (64bit) für <year>" is appended to
                     ' both the title and the name. The AddInsManage flag below is looked up by
                     ' this decorated title.
                     Regkey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\SOLIDWORKS\SOLIDWORKS " & swxInstances(j).Jahr & "\AddInsStartup\" & Title, False)
                     If Not Regkey Is Nothing Then
-                        Activite = True
+                        Installed = True
                         SWXTitle = Regkey.GetValue("Title", Name)
                         If Not SWXTitle.Contains(swxInstances(j).Jahr) Then
                             SWXTitle = SWXTitle & " (64bit) für " & swxInstances(j).Jahr
                             ActTitle = Name & " (64bit) für " & swxInstances(j).Jahr
                         Else
-                            SWXTitle = SWXTitle
                             ActTitle = Name
                         End If
                     End If
                     Regkey = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\AddInsManage", False)
-                    If Not Regkey Is Nothing Then Active = Regkey.GetValue(SWXTitle, True)
+                    If Not Regkey Is Nothing Then Manage = Regkey.GetValue(SWXTitle, True)
                 Else
                     SWXTitle = Nothing
                     ' Without a class ID the entry is still added, named "<Name> für <year>", with
@@ -580,9 +578,9 @@ Public Class Settings
                                                               .ClassID = Title,
                                                               .Title = SWXTitle,
                                                               .Typ = "SWX-Add-In",
-                                                              .Installed = Activite,
-                                                              .Active = Installed,
-                                                              .Manage = Active}
+                                                              .Installed = Installed,
+                                                              .Active = Active,
+                                                              .Manage = Manage}
                 AddInInstances.Add(addinsetting)
             End If
         Next
@@ -598,9 +596,9 @@ Public Class Settings
         Dim Regkeymachine As RegistryKey
 
         For j As Integer = 0 To swxInstances.Count - 1
+            Dim Active As Boolean = False
             Dim Installed As Boolean = False
-            Dim Activite As Boolean = False
-            Dim Active As Boolean = True
+            Dim Manage As Boolean = True
             Dim Title As String = Nothing
             Dim SWXTitle As String = Nothing
             Dim ActTitle As String = Nothing
@@ -610,7 +608,7 @@ Public Class Settings
             Regkeymachine = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Internet Explorer\Low Rights\ElevationPolicy\" & swxInstances(j).Jahr, False)
             If swxInstances(j).Active = 1 Then
                 If Not Regkeyuser Is Nothing Then
-                    Activite = True
+                    Installed = True
                 End If
 
                 If Not Regkeymachine Is Nothing Then
@@ -621,21 +619,20 @@ Public Class Settings
                     For Each classid In clsidnames
                         If classid.Contains(Name) Then
                             Regkeyuser = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Internet Explorer\Low Rights\ElevationPolicy\" & swxInstances(j).Jahr & "\" & classid, False)
-                            Activite = True
+                            Installed = True
                             Title = classid
                             ActTitle = My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Internet Explorer\Low Rights\ElevationPolicy\" & swxInstances(j).Jahr & "\" & classid, "DisplayName", Nothing)
                             If Not Title.Contains(swxInstances(j).Jahr) Then
                                 Title = Title & " (64bit) für " & swxInstances(j).Jahr
                                 SWXTitle = classid & " (64bit) für " & swxInstances(j).Jahr
                             Else
-                                Title = Title
                                 SWXTitle = classid
                             End If
 
                             ' ----------------- Status ------------------------'
                             Regkeyuser = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\AddInsManage", False)
                             If Not Regkeyuser Is Nothing Then
-                                Active = Regkeyuser.GetValue(Title, True)
+                                Manage = Regkeyuser.GetValue(Title, True)
                             End If
                             Exit For
                         Else
@@ -646,7 +643,7 @@ Public Class Settings
                 End If
                 If Not My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Office\" & Name, False) Is Nothing Then
                     If My.Computer.Registry.GetValue(Hklm & "SOFTWARE\Microsoft\Office\" & Name, "", Nothing) = ActTitle Then
-                        Installed = True
+                        Active = True
                     End If
 
                 End If
@@ -654,9 +651,9 @@ Public Class Settings
                                                              .ClassID = ActTitle,
                                                              .Title = Title,
                                                              .Typ = "SWX-Application",
-                                                             .Installed = Activite,
-                                                             .Active = Installed,
-                                                             .Manage = Active}
+                                                             .Installed = Installed,
+                                                             .Active = Active,
+                                                             .Manage = Manage}
                 AddInInstances.Add(addinsetting)
             End If
         Next
@@ -670,15 +667,15 @@ Public Class Settings
         ' ----------- Title und Version ------------'
         Dim Regkeyuser As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Internet Explorer\Low Rights\ElevationPolicy", False)
         Dim Regkeymachine As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Office\" & Name, False)
+        Dim Active As Boolean = False
+        Dim Manage As Boolean = True
         Dim Installed As Boolean = False
-        Dim Active As Boolean = True
-        Dim Activite As Boolean = False
         Dim addinsetting As AddInsSettings
 
         If Not Regkeyuser Is Nothing Then
             Dim clsidnames() As String = Regkeyuser.GetValueNames
             ' Each value name containing Name replaces the key to test, so only the last match
-            ' counts. If its CLSID key is missing, Activite stays False even when the
+            ' counts. If its CLSID key is missing, Installed stays False even when the
             ' Office\<Name> key exists.
             For Each classid In clsidnames
                 If classid.Contains(Name) Then
@@ -687,26 +684,26 @@ Public Class Settings
             Next
         End If
         If Not Regkeymachine Is Nothing Then
-            Activite = True
+            Installed = True
         End If
 
         ' ----------- Active User ------------'
         If Not My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Office\" & Name, False) Is Nothing Then
-            Installed = True
+            Active = True
         End If
 
         Regkeymachine = My.Computer.Registry.LocalMachine.OpenSubKey(MainRegpath & "\AddInsManage", False)
         If Not Regkeymachine Is Nothing Then
             ' Looked up by Name, not by title. Defaults to True.
-            Active = Regkeymachine.GetValue(Name, True)
+            Manage = Regkeymachine.GetValue(Name, True)
         End If
         addinsetting = New AddInsSettings With {.Name = Name,
                                                 .ClassID = ClassID,
                                                 .Title = Title,
                                                 .Typ = "Application",
-                                                .Installed = Activite,
-                                                .Active = Installed,
-                                                .Manage = Active}
+                                                .Installed = Installed,
+                                                .Active = Active,
+                                                .Manage = Manage}
         AddInInstances.Add(addinsetting)
     End Sub
 #End Region
@@ -745,24 +742,3 @@ Public Class Settings
     End Sub
 #End Region
 End Class
-
-#Region "Maxxdb"
-#End Region
-#Region "SWX"
-#End Region
-#Region "RegProfile"
-#End Region
-#Region "RegProfile"
-#End Region
-#Region "DatabaseReset"
-#End Region
-#Region "Service"
-#End Region
-#Region "FolderReset"
-#End Region
-#Region "Programs"
-#End Region
-#Region "Allgemein"
-#End Region
-#Region "AddIns"
-#End Region

@@ -131,7 +131,7 @@ Partial Public Class frmOptions
         'Dieser Aufruf ist für den Windows Form-Designer erforderlich.
         InitializeComponent()
 
-        'Fügen Sie alle Initialisierungen after dem InitializeComponent()-Aufruf hinzu.
+        'Fügen Sie alle Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
 
     End Sub
 
