@@ -382,6 +382,14 @@ Module Funktionen
         Return CStr(ChangeEnvVar(Pfad)).TrimEnd("\"c).ToLower
     End Function
 
+    ''' <summary>
+    ''' True when Pfad is one of the given folders, each compared as Ordnervergleich compares them.
+    ''' </summary>
+    Function OrdnerInListe(ByVal Pfad As String, ByVal ParamArray Ordner() As String) As Boolean
+        Dim Vergleich As String = Ordnervergleich(Pfad)
+        Return Ordner.Any(Function(o) Ordnervergleich(o) = Vergleich)
+    End Function
+
     Function ChangeToInt(ByVal value As Boolean)
         Dim tmpValue As Integer = 0
         ' True maps to 1 and False maps to 0.

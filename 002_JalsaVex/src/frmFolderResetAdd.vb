@@ -29,12 +29,13 @@ Public Class frmFolderResetAdd
         If Not bool Then Exit Sub
 
         ' The folder must exist before the protected test, which compares the entered text after
-        ' environment variable expansion, as Windows compares folders (Ordnervergleich).
+        ' environment variable expansion, as Windows compares folders (OrdnerInListe): "C:\" also
+        ' stands for "C:".
         bool = CheckFolder(txtPathSource.Text)
         'Überprüfung, ob Verzeichnis existiert
         If bool Then
             'Schutz für Laufwerke und wichtige Verzeichnisse
-            If (Ordnervergleich(txtPathSource.Text) = Ordnervergleich("C:\") OrElse Ordnervergleich(txtPathSource.Text) = Ordnervergleich("C:")) Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%userprofile%") Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%localappdata%") Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%appdata%") Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%allusersprofile%") Or Ordnervergleich(txtPathSource.Text) = Ordnervergleich("%programdata%") Then
+            If OrdnerInListe(txtPathSource.Text, "C:\", "%userprofile%", "%localappdata%", "%appdata%", "%allusersprofile%", "%programdata%") Then
                 'Dialog
                 MsgBox("Protected folder " & txtPathSource.Text & " cannot be used as source!" & Msg("MsgBox_Title_Warning"))
                 txtPathSource.Focus()
@@ -49,7 +50,7 @@ Public Class frmFolderResetAdd
         'Überprüfung, ob Verzeichnis existiert
         If bool Then
             'Schutz für Laufwerke und wichtige Verzeichnisse
-            If (Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("C:\") OrElse Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("C:")) Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%userprofile%") Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%localappdata%") Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%appdata%") Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%allusersprofile%") Or Ordnervergleich(txtPathTarget.Text) = Ordnervergleich("%programdata%") Then
+            If OrdnerInListe(txtPathTarget.Text, "C:\", "%userprofile%", "%localappdata%", "%appdata%", "%allusersprofile%", "%programdata%") Then
                 'Dialog
                 MsgBox("Protected folder " & txtPathTarget.Text & " cannot be used as destination!" & Msg("MsgBox_Title_Warning"))
                 txtPathTarget.Focus()

@@ -190,13 +190,13 @@ Partial Public Class frmMain
                                 Dim ResetDifference As Boolean = sessionSettings.FolderResetInstances.Item(i).OnlyDifferece
 
                                 'Prüfen ob ein Pfad leergelassen wurde oder C:\ oder USERPROFILE drinsteht, was probelatisch wäre. MSGBox und Abbruch mit No
-                                ' Ordner werden wie unter Windows verglichen (Ordnervergleich).
-                                If Ordnervergleich(ResetSource) = Ordnervergleich(GesperrteOrdner(0)) Or Ordnervergleich(ResetSource) = Ordnervergleich(GesperrteOrdner(1)) Or Ordnervergleich(GesperrteOrdner(2)) = Ordnervergleich(ResetSource) Or Ordnervergleich(GesperrteOrdner(3)) = Ordnervergleich(ResetSource) Or Ordnervergleich(GesperrteOrdner(4)) = Ordnervergleich(ResetSource) Or Ordnervergleich(GesperrteOrdner(5)) = Ordnervergleich(ResetSource) Or Ordnervergleich(GesperrteOrdner(6)) = Ordnervergleich(ResetSource) Then
+                                ' Ordner werden wie unter Windows verglichen (Ordnervergleich, OrdnerInListe).
+                                If OrdnerInListe(ResetSource, GesperrteOrdner(0), GesperrteOrdner(1), GesperrteOrdner(2), GesperrteOrdner(3), GesperrteOrdner(4), GesperrteOrdner(5), GesperrteOrdner(6)) Then
                                     MsgBox(Msg(267) & ResetSource & Msg(268) & Msg(4), MsgBoxStyle.OkOnly)
                                     ' Exit Sub ends the whole batch. Folders already reset in this
                                     ' click stay reset, and any later checked boxes stay checked.
                                     Exit Sub
-                                ElseIf Ordnervergleich(ResetTarget) = Ordnervergleich(GesperrteOrdner(7)) Or Ordnervergleich(ResetTarget) = Ordnervergleich(GesperrteZiele(16)) Or Ordnervergleich(GesperrteOrdner(8)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(GesperrteOrdner(9)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(GesperrteOrdner(10)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(GesperrteOrdner(11)) = Ordnervergleich(ResetTarget) Or Ordnervergleich(GesperrteOrdner(5)) = Ordnervergleich(ResetTarget) Then
+                                ElseIf OrdnerInListe(ResetTarget, GesperrteOrdner(7), GesperrteZiele(16), GesperrteOrdner(8), GesperrteOrdner(9), GesperrteOrdner(10), GesperrteOrdner(11), GesperrteOrdner(5)) Then
                                     MsgBox(Msg(269) & ResetTarget & Msg(270) & Msg(4), MsgBoxStyle.OkOnly)
                                     Exit Sub
                                 Else
